@@ -1,0 +1,52 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripButton23 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents CustomToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CoolDownDelaysecsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripTextBox2 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ProfilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default1ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default3ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Default6ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportPLTHPGLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NorwegianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DutchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AdvancedSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EndProgramM30ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BW1bitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DitheredToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GrayscaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HorizontalScanningToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiagonalEngravingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PhotoModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator17 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SketchFilledToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SketchPlusOverlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TraceImageToolStripMenuItem As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton29 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton30 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripTextBox3 As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents ToolStrip3 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ArcTextBox As ToolStripTextBox
+    Friend WithEvents FontCB2 As ToolStripComboBox
+    Friend WithEvents FontSize2 As ToolStripComboBox
+    Friend WithEvents FontStyle2 As ToolStripComboBox
+    Friend WithEvents ToolStripButton37 As ToolStripButton
+    Friend WithEvents ToolStripButton38 As ToolStripButton
+    Friend WithEvents ArcTextDirection As ToolStripComboBox
+    Friend WithEvents ArcTextSide As ToolStripComboBox
+    Friend WithEvents ArcTextNumeric As NumericUpDown
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents VelocityModeToolStripMenuItem As ToolStripMenuItem
+End Class

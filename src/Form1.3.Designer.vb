@@ -1,0 +1,53 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SecurityDongleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConvertPDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents YouTubeChannelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SwedishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutomaticToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripDropDownButton2 As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents ToolStripButton28 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton24 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton26 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton31 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents AbsoluteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutoTraceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportGBRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GerberOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GBRMetricUnitsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SkipBlankApertureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IgnoreAperture As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GBRLoadDrill As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CornerStartPointToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LowerLeftDefaultToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LowerRightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpperLeftToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpperRightToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SketchTemplateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton32 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PLabel As System.Windows.Forms.Label
+    Friend WithEvents FLabel As System.Windows.Forms.Label
+    Friend WithEvents OLabel As System.Windows.Forms.Label
+    Friend WithEvents SilentModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RegisterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ImageOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BiDirectionalScanningToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DXFOptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RapidBlankToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SkipSolidLinesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OverScanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VectorFeedRateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LaserPowerVFRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SwapXYToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VFRPercentage As System.Windows.Forms.ToolStripTextBox
+    Friend WithEvents RelocateOriginToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,56 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripButton13 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ThresholdBWToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton14 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SkipBlankLinesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ResetDefaultsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ControlLaserToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TimeOut As System.Windows.Forms.Timer
+    Friend WithEvents ImportDXFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CNCModeZToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ChangeLanguageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EnglishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FrenchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GermanToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpanishToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PortugueseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ItalianToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SketchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripButton16 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton17 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton18 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton19 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton20 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton21 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton22 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButton27 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton25 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FontCB As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FontSize As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents FontStyle As System.Windows.Forms.ToolStripComboBox
+    Friend WithEvents CenterOriginToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MultiPassToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OffToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem5 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem6 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem7 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem8 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem9 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XToolStripMenuItem10 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LaserEnableZAxisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TraceImageToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenSketch As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveSketch As System.Windows.Forms.ToolStripButton
+End Class
