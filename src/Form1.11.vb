@@ -210,7 +210,7 @@ Partial Public Class Form1
                                             bpath1.Flatten(bmat1, 0.05)
                                             Dim pp1() As PointF = bpath1.PathPoints()
                                             If pp1.Length > 0 Then
-                                                For pt1 = 0 To pp1.Length - 1
+                                                For pt1 As Integer = 0 To pp1.Length - 1
                                                     last3dX = pp1(pt1).X
                                                     last3dY = pp1(pt1).Y
                                                     If last3dX > maxx Then maxx = last3dX
@@ -340,7 +340,7 @@ Partial Public Class Form1
                             Dim pp() As PointF = path.PathPoints()
                             Dim pt() As Byte = path.PathTypes()
                             If pp.Length > 0 Then
-                                For pt1 = 0 To pp.Length - 1
+                                For pt1 As Integer = 0 To pp.Length - 1
                                     last3dX = pp(pt1).X
                                     last3dY = pp(pt1).Y
                                     If last3dX > maxx Then maxx = last3dX
@@ -547,7 +547,7 @@ Partial Public Class Form1
                                         bpath1.Flatten(bmat1, 0.05)
                                         Dim pp1() As PointF = bpath1.PathPoints()
                                         If pp1.Length > 0 Then
-                                            For pt1 = 0 To pp1.Length - 1
+                                            For pt1 As Integer = 0 To pp1.Length - 1
                                                 last3dX = pp1(pt1).X
                                                 last3dY = pp1(pt1).Y
                                                 If last3dX > maxx Then maxx = last3dX

@@ -374,7 +374,7 @@ Partial Public Class Form3
         MessageTB.AppendText("Sending Stopped" & vbCrLf)
         aProgressBarSent.Value = 0
         aProgressBarSent.ProgressText = ""
-        aProgressBarSent.ProgressState = hsProgressBar.hsProgressBar.State.hsbsNormal
+        aProgressBarSent.ProgressState = hsProgressBar.hsProgressBar.State.Normal
         pausedGCode = False
 
         LinesSent = 0

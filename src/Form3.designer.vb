@@ -172,7 +172,6 @@ Partial Class Form3
     Private LinesTotal As Integer
     Private LinesOK As Integer
     Private WasOK As Integer
-    Private Const GrblBuffer As Integer = 127 - 10 ' <---- important, set too high and system will crash, set too low and we won't get as much speed
     Private BufferOK As Boolean
     Private bbconverted As Boolean
     Private LaserOverride As Boolean
@@ -187,11 +186,6 @@ Partial Class Form3
     Private PFPower As Integer
     Private AxisDir As Integer
     Private GetDir As Boolean
-    Private ymask As Object
-    Private zmask As Object
-    Private xmaskinv As Object
-    Private ymaskinv As Object
-    Private zmaskinv As Object
     'Placeholder for frame size if form opens again
     Public framemaxx, framemaxy, frameminx, frameminy, framecenterx, framecentery As Single
     'Placeholder for recent files list

@@ -1,0 +1,13 @@
+Partial Public Class Form1
+
+    ' Tracing (issue 8)
+
+    Sub GenerateTraceGCode()
+        Throw New NotImplementedException("issue 8: GenerateTraceGCode")
+    End Sub
+
+    Function ConvertTo24bpp(ByVal bmp As Bitmap) As Bitmap
+        Throw New NotImplementedException("issue 8: ConvertTo24bpp")
+    End Function
+
+End Class
