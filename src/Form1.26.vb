@@ -10,4 +10,9 @@ Partial Public Class Form1
         Throw New NotImplementedException("issue 8: ConvertTo24bpp")
     End Function
 
+    ' A click on the picture while Trace Image is on: adds the outline under the cursor to PolygonS.
+    Sub TraceClick(ByVal pt As Point)
+        Throw New NotImplementedException("issue 8: manual trace click")
+    End Sub
+
 End Class

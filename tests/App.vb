@@ -7,6 +7,8 @@
 Imports System.Reflection
 Imports System.Threading
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Module App
 
     Private ui As Thread
