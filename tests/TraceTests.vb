@@ -1,0 +1,155 @@
+Imports System.Text.RegularExpressions
+
+Public Class TraceTests
+
+    ' J21: Trace Image, a click on each of two black squares (and one on the white around them, which adds
+    ' nothing), then Trace Image again: two outlines and their G-code. The picture is shown zoomed to twice
+    ' its size, so the clicks are mapped back to its pixels.
+    <Fact>
+    Public Sub ManualTraceOfTwoSquares()
+        Run(Sub()
+                Prepare(Picture(200, 100, Sub(g)
+                                              g.FillRectangle(Brushes.Black, 20, 20, 30, 30)
+                                              g.FillRectangle(Brushes.Black, 120, 40, 40, 20)
+                                          End Sub))
+                F1.PBOriginal.SizeMode = PictureBoxSizeMode.Zoom
+                F1.PBOriginal.ClientSize = New Size(400, 300)
+                ' Trace Image's start (Raster2Vector) calls UpdateImage, still a placeholder of issue 3 in this
+                ' branch, so its state is set here as Raster2Vector sets it.
+                SetField(F1, "PolygonS", New List(Of String))
+                SetField(F1, "TraceMode", True)
+                F1.TraceImageToolStripMenuItem.Checked = True
+                F1.TraceClick(New Point(70, 120))
+                F1.TraceClick(New Point(280, 150))
+                F1.TraceClick(New Point(10, 60))
+                F1.TraceImageToolStripMenuItem.PerformClick()
+            End Sub)
+        Assert.Equal({"20,20;20,50;50,20;50,50", "120,40;120,60;160,40;160,60"}, Polygons.Select(Function(p) Corners(p)))
+        Assert.Equal({"2,4.9;2,7.9;5,4.9;5,7.9", "12,3.9;12,5.9;16,3.9;16,5.9"}, Shapes.Select(Function(s) Corners(String.Join(";", s))))
+        Assert.True(Run(Function() CBool(GetField(F1, "ImageTraced")) And F1.LinesGenerated And Not CBool(GetField(F1, "TraceMode"))))
+    End Sub
+
+    ' J22: Auto Trace of a black ring (radii 15 and 30 around pixel corner 50,50) gives its outer and inner
+    ' outlines, cut at 0.1 mm a pixel with Y counted up from the bottom row (99).
+    <Fact>
+    Public Sub AutoTraceOfRing()
+        Run(Sub()
+                Dim bmp As New Bitmap(100, 100)
+                For x = 0 To 99
+                    For y = 0 To 99
+                        Dim d As Double = Math.Sqrt((x + 0.5 - 50) ^ 2 + (y + 0.5 - 50) ^ 2)
+                        bmp.SetPixel(x, y, If(d >= 15 And d <= 30, Color.Black, Color.White))
+                    Next
+                Next
+                Prepare(bmp)
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+            End Sub)
+        Assert.Equal(2, Polygons.Count)
+        Dim shp = Shapes()
+        Assert.Equal(2, shp.Count)
+        Assert.Equal({"2..8 x 1.9..7.9", "3.5..6.5 x 3.4..6.4"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
+        Assert.All(shp, Sub(s) Assert.Equal(s.First, s.Last))
+    End Sub
+
+    ' Hatch (Sketch (Hatch)) of a traced square: the hatch lines are cut from their first point to their
+    ' second, never to the 0,0 padding; Exclude Outline leaves the outline out, and without it the outline is
+    ' cut as well.
+    <Fact>
+    Public Sub HatchOfTracedOutline()
+        Run(Sub()
+                Prepare(Picture(100, 100, Sub(g) g.FillRectangle(Brushes.Black, 20, 20, 40, 40)))
+                F1.SketchPseudoFilledToolStripMenuItem.Checked = True
+                F1.ExcludeOutlineToolStripMenuItem.Checked = True
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+            End Sub)
+        Assert.Equal(5, Polygons.Count)
+        Dim shp = Shapes()
+        Assert.Equal(4, shp.Count)
+        ' Each hatch line runs across the square (2..6 mm) at one Y.
+        Assert.All(shp, Sub(s)
+                            Assert.Equal(2, s.Count)
+                            Assert.All(s, Sub(p) Assert.InRange(Val(p), 2, 6))
+                            Assert.InRange(Math.Abs(Val(s(0)) - Val(s(1))), 3.8, 4)
+                        End Sub)
+        Assert.Equal({"6.9", "5.9", "4.9", "3.9"}, shp.Select(Function(s) s(0).Split(","c)(1)))
+        Run(Sub()
+                F1.ExcludeOutlineToolStripMenuItem.Checked = False
+                F1.GenerateTraceGCode()
+            End Sub)
+        Assert.Equal("2..6 x 3.9..7.9", Bounds(Shapes()(0)))
+        Assert.Equal(5, Shapes.Count)
+    End Sub
+
+    ' A picture with a white background, drawn by the test.
+    Private Function Picture(ByVal w As Integer, ByVal h As Integer, ByVal draw As Action(Of Graphics)) As Bitmap
+        Dim bmp As New Bitmap(w, h)
+        Using g = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            draw(g)
+        End Using
+        Return bmp
+    End Function
+
+    ' A picture in B/W image mode at 0.1 mm a pixel, nothing traced, plain vector output options (UI thread).
+    ' Image adjustments are off: imgBalance is still a placeholder of issue 3 in this branch.
+    Private Sub Prepare(ByVal bmp As Bitmap)
+        For Each f In {"SketchMode", "VectorMode", "TraceMode", "ImageTraced", "SketchPlus", "matchdxf2sketch"}
+            SetField(F1, f, False)
+        Next
+        SetField(F1, "AdjustedImage", bmp)
+        SetField(F1, "OriginalImage", bmp.Clone)
+        SetField(F1, "repeats", 0)
+        F1.Resolution = 0.1
+        F1.Threshold = 0.5
+        F1.LaserMin = 10
+        F1.LaserMax = 900
+        F1.FeedRate2 = 3000
+        F1.FeedRate3 = 600
+        For Each m In {F1.DisableImageAdjustmentsToolStripMenuItem, F1.BW1bitToolStripMenuItem}
+            m.Checked = True
+        Next
+        For Each m In {F1.SketchPseudoFilledToolStripMenuItem, F1.ExcludeOutlineToolStripMenuItem, F1.VerticalLinesToolStripMenuItem,
+                       F1.DiagonalLinesToolStripMenuItem, F1.CrossHatchToolStripMenuItem, F1.NarrowSpacingToolStripMenuItem,
+                       F1.WideSpacingToolStripMenuItem, F1.CustomSpacingToolStripMenuItem, F1.FilledcheckToolStripMenuItem,
+                       F1.CNCModeZToolStripMenuItem, F1.CenterOriginToolStripMenuItem, F1.CornerStartPointToolStripMenuItem,
+                       F1.ToolStripMenuItem1, F1.TraceImageToolStripMenuItem1}
+            m.Checked = False
+        Next
+        F1.TraceImageToolStripMenuItem.Checked = False
+        F1.PBOriginal.SizeMode = PictureBoxSizeMode.Normal
+        F1.PBOriginal.Image = bmp
+    End Sub
+
+    Private Function Polygons() As List(Of String)
+        Return Run(Function() New List(Of String)(CType(GetField(F1, "PolygonS"), List(Of String))))
+    End Function
+
+    ' The G-code's cut paths: each a travel (at LaserMin, FeedRate2) to its first point and cuts (at LaserMax,
+    ' FeedRate3) through the rest, as "x,y" in mm.
+    Private Function Shapes() As List(Of List(Of String))
+        Dim all As New List(Of List(Of String))
+        For Each l In Run(Function() New List(Of String)(F1.FileLines))
+            Dim m = Regex.Match(l, "^(G01 )?X(\S+) Y(\S+) M03 S(\d+) F(\d+)$")
+            If Not m.Success Then Continue For
+            If m.Groups(1).Success Then
+                Assert.Equal("10 3000", m.Groups(4).Value & " " & m.Groups(5).Value)
+                all.Add(New List(Of String))
+            Else
+                Assert.Equal("900 600", m.Groups(4).Value & " " & m.Groups(5).Value)
+            End If
+            all.Last.Add(m.Groups(2).Value & "," & m.Groups(3).Value)
+        Next
+        Return all
+    End Function
+
+    ' The distinct points of "x,y;x,y;…", sorted.
+    Private Function Corners(ByVal s As String) As String
+        Return String.Join(";", s.Split({";"c}, StringSplitOptions.RemoveEmptyEntries).Distinct.OrderBy(Function(p) p))
+    End Function
+
+    Private Function Bounds(ByVal pts As List(Of String)) As String
+        Dim xs = pts.Select(Function(p) Val(p.Split(","c)(0))), ys = pts.Select(Function(p) Val(p.Split(","c)(1)))
+        Return xs.Min & ".." & xs.Max & " x " & ys.Min & ".." & ys.Max
+    End Function
+
+End Class
