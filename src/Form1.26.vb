@@ -18,8 +18,8 @@ Partial Public Class Form1
         Dim wx As Single = (AdjustedImage.Width - 1) * Resolution
         Dim wy As Single = hy * Resolution
         Dim moved As Boolean = True
-        ' Only a hatch segment has exactly 4 points and ends in the 0,0 padding; outlines repeat their first
-        ' point, so they never have 4.
+        ' Only a hatch segment has exactly 4 points and ends in the 0,0 padding; a traced outline has at least
+        ' 4 corners and repeats its first point.
         Dim isHatch = Function(s As String) s.EndsWith("0,0;0,0;") AndAlso s.Split(";"c).Length = 5
         Dim hatched As Boolean = PolygonS.Exists(isHatch)
         Dim cnc As Boolean = CNCModeZToolStripMenuItem.Checked
@@ -72,6 +72,7 @@ Partial Public Class Form1
 
         ' Runs repeats + 1 passes.
         For k = 0 To repeats
+            If cnc Then FileLines.Add("M03")
             For Each outline In PolygonS
                 ppts = traceOutline.StringOutline2Polygon(outline)
                 If IsNothing(ppts) Then Continue For
