@@ -5,18 +5,18 @@ Partial Public Class Form1
     ''' <summary>
     ''' Turns the outlines in PolygonS into vector G-code in the style of DXF2GCode: each outline is a travel
     ''' to its first point at LaserMin and cuts through the rest at LaserMax. Pixels become millimetres through
-    ''' Resolution, with Y counted up from the bottom row as the raster code counts it. Hatch segments
-    ''' ("x1,y1;x2,y2;0,0;0,0;") cut from their first point to their second, and with Exclude Outline only the
-    ''' hatch is cut.
+    ''' Resolution, with Y counted up from the bottom. The outlines run along pixel borders, so the picture's
+    ''' edges lie at 0 and at its size (pixels times Resolution), and a shape in the middle of the picture stays
+    ''' in the middle of the output. Hatch segments ("x1,y1;x2,y2;0,0;0,0;") cut from their first point to
+    ''' their second, and with Exclude Outline only the hatch is cut.
     ''' </summary>
     Sub GenerateTraceGCode()
         Dim traceOutline As gTraceOutline.gTraceOutline = New gTraceOutline.gTraceOutline
         Dim ppts() As System.Drawing.Point
         Dim line As String
         Dim lx, ly As Single
-        Dim hy As Integer = AdjustedImage.Height - 1
-        Dim wx As Single = (AdjustedImage.Width - 1) * Resolution
-        Dim wy As Single = hy * Resolution
+        Dim wx As Single = AdjustedImage.Width * Resolution
+        Dim wy As Single = AdjustedImage.Height * Resolution
         Dim moved As Boolean = True
         ' Only a hatch segment has exactly 4 points and ends in the 0,0 padding; a traced outline has at least
         ' 4 corners and repeats its first point.
@@ -39,7 +39,7 @@ Partial Public Class Form1
         FileLines.Add("F" & FeedRate3.ToString)
         FileLines.Add("M05")
 
-        ' The start point is placed on the picture's extents, as the raster code places it.
+        ' The start point is placed on the picture's extents, as the raster code places it on its own.
         CenterOriginX = 0
         CenterOriginY = 0
         If CenterOriginToolStripMenuItem.Checked = True Then
@@ -85,7 +85,7 @@ Partial Public Class Form1
                     ' A point repeated in a row (Auto Trace writes shared ends twice) adds no move.
                     If j > 0 AndAlso ppts(j) = ppts(j - 1) Then Continue For
                     lx = ppts(j).X * Resolution
-                    ly = (hy - ppts(j).Y) * Resolution
+                    ly = (AdjustedImage.Height - ppts(j).Y) * Resolution
                     If j = 0 Then
                         ' Travel to the start at LaserMin, or in CNC mode raised to Z0, then lower to depth.
                         If cnc Then
@@ -110,7 +110,7 @@ Partial Public Class Form1
             End If
         Next
 
-        ' The framing pass traces the picture's extents from 0,0.
+        ' The framing pass traces the picture's edges from 0,0.
         If ToolStripMenuItem1.Checked = True Then
             FileLines.Add("M05")
             FileLines.Add(If(cnc, "G00 X0 Y0 Z0 F", "G00 X0 Y0 F") & FeedRate2.ToString)

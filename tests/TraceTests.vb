@@ -25,12 +25,12 @@ Public Class TraceTests
                 F1.TraceImageToolStripMenuItem.PerformClick()
             End Sub)
         Assert.Equal({"20,20;20,50;50,20;50,50", "120,40;120,60;160,40;160,60"}, Polygons.Select(Function(p) Corners(p)))
-        Assert.Equal({"2,4.9;2,7.9;5,4.9;5,7.9", "12,3.9;12,5.9;16,3.9;16,5.9"}, Shapes.Select(Function(s) Corners(String.Join(";", s))))
+        Assert.Equal({"2,5;2,8;5,5;5,8", "12,4;12,6;16,4;16,6"}, Shapes.Select(Function(s) Corners(String.Join(";", s))))
         Assert.True(Run(Function() CBool(GetField(F1, "ImageTraced")) And F1.LinesGenerated And Not CBool(GetField(F1, "TraceMode"))))
     End Sub
 
-    ' J22: Auto Trace of a black ring (radii 15 and 30 around pixel corner 50,50) gives its outer and inner
-    ' outlines, cut at 0.1 mm a pixel with Y counted up from the bottom row (99).
+    ' J22: Auto Trace of a black ring (radii 15 and 30 around the middle of a 100 x 100 picture) gives its outer
+    ' and inner outlines, cut at 0.1 mm a pixel around the middle (5,5) of the 10 x 10 mm output, Y counted up.
     <Fact>
     Public Sub AutoTraceOfRing()
         Run(Sub()
@@ -47,7 +47,7 @@ Public Class TraceTests
         Assert.Equal(2, Polygons.Count)
         Dim shp = Shapes()
         Assert.Equal(2, shp.Count)
-        Assert.Equal({"2..8 x 1.9..7.9", "3.5..6.5 x 3.4..6.4"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
+        Assert.Equal({"2..8 x 2..8", "3.5..6.5 x 3.5..6.5"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
         Assert.All(shp, Sub(s) Assert.Equal(s.First, s.Last))
     End Sub
 
@@ -71,12 +71,12 @@ Public Class TraceTests
                             Assert.All(s, Sub(p) Assert.InRange(Val(p), 2, 6))
                             Assert.InRange(Math.Abs(Val(s(0)) - Val(s(1))), 3.8, 4)
                         End Sub)
-        Assert.Equal({"6.9", "5.9", "4.9", "3.9"}, shp.Select(Function(s) s(0).Split(","c)(1)))
+        Assert.Equal({"7", "6", "5", "4"}, shp.Select(Function(s) s(0).Split(","c)(1)))
         Run(Sub()
                 F1.ExcludeOutlineToolStripMenuItem.Checked = False
                 F1.GenerateTraceGCode()
             End Sub)
-        Assert.Equal("2..6 x 3.9..7.9", Bounds(Shapes()(0)))
+        Assert.Equal("2..6 x 4..8", Bounds(Shapes()(0)))
         Assert.Equal(5, Shapes.Count)
     End Sub
 
