@@ -34,14 +34,7 @@ Public Class TraceTests
     <Fact>
     Public Sub AutoTraceOfRing()
         Run(Sub()
-                Dim bmp As New Bitmap(100, 100)
-                For x = 0 To 99
-                    For y = 0 To 99
-                        Dim d As Double = Math.Sqrt((x + 0.5 - 50) ^ 2 + (y + 0.5 - 50) ^ 2)
-                        bmp.SetPixel(x, y, If(d >= 15 And d <= 30, Color.Black, Color.White))
-                    Next
-                Next
-                Prepare(bmp)
+                Prepare(Ring())
                 F1.AutoTraceToolStripMenuItem.PerformClick()
             End Sub)
         Assert.Equal(2, Polygons.Count)
@@ -49,6 +42,20 @@ Public Class TraceTests
         Assert.Equal(2, shp.Count)
         Assert.Equal({"2..8 x 2..8", "3.5..6.5 x 3.5..6.5"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
         Assert.All(shp, Sub(s) Assert.Equal(s.First, s.Last))
+    End Sub
+
+    ' A manual trace click gives the innermost outline around the clicked pixel: on the ring its outer
+    ' outline, in its hole the hole's.
+    <Fact>
+    Public Sub ManualTraceClickInRing()
+        Run(Sub()
+                Prepare(Ring())
+                SetField(F1, "PolygonS", New List(Of String))
+                SetField(F1, "TraceMode", True)
+                F1.TraceClick(New Point(25, 50))
+                F1.TraceClick(New Point(50, 50))
+            End Sub)
+        Assert.Equal({"20..80 x 20..80", "35..65 x 35..65"}, Polygons.Select(Function(p) Bounds(p.Split({";"c}, StringSplitOptions.RemoveEmptyEntries).ToList)))
     End Sub
 
     ' Hatch (Sketch (Hatch)) of a traced square: the hatch lines are cut from their first point to their
@@ -87,6 +94,18 @@ Public Class TraceTests
             g.Clear(Color.White)
             draw(g)
         End Using
+        Return bmp
+    End Function
+
+    ' A black ring, radii 15 and 30 around the middle of a 100 x 100 picture.
+    Private Function Ring() As Bitmap
+        Dim bmp As New Bitmap(100, 100)
+        For x = 0 To 99
+            For y = 0 To 99
+                Dim d As Double = Math.Sqrt((x + 0.5 - 50) ^ 2 + (y + 0.5 - 50) ^ 2)
+                bmp.SetPixel(x, y, If(d >= 15 And d <= 30, Color.Black, Color.White))
+            Next
+        Next
         Return bmp
     End Function
 
