@@ -587,16 +587,16 @@ SkipDraw:
                 ' The first line of the drill file is skipped.
                 For lines As Integer = 1 To ApertureFile.Length - 1
                     If Strings.Left(ApertureFile(lines), 4) = "INCH" Then unitscale = 25.4
-                    If Strings.Left(ApertureFile(lines), 3) = "T0C" Then drill_size(0) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T1C" Then drill_size(1) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T2C" Then drill_size(2) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T3C" Then drill_size(3) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T4C" Then drill_size(4) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T5C" Then drill_size(5) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T6C" Then drill_size(6) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T7C" Then drill_size(7) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T8C" Then drill_size(8) = getvalue(ApertureFile(lines), 4)
-                    If Strings.Left(ApertureFile(lines), 3) = "T9C" Then drill_size(9) = getvalue(ApertureFile(lines), 4)
+                    If Strings.Left(ApertureFile(lines), 3) = "T0C" Then drill_size(0) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T1C" Then drill_size(1) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T2C" Then drill_size(2) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T3C" Then drill_size(3) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T4C" Then drill_size(4) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T5C" Then drill_size(5) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T6C" Then drill_size(6) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T7C" Then drill_size(7) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T8C" Then drill_size(8) = getvalue(ApertureFile(lines), 3)
+                    If Strings.Left(ApertureFile(lines), 3) = "T9C" Then drill_size(9) = getvalue(ApertureFile(lines), 3)
                     ' Only the first digit after T counts, so T12 selects tool 1. The T<n>C
                     ' definition lines also select their own tool.
                     If Strings.Left(ApertureFile(lines), 2) = "T0" Then drill_select = 0

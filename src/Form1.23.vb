@@ -2,8 +2,30 @@ Partial Public Class Form1
 
     ' Vector jobs (issue 5)
 
+    ''' <summary>
+    ''' Lays out the arc of one bulged polyline segment from p1 to p2 for GraphicsPath.AddArc: sets
+    ''' rCircle to the square around the centre, startDeg to the angle of p1 and sweepDeg to the signed
+    ''' sweep, 4·atan(bulge), positive when clockwise (increasing GDI+ angle). The field bulge tells a
+    ''' minor arc from a major one. Returns False when no arc can be drawn, so the caller writes a chord.
+    ''' </summary>
     Function DrawArc(ByVal p1 As PointF, ByVal p2 As PointF, ByVal radius As Single, ByVal clockwise As Boolean, ByRef startDeg As Single, ByRef sweepDeg As Single) As Boolean
-        Throw New NotImplementedException("issue 5: DrawArc")
+        If p1.X = -999999 OrElse p1.Y = -999999 OrElse p2.X = -999999 OrElse p2.Y = -999999 Then Return False
+        Dim l As Double = PointDistance(p1, p2)
+        If l = 0 OrElse radius = 0 OrElse Single.IsNaN(radius) OrElse Single.IsInfinity(radius) Then Return False
+        Dim theta As Double = Math.Abs(4 * Math.Atan(bulge))
+        If Not clockwise Then theta = -theta
+        ' The centre lies off the chord midpoint along the chord's left normal, by (L/2)·cot(θ/2).
+        Dim h As Double = l / 2 / Math.Tan(theta / 2)
+        Dim cx As Double = (p1.X + p2.X) / 2 - (p2.Y - p1.Y) / l * h
+        Dim cy As Double = (p1.Y + p2.Y) / 2 + (p2.X - p1.X) / l * h
+        rCircle = New RectangleF(CSng(cx - radius), CSng(cy - radius), radius * 2, radius * 2)
+        startDeg = CSng(Math.Atan2(p1.Y - cy, p1.X - cx) * 180 / Math.PI)
+        sweepDeg = CSng(theta * 180 / Math.PI)
+        Return True
     End Function
+
+    Private Sub ImportPLTHPGLToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImportPLTHPGLToolStripMenuItem.Click
+        ImportPLT()
+    End Sub
 
 End Class
