@@ -105,8 +105,10 @@ Partial Public Class Form1
         Next
 
         ' DXF Y grows upward and bitmap Y grows downward, so the finished image is flipped
-        ' vertically.
-        Bitmap1.RotateFlip(RotateFlipType.RotateNoneFlipY)
+        ' vertically. libgdiplus ignores a flip that comes with no turn, so it is made as a
+        ' transpose and a quarter turn.
+        Bitmap1.RotateFlip(RotateFlipType.Rotate90FlipX)
+        Bitmap1.RotateFlip(RotateFlipType.Rotate270FlipNone)
         PBOriginal.SizeMode = PictureBoxSizeMode.Normal
         PBOriginal.BackgroundImage = Bitmap1
         PBOriginal.BackgroundImageLayout = ImageLayout.None

@@ -650,10 +650,12 @@ SkipDraw:
 
             OriginalImage = blackwhite(OriginalImage)
             AdjustedImage = New Bitmap(OriginalImage)
-            ' Gerber Y grows upward while bitmap rows grow downward, hence the vertical flip.
-            LoadedImage.RotateFlip(RotateFlipType.RotateNoneFlipY)
-            OriginalImage.RotateFlip(RotateFlipType.RotateNoneFlipY)
-            AdjustedImage.RotateFlip(RotateFlipType.RotateNoneFlipY)
+            ' Gerber Y grows upward while bitmap rows grow downward, hence the vertical flip. libgdiplus
+            ' ignores a flip that comes with no turn, so it is made as a transpose and a quarter turn.
+            For Each b As Bitmap In {LoadedImage, OriginalImage, AdjustedImage}
+                b.RotateFlip(RotateFlipType.Rotate90FlipX)
+                b.RotateFlip(RotateFlipType.Rotate270FlipNone)
+            Next
             PBOriginal.Image = AdjustedImage
 
             bvalue = 0

@@ -84,6 +84,10 @@ Public Class VectorTests
         Assert.Contains("X60 Y0 M03 S255 F1000", g)
         Assert.Equal({"M03 S0", "M05", "G00 X0 Y0 F2000"}, g.Skip(g.Count - 3))
         Assert.DoesNotContain(Boxes.Skip(n), Function(b) b.Contains("Invalid format."))
+        ' The preview, at 1 px/mm, has DXF Y upward: the line along y 0 is the bottom row.
+        Dim view = Run(Function() New Bitmap(F1.PBOriginal.BackgroundImage))
+        Assert.Equal(255, view.GetPixel(25, view.Height - 1).A)
+        Assert.Equal(0, view.GetPixel(25, 0).A)
     End Sub
 
     ' The bulge picks the side and size of the arc: its sagitta is bulge times half the chord, on the
@@ -96,6 +100,9 @@ Public Class VectorTests
             Import(Dxf("bulge", "0 LWPOLYLINE 8 0 90 2 70 0 10 0 20 0 42 " & c(0) & " 10 40 20 0"))
             Assert.Equal(c.Skip(1), Extents().Select(Function(v) CSng(Math.Round(v, 1))))
         Next
+        ' The last vertex's bulge shapes the closing edge of a closed polyline.
+        Import(Dxf("bulge", "0 LWPOLYLINE 8 0 90 3 70 1 10 0 20 0 10 40 20 0 10 40 20 20 42 1"))
+        Assert.Equal({-2, 0, 40, 32}, Extents().Select(Function(v) CInt(v)))
         ' Ignore Bulges draws the chord.
         Run(Sub() F1.IgnoreBulgesToolStripMenuItem.Checked = True)
         Import(Dxf("bulge", "0 LWPOLYLINE 8 0 90 2 70 0 10 0 20 0 42 1 10 40 20 0"))
@@ -166,11 +173,16 @@ Public Class VectorTests
                                                       "X300000Y0D01*", "X300000Y200000D01*", "D11*", "X150000Y100000D03*", "M02*"})
         File.WriteAllLines(Path.Combine(d, "b.drl"), {"M48", "METRIC", "T1C1.2", "T1", "X15.0Y10.0", "M30"})
         Answer(Path.Combine(d, "b.gbr"))
+        Dim n = Boxes.Count
         Run(Sub() F1.ImportGBRToolStripMenuItem.PerformClick())
+        Assert.DoesNotContain(Boxes.Skip(n), Function(b) b.Contains("Invalid format."))
         Assert.False(Run(Function() F1.VectorMode))
-        Assert.Matches("^15[01]px X 10[01]px \| 30\.\dmm X 20\.\dmm$", Label())
+        Assert.Matches("^15[01]px X 10[01]px .*\| 30\.\dmm X 20\.\dmm$", Label())
         Dim img = Run(Function() New Bitmap(CType(GetField(F1, "LoadedImage"), Bitmap)))
         Dim y = img.Height \ 2
+        ' Gerber Y grows upward: the stroke along y 0 is the bottom row.
+        Assert.Equal(0, img.GetPixel(20, img.Height - 1).R)
+        Assert.Equal(255, img.GetPixel(20, 0).R)
         ' Pad from x 70 to 80 is black; the hole, 6 px across at x 75, is white (0.2 mm would leave it 1 px).
         Assert.Equal(0, img.GetPixel(71, y).R)
         Assert.Equal(255, img.GetPixel(75, y).R)
