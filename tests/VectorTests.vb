@@ -54,6 +54,10 @@ Public Class VectorTests
         Return Run(Function() F1.FileLines.ToList)
     End Function
 
+    Private Function Points() As List(Of String)
+        Return Run(Function() CType(GetField(F1, "DXFPoints"), List(Of String)).ToList)
+    End Function
+
     Private Function Label() As String
         Return Run(Function() F1.ImageLabel.Text & " | " & F1.OutputLabel.Text)
     End Function
@@ -72,8 +76,9 @@ Public Class VectorTests
                     " 0 LWPOLYLINE 8 0 90 4 70 1 10 60 20 0 10 100 20 0 42 1 10 100 20 20 10 60 20 20")
         Dim n = Boxes.Count
         Import(f)
-        Assert.Equal("0,0 - 110,50  (mixed) | " & Run(Function() CType(GetField(F1, "DXFPoints"), List(Of String)).Count) & " segments / 4 shapes", Label())
-        Assert.True(Run(Function() CType(GetField(F1, "DXFPoints"), List(Of String)).Count) > 20)
+        Dim count = Points().Count
+        Assert.True(count > 20)
+        Assert.Equal("0,0 - 110,50  (mixed) | " & count & " segments / 4 shapes", Label())
         Dim g = GCode()
         Assert.Equal({"G21", "G90", "F1000", "M05", "G01 X0 Y0 F2000", "M03 S0", "X50 Y0 M03 S255 F1000", "X50 Y50 M03 S255 F1000",
                       "X85 Y35 M03 S0 F2000"}, g.Skip(9).Take(9))
@@ -158,7 +163,7 @@ Public Class VectorTests
         Run(Sub() F1.ImportPLTHPGLToolStripMenuItem.PerformClick())
         Assert.Equal("0,0 - 100,100  (pens) | 5 segments / 2 shapes", Label())
         Assert.Equal({"0.00,0.00,100.00,0.00,7", "100.00,0.00,100.00,100.00,7", "100.00,100.00,0.00,100.00,7", "0.00,100.00,0.00,0.00,7",
-                      "25.00,25.00,75.00,75.00,1"}, Run(Function() CType(GetField(F1, "DXFPoints"), List(Of String)).ToList))
+                      "25.00,25.00,75.00,75.00,1"}, Points())
         Dim g = GCode()
         Assert.Contains("X100 Y100 M03 S255 F1000", g)
         Assert.Equal({"X25 Y25 M03 S0 F2000", "X75 Y75 M03 S204 F1000"}, g.Skip(g.Count - 5).Take(2))
