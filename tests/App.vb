@@ -47,7 +47,6 @@ Public Module App
     End Sub
 
     Private Sub AnswerBoxes()
-        handled.RemoveAll(Function(f) f.IsDisposed OrElse Not f.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not f.Visible OrElse Not f.Modal OrElse handled.Contains(f) Then Continue For
             Dim own As Boolean = f.GetType.Assembly Is GetType(ValleRio.Form1).Assembly
@@ -55,6 +54,8 @@ Public Module App
             If own AndAlso Not TypeOf answer Is Action(Of Form) Then Continue For
             If Not own AndAlso TypeOf answer Is Action(Of Form) Then answer = Nothing Else If answer IsNot Nothing Then answers.Dequeue()
             handled.Add(f)
+            ' Mono shows every file dialog in one reused window: once hidden, it may be answered again.
+            AddHandler f.VisibleChanged, Sub() If Not f.Visible Then handled.Remove(f)
             If own Then
                 CType(answer, Action(Of Form))(f)
                 Continue For
