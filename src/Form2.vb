@@ -47,6 +47,10 @@ Public Class Form2
         Panel5.Visible = False
         Panel6.Visible = False
         Panel7.Visible = False
+        ' Mono validates the feed rate boxes when any panel closes, so they always hold Form1's rates.
+        TextBox7.Text = Form1.FeedRate
+        TextBox8.Text = Form1.FeedRate3
+        TextBox9.Text = Form1.FeedRate2
         ' The caller sets Text before showing the form to pick the panel. All seven panels sit at
         ' (0,0) at the same size, so each branch makes only one visible. Any Text not matched
         ' below opens the output-size panel.
@@ -70,9 +74,6 @@ Public Class Form2
             AcceptButton = Button3
             CancelButton = Button3
         ElseIf Me.Text = "Feed Rates" Then
-            TextBox7.Text = Form1.FeedRate
-            TextBox8.Text = Form1.FeedRate3
-            TextBox9.Text = Form1.FeedRate2
             ' The link starts checked only when the engraving and vector rates are already equal.
             ' While linked, the vector box stays disabled.
             If Form1.FeedRate = Form1.FeedRate3 Then CheckBox1.Checked = True Else CheckBox1.Checked = False

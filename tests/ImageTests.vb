@@ -28,9 +28,6 @@ Public Class ImageTests
             End Sub)
         Answer(file)
         Run(Sub() F1.OpenToolStripMenuItem.PerformClick())
-        ' The harness drops a closed dialog from its handled list on its next 100 ms tick; Mono shows the
-        ' same dialog form again on the next Open, which would pass unanswered if it came before that tick.
-        Threading.Thread.Sleep(300)
     End Sub
 
     Private Shared Function Adjusted() As Bitmap
@@ -119,6 +116,10 @@ Public Class ImageTests
     <Fact>
     Public Sub AdjustRotateFlipInvertChangeThePicture()
         Open(MakePicture())
+        Run(Sub()
+                F1.FeedRate = 1200
+                F1.FeedRate3 = 900
+            End Sub)
         Answer(New Action(Of Form)(Sub(f)
                                        CType(AllControls(f).First(Function(c) c.Name = "BrightnessTB"), TrackBar).Value = 60
                                        CType(AllControls(f).First(Function(c) c.Name = "Button1"), Button).PerformClick()
@@ -126,6 +127,8 @@ Public Class ImageTests
         Run(Sub() F1.AdjustmentsToolStripMenuItem.PerformClick())
         Assert.InRange(CInt(Adjusted().GetPixel(20, 27).R), 180, 196)
         Assert.True(Run(Function() F1.Enabled))
+        ' Closing the dialog leaves the feed rates as they were.
+        Assert.Equal({1200, 900}, Run(Function() New Integer() {F1.FeedRate, F1.FeedRate3}))
         Run(Sub()
                 F1.bvalue = 0
                 F1.adjustimage()

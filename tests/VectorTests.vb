@@ -38,12 +38,6 @@ Public Class VectorTests
         Return "0 LINE 8 0 " & If(colour = "", "", "62 " & colour & " ") & "10 " & x1 & " 20 " & y1 & " 11 " & x2 & " 21 " & y2
     End Function
 
-    ' Answers the next file dialog. Mono shows every file dialog in one reused form, which the harness only
-    ' answers again once it has seen it hidden, so a timer tick must pass between two dialogs.
-    Private Sub Answer(ByVal reply As String)
-        Threading.Thread.Sleep(300)
-        App.Answer(reply)
-    End Sub
 
     Private Sub Import(ByVal file As String)
         Answer(file)
