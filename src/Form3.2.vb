@@ -254,6 +254,7 @@ Partial Public Class Form3
             SerialPort.PortName = PortCB.Text
             SerialPort.BaudRate = Convert.ToInt32(BaudCB.Text)
             SerialPort.Open()
+            StartReceiver()
             Application.DoEvents()
             MessageTB.AppendText("Connected " + PortCB.Text + " " + BaudCB.Text + vbCrLf)
             ConnectToolStripMenuItem.Text = "Connected"

@@ -1,0 +1,26 @@
+Imports System.Threading
+
+Partial Public Class Form3
+    Inherits System.Windows.Forms.Form
+
+    Private receiver As Thread
+
+    ''' <summary>
+    ''' Mono never raises SerialPort.DataReceived, so after Open this loop calls its handler whenever
+    ''' bytes wait, until the port closes or a later Open starts a new loop.
+    ''' </summary>
+    Private Sub StartReceiver()
+        receiver = New Thread(Sub()
+                                  Try
+                                      Do While SerialPort.IsOpen AndAlso receiver Is Thread.CurrentThread
+                                          If SerialPort.BytesToRead > 0 Then SerialPort_DataReceived(SerialPort, Nothing) Else Thread.Sleep(5)
+                                      Loop
+                                  Catch ex As Exception
+                                      ' The port closed between the checks.
+                                  End Try
+                              End Sub)
+        receiver.IsBackground = True
+        receiver.Start()
+    End Sub
+
+End Class
