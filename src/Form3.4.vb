@@ -45,6 +45,9 @@ Partial Public Class Form3
 
             StatusTimer.Enabled = False  'switch to sending mode
             RunStatusTimer.Enabled = True
+            ' Set at once, not only on the first run-status tick, so that a status reply still on its
+            ' way cannot turn the sending mode into idle or running.
+            rtStatus = True
             MessageTB.Clear()
             DisableControls()
             Application.DoEvents()

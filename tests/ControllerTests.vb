@@ -40,14 +40,17 @@ Public Class ControllerTests
         End Get
     End Property
 
-    ' The lines the device received since the last call (each "line<TAB>bytes not yet acknowledged").
+    ' The lines the device received since the last call (each "line<TAB>bytes not yet acknowledged"), once
+    ' the log has stopped growing.
     Private Function Received() As List(Of String)
-        Dim all As New List(Of String)
-        Using r As New StreamReader(New FileStream(device.Log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-            Do While r.Peek >= 0
-                all.Add(r.ReadLine)
-            Loop
-        End Using
+        Dim all As New List(Of String), count = -1
+        Do Until all.Count = count
+            count = all.Count
+            Thread.Sleep(200)
+            Using r As New StreamReader(New FileStream(device.Log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                all = r.ReadToEnd.Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).ToList
+            End Using
+        Loop
         Dim fresh = all.Skip(mark).ToList
         mark = all.Count
         Return fresh
@@ -69,9 +72,6 @@ Public Class ControllerTests
     ' waits until it is connected and ready.
     Private Sub Open(Optional ByVal lines As List(Of String) = Nothing)
         Run(Sub()
-                ValleRio.My.Settings.port = "/dev/ttyUSB0"
-                ValleRio.My.Settings.baud = "115200"
-                ValleRio.My.Settings.lcautoconnect = True
                 F1.VectorMode = False
                 F1.SketchMode = False
                 SetField(F1, "AdjustedImage", Nothing)
@@ -84,8 +84,14 @@ Public Class ControllerTests
 
     Private Sub OpenVia(ByVal item As ToolStripMenuItem)
         Received()
-        Run(Sub() item.PerformClick())
+        Run(Sub()
+                ValleRio.My.Settings.port = "/dev/ttyUSB0"
+                ValleRio.My.Settings.baud = "115200"
+                ValleRio.My.Settings.lcautoconnect = True
+                item.PerformClick()
+            End Sub)
         WaitFor("connected", Function() F3.SendGCode.Enabled AndAlso F3.MessageTB.Text.Contains("Ready") AndAlso Not CBool(GetField(F3, "GetDir")) AndAlso F3.XPos.Text <> "X: -0.00")
+        Assert.Contains("$$", Sent)
     End Sub
 
     Private Shared Sub Close()
@@ -109,11 +115,119 @@ Public Class ControllerTests
             Assert.Contains("Connected /dev/ttyUSB0 115200", msg)
             Assert.Contains("Grbl 1.1f Ready", msg)
             Assert.Equal("X:    0.0", Run(Function() F3.XPos.Text))
-            Assert.Contains("$$", Sent)
         Finally
             Close()
         End Try
         Assert.True(Run(Function() F1.Visible AndAlso F1.Enabled))
+    End Sub
+
+    ' J24: jog, set origin, home, laser on/off/pulse and unlock send their commands, and the positions
+    ' follow the device's status reports.
+    <Fact>
+    Public Sub JogHomeOriginLaserAndUnlock()
+        Open()
+        Try
+            Dim fr2 = Run(Function() F1.FeedRate2), fr = Run(Function() F1.FeedRate)
+            Dim pw = Run(Function() F1.LaserPower), pulse = Run(Function() (F1.PulseTime / 1000).ToString)
+            Run(Sub()
+                    F3.JogRapidFeedToolStripMenuItem.Checked = False
+                    F3.Button3.PerformClick() ' 5 mm steps
+                    F3.RightJogButton.PerformClick()
+                End Sub)
+            WaitFor("X 5", Function() F3.XPos.Text = "X:    5.0")
+            Run(Sub() F3.UpJogButton.PerformClick())
+            WaitFor("Y 5", Function() F3.YPos.Text = "Y:    5.0")
+            Press("HomeButton_MouseDown", F3.HomeButton, MouseButtons.Right)
+            WaitFor("origin", Function() F3.XPos.Text = "X:    0.0" AndAlso F3.YPos.Text = "Y:    0.0")
+            Run(Sub() F3.LeftDownJogButton.PerformClick())
+            WaitFor("-5,-5", Function() F3.XPos.Text = "X:   -5.0" AndAlso F3.YPos.Text = "Y:   -5.0")
+            Press("HomeButton_MouseDown", F3.HomeButton)
+            WaitFor("home", Function() F3.XPos.Text = "X:    0.0" AndAlso F3.YPos.Text = "Y:    0.0")
+            Run(Sub() F3.LaserOnButton.PerformClick())
+            Run(Sub() F3.LaserOffButton.PerformClick())
+            Run(Sub() F3.LaserPulseButton.PerformClick())
+            WaitFor("pulse", Function() CInt(GetField(F3, "mode")) = 0 AndAlso F3.MessageTB.Text.Contains("Laser Pulse"))
+            Thread.Sleep(500)
+            Assert.Equal({"G91G00X5F" & fr2, "G91G00Y5F" & fr2, "G92X0Y0", "G91G00X-5Y-5F" & fr2, "G90G00X0Y0 F" & fr2,
+                          "G01 F" & fr, "M03 S" & pw, "M03 S0", "M05", "G01 F" & fr, "M03 S" & pw, "G04 P" & pulse, "M03 S0", "M05"}, Sent)
+            ' A move stopped by the e-stop leaves the device in alarm: Unlock shows, the laser buttons do
+            ' nothing until it sends $X, and then jogs move again.
+            Run(Sub()
+                    F3.RightJogButton.PerformClick()
+                    CallPrivate(F3, "EMOButton_MouseDown", F3.EMOButton, New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0))
+                End Sub)
+            WaitFor("alarm", Function() F3.Button1.Visible)
+            Run(Sub() F3.LaserOnButton.PerformClick())
+            Run(Sub() F3.Button1.PerformClick())
+            WaitFor("unlocked", Function() CInt(GetField(F3, "mode")) = 0)
+            Run(Sub() F3.RightJogButton.PerformClick())
+            WaitFor("X 5 after unlock", Function() F3.XPos.Text = "X:    5.0")
+            Assert.Equal({"G91G00X5F" & fr2, "0x18", "$$", "$X", "G91G00X5F" & fr2}, Sent)
+            Assert.False(Run(Function() F3.Button1.Visible))
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' A DXF of LINE entities: a zigzag of the given number of 2 mm steps.
+    Private Shared Function ZigzagDxf(ByVal count As Integer) As String
+        Dim f = Path.Combine(TempDir(), "zigzag.dxf"), d As New List(Of String) From {"0", "SECTION", "2", "ENTITIES"}
+        For i = 0 To count - 1
+            d.AddRange({"0", "LINE", "8", "0", "10", (2 * i).ToString, "20", (10 * (i Mod 2)).ToString, "11", (2 * i + 2).ToString, "21", (10 * ((i + 1) Mod 2)).ToString})
+        Next
+        d.AddRange({"0", "ENDSEC", "0", "EOF"})
+        File.WriteAllLines(f, d)
+        Return f
+    End Function
+
+    ' J25: the lines generated from a DXF are sent to "Complete"; the send pauses and resumes, stops, and
+    ' is aborted by the e-stop; an override button changes the rate the device reports.
+    <Fact>
+    Public Sub SendDxfPauseResumeStopAndEStop()
+        Run(Sub()
+                SetField(F1, "VectorFileName", ZigzagDxf(30)) ' as picked in Open (right-click), so no file dialog
+                F1.ImportDXFToolStripMenuItem.PerformClick()
+            End Sub)
+        Received()
+        OpenVia(F1.ControlLaserToolStripMenuItem)
+        Try
+            Dim total = CInt(Run(Function() GetField(F3, "LinesTotal")))
+            Assert.True(total > 30, "lines: " & total)
+            Run(Sub() F3.SendGCode.PerformClick())
+            WaitFor("some sent", Function() CInt(GetField(F3, "LinesOK")) > 3)
+            Run(Sub() F3.SendGCode.PerformClick())
+            Assert.Contains("Sending Paused", Run(Function() F3.MessageTB.Text))
+            WaitFor("idle", Function() CInt(GetField(F3, "mode")) = 0)
+            Answer("Yes")
+            Run(Sub() F3.SendGCode.PerformClick())
+            Run(Sub() F3.Button11.PerformClick()) ' feed +10%
+            WaitFor("complete", Function() F3.MessageTB.Text.Contains("Complete (" & total & " lines"))
+            Assert.Contains(Boxes, Function(b) b.StartsWith("G-Code Resume"))
+            WaitFor("feed 110%", Function() F3.FROLabel.Text = "Feed Rate: 110%")
+            Dim lines = Sent()
+            Assert.Contains("0x91", lines)
+            ' every line, the pause's laser-off pair, the resume's "M03 S0","G90" and the line before the pause again
+            Assert.Equal(total + 5, lines.Count - 1)
+            Assert.Contains("M03 S0|M05|M03 S0|G90|", String.Join("|", lines))
+            Assert.Equal(Run(Function() CType(GetField(F3, "SendLines"), List(Of String)).Last), lines.Last)
+
+            Run(Sub() F3.SendGCode.PerformClick())
+            WaitFor("some sent", Function() CInt(GetField(F3, "LinesOK")) > 3)
+            Run(Sub() F3.StopSendButton.PerformClick())
+            Assert.Contains("Sending Stopped", Run(Function() F3.MessageTB.Text))
+            WaitFor("idle", Function() CInt(GetField(F3, "mode")) = 0)
+            lines = Sent()
+            Assert.Equal({"M03 S0", "M05", "G90G00X" & Run(Function() F3.framecenterx.ToString) & "Y" & Run(Function() F3.framecentery.ToString), "G92X0Y0"}, lines.Skip(lines.Count - 4))
+
+            Run(Sub() F3.SendGCode.PerformClick())
+            WaitFor("some sent", Function() CInt(GetField(F3, "LinesOK")) > 3)
+            Press("EMOButton_MouseDown", F3.EMOButton)
+            Assert.Contains("Sending Aborted", Run(Function() F3.MessageTB.Text))
+            Assert.Contains("0x18", Sent)
+            WaitFor("alarm", Function() F3.Button1.Visible)
+        Finally
+            Close()
+        End Try
     End Sub
 
 End Class
