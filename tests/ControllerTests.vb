@@ -98,7 +98,7 @@ Public Class ControllerTests
         Run(Sub() F3.Close())
     End Sub
 
-    Private Shared Sub Press(ByVal handler As String, ByVal control As Control, Optional ByVal button As MouseButtons = MouseButtons.Left)
+    Private Shared Sub Press(ByVal handler As String, ByVal control As Object, Optional ByVal button As MouseButtons = MouseButtons.Left)
         Run(Sub() CallPrivate(F3, handler, control, New MouseEventArgs(button, 1, 1, 1, 0)))
     End Sub
 
@@ -225,6 +225,181 @@ Public Class ControllerTests
             Assert.Contains("Sending Aborted", Run(Function() F3.MessageTB.Text))
             Assert.Contains("0x18", Sent)
             WaitFor("alarm", Function() F3.Button1.Visible)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' J26: the settings the device reports for $$ after a reset tick the menus; Display Grbl Parameters
+    ' lists them annotated; the rotary axis (Form6) sends its steps line, and unticking it the original.
+    <Fact>
+    Public Sub MachineSettingsAndRotaryAxis()
+        Open()
+        Try
+            Dim settings = {"$1=255", "$3=5", "$22=1", "$32=0", "$120=500.000"}
+            For Each l In settings
+                Run(Sub()
+                        F3.UserSendTB.Text = l
+                        CallPrivate(F3, "UserSendTB_KeyDown", F3.UserSendTB, New KeyEventArgs(Keys.Return))
+                    End Sub)
+            Next
+            Assert.Equal(settings, Sent)
+            Press("EMOButton_MouseDown", F3.EMOButton) ' a reset: the banner asks for $$ again
+            WaitFor("parsed", Function() F3.HomeSwitchesToolStripMenuItem.Checked AndAlso Not CBool(GetField(F3, "GetDir")))
+            Assert.Equal({True, True, False, True, False, True, True}, Run(Function() New Boolean() {F3.HoldPositionToolStripMenuItem.Checked, F3.SwapXAxisDirectionToolStripMenuItem.Checked,
+                F3.SwapYAxisDirectionToolStripMenuItem.Checked, F3.SwapZAxisDirectionToolStripMenuItem.Checked, F3.LaserModeToolStripMenuItem.Checked,
+                F3.ReducedAccelerationToolStripMenuItem.Checked, F3.SleepToolStripMenuItem.Enabled}))
+            Run(Sub() F3.DisplayGrblParametersToolStripMenuItem.PerformClick())
+            WaitFor("listed", Function() F3.MessageTB.Text.Contains("$132=200.000 Z Max travel, mm (200)"))
+            Assert.Contains("$3=5 Direction port invert, mask (0)", Run(Function() F3.MessageTB.Text))
+
+            Run(Sub()
+                    ValleRio.My.Settings.rotarysteps = 3200
+                    ValleRio.My.Settings.rotarydia = "20.0"
+                    ValleRio.My.Settings.rotaryxy = 0
+                    ValleRio.My.Settings.rotaryrev = False
+                    ValleRio.My.Settings.rotaryorigsteps = "X"
+                    F3.RotaryAxisToolStripMenuItem.Checked = False
+                End Sub)
+            Sent()
+            Dim shown As String = ""
+            Answer(New Action(Of Form)(Sub(f)
+                                           shown = CType(f, ValleRio.Form6).ChangesLabel.Text
+                                           CType(f, ValleRio.Form6).OKButton.PerformClick()
+                                       End Sub))
+            Press("RotaryAxisToolStripMenuItem_MouseDown", F3.RotaryAxisToolStripMenuItem)
+            Assert.Equal("$100=51", shown) ' 3200 steps per turn of a 20 mm roller: 3200 / 62.83
+            Assert.True(Run(Function() F3.RotaryAxisToolStripMenuItem.Checked))
+            Press("RotaryAxisToolStripMenuItem_MouseDown", F3.RotaryAxisToolStripMenuItem)
+            Assert.Equal({"$100=51", "$100=80"}, Sent)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' J27: View opens the viewer (Form4) on the lines to send.
+    <Fact>
+    Public Sub ViewOpensTheViewerOnTheLines()
+        Open(New List(Of String) From {"G21", "G90", "G00X0Y0", "M03S255", "G01X20Y0F1000", "G01X20Y10", "G01X0Y10", "M03S0"})
+        Try
+            Dim seen As String = ""
+            Answer(New Action(Of Form)(Sub(f)
+                                           seen = f.GetType.Name & " " & CStr(GetField(f, "xmax")) & " " & CStr(GetField(f, "ymax"))
+                                           f.Close()
+                                       End Sub))
+            Run(Sub() F3.GcodeSim.PerformClick())
+            Assert.Equal("Form4 20 10", seen)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Mono's file dialog takes a typed name only once it has settled: the name is typed a second after it
+    ' shows (the harness's own answer comes too early for it).
+    Private Shared Sub OpenFile(ByVal show As Action, ByVal name As String)
+        Dim r = F1.BeginInvoke(show)
+        Dim dlg As Form = Nothing
+        Dim until = DateTime.Now.AddSeconds(20)
+        Do While dlg Is Nothing AndAlso DateTime.Now < until
+            Thread.Sleep(100)
+            dlg = Run(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Open G-Code File"))
+        Loop
+        Thread.Sleep(1000)
+        Run(Sub()
+                AllControls(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
+                CType(dlg.AcceptButton, Button).PerformClick()
+            End Sub)
+        Assert.True(r.AsyncWaitHandle.WaitOne(30000))
+    End Sub
+
+    ' J28: Load G-Code reads a file: its lines are shown, counted and ready to send.
+    <Fact>
+    Public Sub LoadGCodeReadsAFile()
+        Dim f = Path.Combine(TempDir(), "job.nc")
+        File.WriteAllLines(f, {"( job )", "G21", "", "G90", "F1500", "G01 X10 Y5 S200", "M05"})
+        Open()
+        Try
+            OpenFile(Sub() F3.LoadGCodeToolStripMenuItem.PerformClick(), f)
+            Dim msg = Run(Function() F3.MessageTB.Text)
+            Assert.Contains("Total Lines: 6", msg)
+            Assert.Contains("GCode Lines: 5", msg)
+            Assert.Contains("G01 X10 Y5 S200", Run(Function() F3.GCodeTB.Text))
+            Assert.Equal({"G21", "G90", "F1500", "G01X10Y5S200", "M05"}, Run(Function() F3.SendLines2.ToArray))
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Streaming: the bytes sent and not yet acknowledged (line and CR) never pass GrblBuffer (117), while
+    ' the device's moves keep the buffer near full; the send completes.
+    <Fact>
+    Public Sub UnacknowledgedBytesNeverPassGrblBuffer()
+        Dim lines As New List(Of String) From {"G21", "G90"}
+        For i = 1 To 150
+            lines.Add("G01X" & (i Mod 7) & "." & i & "Y" & (i Mod 3) & "F1000" & If(i Mod 4 = 0, "", "S" & (i * 37 Mod 256)))
+        Next
+        Open(lines)
+        Try
+            Run(Sub() F3.SendGCode.PerformClick())
+            WaitFor("complete", Function() F3.MessageTB.Text.Contains("Complete (152 lines"), 30)
+            Dim counts = Received.Select(Function(l) CInt(l.Split(vbTab(0))(1))).ToList
+            Assert.Equal(152, counts.Count)
+            Assert.InRange(counts.Max, 100, 117)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Fail-Safe: an error reply during a send resets the device, says "Error Detected!" and aborts.
+    <Fact>
+    Public Sub FailSafeAbortsOnAnError()
+        Open(New List(Of String) From {"G21", "G90", "G01X5Y5F1000", "G05X1", "G01X0Y0", "G01X5Y0", "G01X0Y5"})
+        Try
+            Run(Sub()
+                    F3.FailSafeModeToolStripMenuItem.Checked = True
+                    F3.SendGCode.PerformClick()
+                End Sub)
+            WaitFor("aborted", Function() F3.MessageTB.Text.Contains("Sending Aborted"))
+            Assert.Contains("Error Detected!", Run(Function() F3.MessageTB.Text))
+            Assert.Contains("0x18", Sent)
+            Assert.False(Run(Function() CBool(GetField(F3, "SendGrbl"))))
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' A trial sends at most 1000 lines: a longer job is refused and nothing goes out.
+    <Fact>
+    Public Sub TrialRefusesToSendMoreThan1000Lines()
+        Open(Enumerable.Range(0, 1001).Select(Function(i) "G01X" & (i Mod 10)).ToList)
+        Try
+            Run(Sub() F3.SendGCode.PerformClick())
+            Assert.Equal("Trial Limit: Warning: G-Code exceeds 1000 lines.", Boxes.Last)
+            Assert.Empty(Sent)
+        Finally
+            Close()
+        End Try
+    End Sub
+
+    ' Home with switches: ticking Home Switches sends $22=1; Home then asks "Home Machine?", runs $H, and on
+    ' the device's Home report says "Homing Complete" and resets the workpiece origin.
+    <Fact>
+    Public Sub HomeWithSwitchesRunsTheHomingCycle()
+        Open()
+        Try
+            Run(Sub()
+                    F3.JogRapidFeedToolStripMenuItem.Checked = False
+                    F3.Button3.PerformClick()
+                    F3.RightJogButton.PerformClick()
+                End Sub)
+            WaitFor("X 5", Function() F3.XPos.Text = "X:    5.0")
+            Answer("Yes")
+            Run(Sub() F3.HomeSwitchesToolStripMenuItem.PerformClick())
+            Answer("Yes")
+            Press("HomeButton_MouseDown", F3.HomeButton)
+            WaitFor("homed", Function() F3.MessageTB.Text.Contains("Homing Complete") AndAlso F3.XPos.Text = "X:    0.0")
+            Assert.Equal({"$22=1", "$H", "G92.1", "G10P1L20X0Y0Z0"}, Sent.Skip(1))
+            Assert.Contains("Homing: Home Machine?", Boxes)
         Finally
             Close()
         End Try
