@@ -94,8 +94,11 @@ Public Class ControllerTests
         Assert.Contains("$$", Sent)
     End Sub
 
+    ' Closes the controller as its close box does; no exception was reported on the way.
     Private Shared Sub Close()
         Run(Sub() F3.Close())
+        Thread.Sleep(300)
+        Assert.DoesNotContain(Boxes, Function(b) b.StartsWith("Please report"))
     End Sub
 
     Private Shared Sub Press(ByVal handler As String, ByVal control As Object, Optional ByVal button As MouseButtons = MouseButtons.Left)
