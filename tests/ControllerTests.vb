@@ -408,4 +408,24 @@ Public Class ControllerTests
         End Try
     End Sub
 
+    ' Trace Frame: the head goes round the job's extents with the laser at S0, each group of lines after
+    ' the device acknowledged the one before, and the origin is set back.
+    <Fact>
+    Public Sub TraceFrameGoesRoundTheJob()
+        Run(Sub()
+                SetField(F1, "VectorFileName", ZigzagDxf(5))
+                F1.ImportDXFToolStripMenuItem.PerformClick()
+            End Sub)
+        OpenVia(F1.ControlLaserToolStripMenuItem)
+        Try
+            Answer("Yes")
+            Run(Sub() F3.TraceFrameToolStripMenuItem.PerformClick())
+            Dim fr2 = Run(Function() F1.FeedRate2), fr3 = Run(Function() F1.FeedRate3)
+            Assert.Equal({"G21", "M05", "G90", "G00 X0Y0 F" & fr2, "G92 X0Y0", "G90", "G01 X0Y0 F" & fr3, "M03 S0", "G01 X0Y10M03 S0",
+                          "G01 X10Y10M03 S0", "G01 X10Y0M03 S0", "G01 X0Y0M03 S0", "M03 S0", "M05", "G00 X0Y0", "G92 X0Y0"}, Sent)
+        Finally
+            Close()
+        End Try
+    End Sub
+
 End Class
