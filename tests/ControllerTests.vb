@@ -428,4 +428,35 @@ Public Class ControllerTests
         End Try
     End Sub
 
+    ' Presets (ValleRioDefaults.txt beside the program): a right click saves the current position under a
+    ' name, a click goes back to it.
+    <Fact>
+    Public Sub PresetsSaveAndGoToPositions()
+        Dim file = Path.Combine(Folder, "ValleRioDefaults.txt")
+        IO.File.WriteAllLines(file, Enumerable.Range(1, 6).Select(Function(i) "Preset" & i & "\0\0\0\0\0\0"))
+        Try
+            Open()
+            Run(Sub()
+                    F3.JogRapidFeedToolStripMenuItem.Checked = False
+                    F3.ZAxisToolStripMenuItem.Checked = False
+                    F3.UseMachinePositionsToolStripMenuItem.Checked = False
+                    F3.Button3.PerformClick()
+                    F3.RightJogButton.PerformClick()
+                End Sub)
+            WaitFor("X 5", Function() F3.XPos.Text = "X:    5.0")
+            Answer("Corner")
+            Press("Default2ToolStripMenuItem_MouseDown", F3.Default2ToolStripMenuItem, MouseButtons.Right)
+            Assert.Equal("Corner\5\0\0\5\0\0", IO.File.ReadAllLines(file)(1))
+            Assert.Equal("Corner", Run(Function() F3.Default2ToolStripMenuItem.Text))
+            Run(Sub() F3.LeftJogButton.PerformClick())
+            WaitFor("X 0", Function() F3.XPos.Text = "X:    0.0")
+            Run(Sub() F3.Default2ToolStripMenuItem.PerformClick())
+            WaitFor("X 5 again", Function() F3.XPos.Text = "X:    5.0")
+            Assert.Equal("G90G00X5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
+        Finally
+            Close()
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
