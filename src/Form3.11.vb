@@ -16,7 +16,7 @@ Partial Public Class Form3
                                           If SerialPort.BytesToRead > 0 Then SerialPort_DataReceived(SerialPort, Nothing) Else Thread.Sleep(5)
                                       Loop
                                   Catch ex As Exception
-                                      ' The port closed between the checks.
+                                      ' The port or the window closed under the loop.
                                   End Try
                               End Sub)
         receiver.IsBackground = True

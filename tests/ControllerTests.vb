@@ -150,7 +150,6 @@ Public Class ControllerTests
             Run(Sub() F3.LaserOffButton.PerformClick())
             Run(Sub() F3.LaserPulseButton.PerformClick())
             WaitFor("pulse", Function() CInt(GetField(F3, "mode")) = 0 AndAlso F3.MessageTB.Text.Contains("Laser Pulse"))
-            Thread.Sleep(500)
             Assert.Equal({"G91G00X5F" & fr2, "G91G00Y5F" & fr2, "G92X0Y0", "G91G00X-5Y-5F" & fr2, "G90G00X0Y0 F" & fr2,
                           "G01 F" & fr, "M03 S" & pw, "M03 S0", "M05", "G01 F" & fr, "M03 S" & pw, "G04 P" & pulse, "M03 S0", "M05"}, Sent)
             ' A move stopped by the e-stop leaves the device in alarm: Unlock shows, the laser buttons do
