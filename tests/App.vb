@@ -15,6 +15,7 @@ Public Module App
     Private main As Form
     Private ReadOnly answers As New Queue(Of Object)
     Private ReadOnly handled As New List(Of Form)
+    Private ReadOnly shownAt As New Dictionary(Of Form, Date)
     Public ReadOnly Boxes As New List(Of String)
     Public ReadOnly Folder As String = AppDomain.CurrentDomain.BaseDirectory
 
@@ -49,13 +50,20 @@ Public Module App
     Private Sub AnswerBoxes()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             If Not f.Visible OrElse Not f.Modal OrElse handled.Contains(f) Then Continue For
+            ' A file dialog takes a moment to settle before it takes a typed name.
+            If Not shownAt.ContainsKey(f) Then shownAt(f) = Date.Now
+            If f.GetType.Name = "DialogForm" AndAlso Date.Now < shownAt(f).AddMilliseconds(600) Then Continue For
             Dim own As Boolean = f.GetType.Assembly Is GetType(ValleRio.Form1).Assembly
             Dim answer As Object = If(answers.Count > 0, answers.Peek, Nothing)
             If own AndAlso Not TypeOf answer Is Action(Of Form) Then Continue For
             If Not own AndAlso TypeOf answer Is Action(Of Form) Then answer = Nothing Else If answer IsNot Nothing Then answers.Dequeue()
             handled.Add(f)
             ' Mono shows every file dialog in one reused window: once hidden, it may be answered again.
-            AddHandler f.VisibleChanged, Sub() If Not f.Visible Then handled.Remove(f)
+            AddHandler f.VisibleChanged, Sub()
+                                             If f.Visible Then Return
+                                             handled.Remove(f)
+                                             shownAt.Remove(f)
+                                         End Sub
             If own Then
                 CType(answer, Action(Of Form))(f)
                 Continue For
