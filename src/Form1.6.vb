@@ -111,6 +111,8 @@ Partial Public Class Form1
             NorwegianToolStripMenuItem.Checked = False
             DutchToolStripMenuItem.Checked = False
             SwedishToolStripMenuItem.Checked = True
+        ElseIf mycultureinfo = "pl" Then
+            PolishToolStripMenuItem.Checked = True
         Else
             EnglishToolStripMenuItem.Checked = True
             FrenchToolStripMenuItem.Checked = False
