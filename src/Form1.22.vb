@@ -8,7 +8,10 @@ Partial Public Class Form1
             Dim eq As Integer = line.IndexOf("="c)
             If eq < 1 Then Continue For
             Dim p = Me.GetType.GetProperty(line.Substring(0, eq).Trim, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
-            If p IsNot Nothing Then p.GetValue(Me).Text = line.Substring(eq + 1)
+            Try
+                If p IsNot Nothing Then p.GetValue(Me).Text = line.Substring(eq + 1)
+            Catch ex As MissingMemberException
+            End Try
         Next
     End Sub
 
@@ -54,7 +57,7 @@ Partial Public Class Form1
     Private Sub Profile_MouseDown(sender As Object, e As MouseEventArgs) Handles Default1ToolStripMenuItem.MouseDown, Default2ToolStripMenuItem.MouseDown, Default3ToolStripMenuItem.MouseDown, Default4ToolStripMenuItem.MouseDown, Default5ToolStripMenuItem.MouseDown, Default6ToolStripMenuItem.MouseDown
         If e.Button <> Windows.Forms.MouseButtons.Right Then Exit Sub
         Dim i As Integer = ProfilesToolStripMenuItem.DropDownItems.IndexOf(sender)
-        Dim name As String = InputBox("Save the current feed rates, laser power and resolution as:", "Save Profile", sender.Text)
+        Dim name As String = InputBox("Enter a name for this profile:", "Save Profile", sender.Text)
         If name = "" Then Exit Sub
         While profileslist.Count < 6
             profileslist.Add(ProfilesToolStripMenuItem.DropDownItems(profileslist.Count).Text)
