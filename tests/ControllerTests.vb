@@ -296,23 +296,6 @@ Public Class ControllerTests
         End Try
     End Sub
 
-    ' Mono's file dialog takes a typed name only once it has settled: the name is typed a second after it
-    ' shows (the harness's own answer comes too early for it).
-    Private Shared Sub OpenFile(ByVal show As Action, ByVal name As String)
-        Dim r = F1.BeginInvoke(show)
-        Dim dlg As Form = Nothing
-        Dim until = DateTime.Now.AddSeconds(20)
-        Do While dlg Is Nothing AndAlso DateTime.Now < until
-            Thread.Sleep(100)
-            dlg = Run(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text = "Open G-Code File"))
-        Loop
-        Thread.Sleep(1000)
-        Run(Sub()
-                AllControls(dlg).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = name
-                CType(dlg.AcceptButton, Button).PerformClick()
-            End Sub)
-        Assert.True(r.AsyncWaitHandle.WaitOne(30000))
-    End Sub
 
     ' J28: Load G-Code reads a file: its lines are shown, counted and ready to send.
     <Fact>
@@ -321,7 +304,8 @@ Public Class ControllerTests
         File.WriteAllLines(f, {"( job )", "G21", "", "G90", "F1500", "G01 X10 Y5 S200", "M05"})
         Open()
         Try
-            OpenFile(Sub() F3.LoadGCodeToolStripMenuItem.PerformClick(), f)
+            Answer(f)
+            Run(Sub() F3.LoadGCodeToolStripMenuItem.PerformClick())
             Dim msg = Run(Function() F3.MessageTB.Text)
             Assert.Contains("Total Lines: 6", msg)
             Assert.Contains("GCode Lines: 5", msg)

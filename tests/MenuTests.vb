@@ -149,7 +149,6 @@ Public Class MenuTests
                                        f.Close()
                                    End Sub))
         Run(Sub() F1.AboutToolStripMenuItem.PerformClick())
-        Threading.Thread.Sleep(300) ' the harness forgets the closed Form2 at its next tick
         Answer(New Action(Of Form)(Sub(f)
                                        seen.Add(f.Text & ":" & CType(f, ValleRio.Form2).UserTB.Text)
                                        f.Close()
@@ -192,7 +191,6 @@ Public Class MenuTests
             Dim back = If(undo, click)
             Run(Sub() back().PerformClick())
             ValleRio.My.Settings.centerorigin = centre
-            Threading.Thread.Sleep(300) ' the harness forgets the closed file dialog at its next tick
         End Try
     End Function
 
@@ -245,7 +243,7 @@ Public Class MenuTests
 
     ' Skip Solid Lines: the next raster generation runs again and leaves out the solid run that reaches the
     ' row's end.
-    <Fact(Skip:="needs interpolate (issue 3); passes with it")>
+    <Fact>
     Public Sub SkipSolidLinesChangesTheNextRasterGCode()
         Dim gcode = Function() Run(Function()
                                        CallPrivate(F1, "GenerateGCode")
