@@ -83,7 +83,7 @@ Partial Public Class Form1
             ' Template files carry extra lines ahead of the drawing. Stepping back one line from
             ' "SECTION" lands on its group code 0, which keeps the two-line pairs aligned. A
             ' template with no SECTION line runs off the array and ends in "Invalid format."
-            If Strings.Left(strline(0), 16) = "ValleRio Template" Then
+            If Strings.Left(strline(0), 17) = "ValleRio Template" Then
                 While strline(dxfstartline) <> "SECTION"
                     dxfstartline = dxfstartline + 1
                 End While

@@ -193,7 +193,7 @@ Partial Public Class Form1
             ' An empty file fails here and ends in "Invalid format". For a template, only the
             ' second pass skips the lines before "IN;". If that line is missing, the loop runs
             ' past the end and the import fails.
-            If Strings.Left(fileReader(0), 16) = "ValleRio Template" Then
+            If Strings.Left(fileReader(0), 17) = "ValleRio Template" Then
                 matchdxf2sketch = True
 
                 While fileReader(dxfstartline) <> "IN;"

@@ -469,7 +469,7 @@ Partial Public Class Form1
             Try
                 matchdxf2sketch = False
                 Dim arrLines() As String = File.ReadAllLines(OpenFileDialog1.FileName)
-                If Strings.Left(arrLines(0), 17) = "ValleRio Sketch v2" Then
+                If Strings.Left(arrLines(0), 18) = "ValleRio Sketch v2" Then
                     If matchdxf2sketch = True Then
                         PBOriginal.BackgroundImage = Nothing
                         matchdxf2sketch = False
@@ -486,14 +486,14 @@ Partial Public Class Form1
                     dataposstart = 1
                     gObjects = arrLines.Count - 2
 
-                ElseIf Strings.Left(arrLines(0), 16) = "ValleRio Template" Then
+                ElseIf Strings.Left(arrLines(0), 17) = "ValleRio Template" Then
                     'New code for saving Sketch with DXF in a single file
                     sketchW = arrLines(0).Split(",")(1)
                     sketchH = arrLines(0).Split(",")(2)
                     matchdxf2sketch = True
-                    ' The 17-character test separates the PLT template, because "ValleRio Template"
+                    ' The 18-character test separates the PLT template, because "ValleRio Template"
                     ' matches both kinds.
-                    If Strings.Left(arrLines(0), 17) = "ValleRio TemplateP" Then
+                    If Strings.Left(arrLines(0), 18) = "ValleRio TemplateP" Then
                         ImportPLT_()
                     Else
                         ImportDXF_()

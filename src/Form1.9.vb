@@ -435,9 +435,9 @@ Partial Public Class Form1
         End If
 
         If My.Settings.skipsketcht Then
-            SketchFilledToolStripMenuItem.Checked = True
+            SkipSketchTemplateToolStripMenuItem.Checked = True
         Else
-            SketchFilledToolStripMenuItem.Checked = False
+            SkipSketchTemplateToolStripMenuItem.Checked = False
         End If
 
         If My.Settings.antialias Then
