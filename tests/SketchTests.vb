@@ -120,6 +120,35 @@ Public Class SketchTests
         End Try
     End Sub
 
+    ' Changing tools drops the preview and the first point; Multi Lines goes on from the last end; Clear
+    ' Sketch empties the sketch.
+    <Fact>
+    Public Sub ToolRules()
+        Try
+            NewSketch(100, 100)
+            Tool(F1.ToolStripButton19)
+            Click(10, 10)
+            Mouse("Move", 40, 40, MouseButtons.None)
+            Assert.StartsWith("L/,10/,10/,40/,40/", Defs()(0))
+            Tool(F1.ToolStripButton21)
+            Assert.Equal("X/,0/,0/,0/,0/,0/,0/,0", Defs()(0))
+            Assert.False(CBool(Run(Function() GetField(F1, "pt1set"))))
+            Assert.True(Run(Function() F1.ToolStripButton21.Checked AndAlso Not F1.ToolStripButton19.Checked))
+            Tool(F1.ToolStripButton20)
+            Click(10, 10)
+            Click(20, 10)
+            Click(20, 30)
+            Assert.Equal({"L/,10/,10/,20/,10/,1/,0/,0", "L/,20/,10/,20/,30/,1/,0/,0"}, Defs().Skip(1))
+            Run(Sub() F1.SilentModeToolStripMenuItem.Checked = True)
+            Tool(F1.ToolStripButton27)
+            Assert.Equal(1, Defs().Count)
+            Assert.Equal(0, CInt(Run(Function() GetField(F1, "gObjects"))))
+        Finally
+            Run(Sub() F1.SilentModeToolStripMenuItem.Checked = False)
+            LeaveSketch()
+        End Try
+    End Sub
+
     ' J18: select, drag, rotate, the Form5 property edit and delete each change the shape as named.
     <Fact>
     Public Sub EditsTheSelectedShape()
@@ -257,6 +286,55 @@ Public Class SketchTests
         End Try
     End Sub
 
+    ' Combine Paths: where the outline call fails (libgdiplus answers NotImplemented) both shapes stay.
+    <Fact>
+    Public Sub CombinePathsKeepsShapesWhenTheOutlineFails()
+        Try
+            PlainOutput()
+            RectangleSketch()
+            Click(25, 35)
+            Click(35, 45)
+            Run(Sub() F1.ToolStripButton33.Checked = True)
+            Dim g = Generate()
+            Assert.Equal(8, g.Where(Function(l) l.Contains(" M03 S900")).Count())
+        Finally
+            Run(Sub() F1.ToolStripButton33.Checked = False)
+            LeaveSketch()
+        End Try
+    End Sub
+
+    ' J20: a sketch started over a loaded DXF is a template sized to the drawing; its G-code holds the
+    ' sketch's program and the drawing's.
+    <Fact>
+    Public Sub SketchOverADrawingIsATemplate()
+        Dim f = Path.Combine(TempDir(), "d.dxf")
+        File.WriteAllLines(f, {"0", "SECTION", "2", "ENTITIES", "0", "LINE", "8", "0", "10", "0.0", "20", "0.0", "11", "50.0", "21", "30.0", "0", "ENDSEC", "0", "EOF"})
+        Try
+            PlainOutput()
+            Run(Sub()
+                    F1.MenuStrip1.Enabled = True
+                    F1.SkipSketchTemplateToolStripMenuItem.Checked = False
+                    F1.SilentModeToolStripMenuItem.Checked = True
+                End Sub)
+            Answer(f)
+            Run(Sub() F1.ImportDXFToolStripMenuItem.PerformClick())
+            Run(Sub() F1.ToolStripButton16.PerformClick())
+            Assert.True(CBool(Run(Function() GetField(F1, "matchdxf2sketch"))))
+            Assert.Equal(New Size(50, 30), Run(Function() New Size(F1.sketchW, F1.sketchH)))
+            Assert.True(Run(Function() F1.SketchMode AndAlso F1.PBOriginal.BackgroundImage IsNot Nothing))
+            Tool(F1.ToolStripButton21)
+            Click(20, 10)
+            Click(30, 20)
+            Dim g = Generate()
+            Assert.Contains("(  Sketch2Gcode for Grbl  )", g)
+            Assert.Contains("(  DXF2Gcode for Grbl  )", g)
+            Assert.Contains(g, Function(l) l.StartsWith("X30 Y10 M03 S900"))
+        Finally
+            Run(Sub() F1.SilentModeToolStripMenuItem.Checked = False)
+            LeaveSketch()
+        End Try
+    End Sub
+
     ' J20: hatch G-code: 1 mm lines across the rectangle, to and fro; Exclude Outline drops the edges.
     <Fact>
     Public Sub GeneratesHatchGCode()
@@ -318,7 +396,9 @@ Public Class SketchTests
         Finally
             Run(Sub()
                     F1.SketchPlusOverlayToolStripMenuItem.PerformClick()
-                    SetField(F1, "LoadedImage", Nothing)
+                    For Each img In {"LoadedImage", "OriginalImage", "AdjustedImage"}
+                        SetField(F1, img, Nothing)
+                    Next
                 End Sub)
             LeaveSketch()
         End Try
