@@ -235,6 +235,22 @@ Public Class SketchTests
         End Try
     End Sub
 
+    ' The saved Skip Sketch Template choice comes back into its own menu item and leaves Sketch (Filled)
+    ' as saved.
+    <Fact>
+    Public Sub SkipSketchTemplateIsRestored()
+        Run(Sub()
+                ValleRio.My.MySettings.Default.sketchfilled = False
+                ValleRio.My.MySettings.Default.skipsketcht = True
+                CallPrivate(F1, "LoadSettings")
+                Assert.True(F1.SkipSketchTemplateToolStripMenuItem.Checked)
+                Assert.False(F1.SketchFilledToolStripMenuItem.Checked)
+                ValleRio.My.MySettings.Default.skipsketcht = False
+                CallPrivate(F1, "LoadSettings")
+                Assert.False(F1.SkipSketchTemplateToolStripMenuItem.Checked)
+            End Sub)
+    End Sub
+
     ' Sets the G-code options the sketch output reads to a plain lower-left start.
     Private Shared Sub PlainOutput()
         Run(Sub()
