@@ -382,7 +382,9 @@ Public Class SketchTests
             Run(Sub() F1.SketchFilledToolStripMenuItem.Checked = True)
             Dim g = Generate()
             Assert.Equal("( Image2Gcode for Grbl )", g(1))
-            Assert.Contains(g, Function(l) l.Contains("S900"))
+            Dim rows = g.Where(Function(l) l.Contains(" S900") AndAlso l.Contains(" Y")).Select(Function(l) Val(l.Substring(l.IndexOf(" Y") + 2))).Distinct.ToList
+            Assert.InRange(rows.Count, 10, 11)
+            Assert.All(rows, Sub(y) Assert.InRange(y, 59, 70))
         Finally
             Run(Sub() F1.SketchFilledToolStripMenuItem.Checked = False)
             LeaveSketch()
