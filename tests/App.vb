@@ -45,6 +45,14 @@ Public Module App
         ui.IsBackground = True
         ui.Start()
         If Not ready.WaitOne(60000) Then Throw New TimeoutException("the main window did not come up")
+        ' At the end of the run the program closes as when its window is closed, so that its forms are disposed
+        ' before Mono finalizes what is left (a control finalized after its font crashes the process). The
+        ' settings the tests changed are not saved.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                            ValleRio.My.MyProject.Application.SaveMySettingsOnExit = False
+                                                            main.BeginInvoke(New Action(AddressOf Application.Exit))
+                                                            ui.Join(10000)
+                                                        End Sub
     End Sub
 
     Private Sub AnswerBoxes()

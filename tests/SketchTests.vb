@@ -21,13 +21,7 @@ Public Class SketchTests
                                        f5.SYSize.Value = h
                                        f5.Button1.PerformClick()
                                    End Sub))
-        Settle()
         Run(Sub() F1.SketchToolStripMenuItem.PerformClick())
-    End Sub
-
-    ' Lets the harness see a dialog closed before the same dialog opens again.
-    Private Shared Sub Settle()
-        Threading.Thread.Sleep(300)
     End Sub
 
     ' A mouse event on the canvas at (x, y) mm.
@@ -173,7 +167,6 @@ Public Class SketchTests
                                            f5.YEnd.Text = "62"
                                            f5.Button2.PerformClick()
                                        End Sub))
-            Settle()
             Run(Sub() CallPrivate(F1, "Form1_KeyDown", F1, New KeyEventArgs(Keys.P)))
             Assert.Equal("R/,50/,30/,10/,8/,1/,0/,0", Defs()(1))
             Assert.Equal(45.0F, Run(Function() F1.gRotate(1)))

@@ -3,26 +3,23 @@ Imports System.Text.RegularExpressions
 Public Class TraceTests
 
     ' J21: Trace Image, a click on each of two black squares (and one on the white around them, which adds
-    ' nothing), then Trace Image again: two outlines and their G-code. The picture is shown zoomed to twice
-    ' its size, so the clicks are mapped back to its pixels.
+    ' nothing), then Trace Image again: two outlines and their G-code. AutoZoom shows the picture scaled, so
+    ' the clicks are mapped back to its pixels.
     <Fact>
     Public Sub ManualTraceOfTwoSquares()
+        Prepare(Picture(200, 100, Sub(g)
+                                      g.FillRectangle(Brushes.Black, 20, 20, 30, 30)
+                                      g.FillRectangle(Brushes.Black, 120, 40, 40, 20)
+                                  End Sub))
         Run(Sub()
-                Prepare(Picture(200, 100, Sub(g)
-                                              g.FillRectangle(Brushes.Black, 20, 20, 30, 30)
-                                              g.FillRectangle(Brushes.Black, 120, 40, 40, 20)
-                                          End Sub))
-                F1.PBOriginal.SizeMode = PictureBoxSizeMode.Zoom
-                F1.PBOriginal.ClientSize = New Size(400, 300)
-                ' Trace Image's start (Raster2Vector) calls UpdateImage, still a placeholder of issue 3 in this
-                ' branch, so its state is set here as Raster2Vector sets it.
-                SetField(F1, "PolygonS", New List(Of String))
-                SetField(F1, "TraceMode", True)
-                F1.TraceImageToolStripMenuItem.Checked = True
-                F1.TraceClick(New Point(70, 120))
-                F1.TraceClick(New Point(280, 150))
-                F1.TraceClick(New Point(10, 60))
+                If Not F1.AutoZoomToolStripMenuItem1.Checked Then F1.ToolStripButton9.PerformClick()
                 F1.TraceImageToolStripMenuItem.PerformClick()
+                Dim k As Double = F1.PBOriginal.ClientSize.Width / 200
+                For Each p In {New Point(35, 35), New Point(140, 50), New Point(5, 30)}
+                    CallPrivate(F1, "PBOriginal_MouseDown", F1.PBOriginal, New MouseEventArgs(MouseButtons.Left, 1, CInt(p.X * k), CInt(p.Y * k), 0))
+                Next
+                F1.TraceImageToolStripMenuItem.PerformClick()
+                F1.ToolStripButton9.PerformClick()
             End Sub)
         Assert.Equal({"20,20;20,50;50,20;50,50", "120,40;120,60;160,40;160,60"}, Polygons.Select(Function(p) Corners(p)))
         Assert.Equal({"2,5;2,8;5,5;5,8", "12,4;12,6;16,4;16,6"}, Shapes.Select(Function(s) Corners(String.Join(";", s))))
@@ -33,10 +30,8 @@ Public Class TraceTests
     ' and inner outlines, cut at 0.1 mm a pixel around the middle (5,5) of the 10 x 10 mm output, Y counted up.
     <Fact>
     Public Sub AutoTraceOfRing()
-        Run(Sub()
-                Prepare(Ring())
-                F1.AutoTraceToolStripMenuItem.PerformClick()
-            End Sub)
+        Prepare(Ring())
+        Run(Sub() F1.AutoTraceToolStripMenuItem.PerformClick())
         Assert.Equal(2, Polygons.Count)
         Dim shp = Shapes()
         Assert.Equal(2, shp.Count)
@@ -48,12 +43,13 @@ Public Class TraceTests
     ' outline, in its hole the hole's.
     <Fact>
     Public Sub ManualTraceClickInRing()
+        Prepare(Ring())
         Run(Sub()
-                Prepare(Ring())
                 SetField(F1, "PolygonS", New List(Of String))
                 SetField(F1, "TraceMode", True)
                 F1.TraceClick(New Point(25, 50))
                 F1.TraceClick(New Point(50, 50))
+                SetField(F1, "TraceMode", False)
             End Sub)
         Assert.Equal({"20..80 x 20..80", "35..65 x 35..65"}, Polygons.Select(Function(p) Bounds(p.Split({";"c}, StringSplitOptions.RemoveEmptyEntries).ToList)))
     End Sub
@@ -63,8 +59,8 @@ Public Class TraceTests
     ' cut as well.
     <Fact>
     Public Sub HatchOfTracedOutline()
+        Prepare(Picture(100, 100, Sub(g) g.FillRectangle(Brushes.Black, 20, 20, 40, 40)))
         Run(Sub()
-                Prepare(Picture(100, 100, Sub(g) g.FillRectangle(Brushes.Black, 20, 20, 40, 40)))
                 F1.SketchPseudoFilledToolStripMenuItem.Checked = True
                 F1.ExcludeOutlineToolStripMenuItem.Checked = True
                 F1.AutoTraceToolStripMenuItem.PerformClick()
@@ -109,34 +105,37 @@ Public Class TraceTests
         Return bmp
     End Function
 
-    ' A picture in B/W image mode at 0.1 mm a pixel, nothing traced, plain vector output options (UI thread).
-    ' Image adjustments are off: imgBalance is still a placeholder of issue 3 in this branch.
+    ' Opens the picture through File > Open Image in B/W image mode at 0.1 mm a pixel, shown 1:1, with plain
+    ' vector output options.
     Private Sub Prepare(ByVal bmp As Bitmap)
-        For Each f In {"SketchMode", "VectorMode", "TraceMode", "ImageTraced", "SketchPlus", "matchdxf2sketch"}
-            SetField(F1, f, False)
-        Next
-        SetField(F1, "AdjustedImage", bmp)
-        SetField(F1, "OriginalImage", bmp.Clone)
-        SetField(F1, "repeats", 0)
-        F1.Resolution = 0.1
-        F1.Threshold = 0.5
-        F1.LaserMin = 10
-        F1.LaserMax = 900
-        F1.FeedRate2 = 3000
-        F1.FeedRate3 = 600
-        For Each m In {F1.DisableImageAdjustmentsToolStripMenuItem, F1.BW1bitToolStripMenuItem}
-            m.Checked = True
-        Next
-        For Each m In {F1.SketchPseudoFilledToolStripMenuItem, F1.ExcludeOutlineToolStripMenuItem, F1.VerticalLinesToolStripMenuItem,
-                       F1.DiagonalLinesToolStripMenuItem, F1.CrossHatchToolStripMenuItem, F1.NarrowSpacingToolStripMenuItem,
-                       F1.WideSpacingToolStripMenuItem, F1.CustomSpacingToolStripMenuItem, F1.FilledcheckToolStripMenuItem,
-                       F1.CNCModeZToolStripMenuItem, F1.CenterOriginToolStripMenuItem, F1.CornerStartPointToolStripMenuItem,
-                       F1.ToolStripMenuItem1, F1.TraceImageToolStripMenuItem1}
-            m.Checked = False
-        Next
-        F1.TraceImageToolStripMenuItem.Checked = False
-        F1.PBOriginal.SizeMode = PictureBoxSizeMode.Normal
-        F1.PBOriginal.Image = bmp
+        Dim file = Path.Combine(TempDir(), "trace.png")
+        bmp.Save(file, Imaging.ImageFormat.Png)
+        Run(Sub()
+                For Each f In {"SketchMode", "VectorMode", "TraceMode", "ImageTraced", "SketchPlus", "matchdxf2sketch"}
+                    SetField(F1, f, False)
+                Next
+                SetField(F1, "repeats", 0)
+                F1.Resolution = 0.1
+                F1.Threshold = 0.5
+                F1.LaserMin = 10
+                F1.LaserMax = 900
+                F1.FeedRate2 = 3000
+                F1.FeedRate3 = 600
+                If F1.AutoZoomToolStripMenuItem1.Checked Then F1.ToolStripButton9.PerformClick()
+                For Each m In {F1.SketchPseudoFilledToolStripMenuItem, F1.ExcludeOutlineToolStripMenuItem, F1.VerticalLinesToolStripMenuItem,
+                               F1.DiagonalLinesToolStripMenuItem, F1.CrossHatchToolStripMenuItem, F1.NarrowSpacingToolStripMenuItem,
+                               F1.WideSpacingToolStripMenuItem, F1.CustomSpacingToolStripMenuItem, F1.FilledcheckToolStripMenuItem,
+                               F1.CNCModeZToolStripMenuItem, F1.CenterOriginToolStripMenuItem, F1.CornerStartPointToolStripMenuItem,
+                               F1.ToolStripMenuItem1, F1.TraceImageToolStripMenuItem1, F1.DisableImageAdjustmentsToolStripMenuItem}
+                    m.Checked = False
+                Next
+                F1.TraceImageToolStripMenuItem.Checked = False
+            End Sub)
+        Answer(file)
+        Run(Sub()
+                F1.OpenToolStripMenuItem.PerformClick()
+                F1.BW1bitToolStripMenuItem.PerformClick()
+            End Sub)
     End Sub
 
     Private Function Polygons() As List(Of String)
