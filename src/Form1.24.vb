@@ -335,10 +335,8 @@ Partial Public Class Form1
             gShapeSelected = gObjects
             EditArcText()
             arctextediting = False
-            ' Mono leaves a hosted control hidden, and would finalize its host at exit after the fonts
-            ' it measures with are gone, ending the process with an error.
+            ' Mono leaves a hosted control hidden.
             ArcTextNumeric.Visible = True
-            GC.SuppressFinalize(ToolStrip3.Items(5))
         ElseIf Strings.Left(gShapeDef(0), 1) <> "X" Then
             AddSketchShape()
         End If
