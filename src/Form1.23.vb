@@ -28,4 +28,10 @@ Partial Public Class Form1
         ImportPLT()
     End Sub
 
+    ' Mono raises Click for a menu item that has its own submenu but, unlike Windows, does not tick it first
+    ' (CheckOnClick), so on Mono these items are ticked on the mouse release, before their Click handlers read it.
+    Private Sub CheckOnClickSubmenu_MouseDown(sender As Object, e As MouseEventArgs) Handles DXFOptimizerToolStripMenuItem.MouseDown, OverrideDXFUnitsToolStripMenuItem.MouseDown, UseAbsoluteToolStripMenuItem.MouseDown, VectorFeedRateToolStripMenuItem.MouseDown, CustomSpacingToolStripMenuItem.MouseDown
+        If e.Button = MouseButtons.Left AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then sender.Checked = Not sender.Checked
+    End Sub
+
 End Class

@@ -119,7 +119,8 @@ Public Class VectorTests
         Assert.Equal(25.4F, Extents()(2))
         Import(mm)
         Assert.Equal(1.0F, Extents()(2))
-        Run(Sub() F1.OverrideDXFUnitsToolStripMenuItem.Checked = True)
+        Click(F1.OverrideDXFUnitsToolStripMenuItem)
+        Assert.True(Run(Function() F1.OverrideDXFUnitsToolStripMenuItem.Checked))
         Import(inch)
         Assert.Equal(1.0F, Extents()(2))
         Run(Sub() F1.ForceConversionToolStripMenuItem.Checked = True)
@@ -247,13 +248,12 @@ Public Class VectorTests
         Dim f = Dxf("mixed", Line(0, 0, 10, 0) & " " & Line(50, 0, 60, 0) & " " & Line(10, 0, 50, 0))
         Import(f)
         Assert.EndsWith("3 segments / 3 shapes", Label())
-        ' Mono's menu item does not check an item that has a submenu when clicked, so the optimizer runs from
-        ' its right-click, and on import once it is checked.
+        ' The optimizer runs from its right-click, and on import once a click has checked it.
         Run(Sub() CallPrivate(F1, "DXFOptimizerToolStripMenuItem_MouseDown", F1.DXFOptimizerToolStripMenuItem, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0)))
         Dim joined = {"X10 Y0 M03 S255 F1000", "X50 Y0 M03 S255 F1000", "X60 Y0 M03 S255 F1000", "M03 S0"}
         Assert.Equal(joined, GCode().Skip(15).Take(4))
         Assert.EndsWith("3 segments / 1 shape", Label())
-        Run(Sub() F1.DXFOptimizerToolStripMenuItem.Checked = True)
+        Click(F1.DXFOptimizerToolStripMenuItem)
         Import(f)
         Assert.Equal(joined, GCode().Skip(15).Take(4))
 
@@ -268,6 +268,14 @@ Public Class VectorTests
         Import(c)
         Assert.Equal("G01 X30 Y20 F2000", GCode()(13))
         Assert.Equal(-way, turn())
+    End Sub
+
+    ' A left click on a menu item as Mono delivers it: the press, then Click.
+    Private Sub Click(ByVal item As ToolStripMenuItem)
+        Run(Sub()
+                CallPrivate(item, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                item.PerformClick()
+            End Sub)
     End Sub
 
 End Class
