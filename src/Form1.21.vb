@@ -321,18 +321,8 @@ Partial Public Class Form1
         TraceImageToolStripMenuItem.Checked = False
         If DXFPoints IsNot Nothing Then DXFPoints.Clear()
         If FileLines IsNot Nothing Then FileLines.Clear()
-        If PolygonS IsNot Nothing Then PolygonS.Clear()
-        ' The sketch goes back to one empty preview record in slot 0.
-        gShapeDef.Clear()
-        gShapeDef.Add("X/,0/,0/,0/,0/,0/,0/,0")
-        gPath.Clear()
-        gObjects = 0
-        gShapeSelected = -1
-        pt1set = False
-        ReDim gRotate(0)
-        ReDim gFlip(0)
-        ReDim atPolyGenerated(0)
-        ReDim atPolyParent(0)
+        ' The sketch goes back to one empty preview record in slot 0, with no outlines.
+        ResetSketch()
         LinesGenerated = False
         GCodeSaved = False
         ImageLabel.Text = ""
