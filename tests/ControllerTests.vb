@@ -411,12 +411,12 @@ Public Class ControllerTests
         End Try
     End Sub
 
-    ' Presets (ValleRioDefaults.txt beside the program): a right click saves the current position under a
-    ' name, a click goes back to it.
+    ' Presets (the shipped ValleRioDefaults.txt beside the program): a right click saves the current position
+    ' under a name, a click goes back to it.
     <Fact>
     Public Sub PresetsSaveAndGoToPositions()
         Dim file = Path.Combine(Folder, "ValleRioDefaults.txt")
-        IO.File.WriteAllLines(file, Enumerable.Range(1, 6).Select(Function(i) "Preset" & i & "\0\0\0\0\0\0"))
+        Dim shipped = IO.File.ReadAllLines(file)
         Try
             Open()
             Run(Sub()
@@ -438,7 +438,7 @@ Public Class ControllerTests
             Assert.Equal("G90G00X5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
         Finally
             Close()
-            IO.File.Delete(file)
+            IO.File.WriteAllLines(file, shipped)
         End Try
     End Sub
 

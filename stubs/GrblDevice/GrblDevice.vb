@@ -29,9 +29,7 @@ Module GrblDevice
     Sub Main(ByVal args As String())
         If args.Length > 0 Then log = New StreamWriter(args(0), True) With {.AutoFlush = True}
         If args.Length > 1 Then moveMs = CInt(args(1))
-        For Each s In "0=10 1=25 2=0 3=0 4=0 5=0 6=0 10=3 11=0.020 12=0.020 13=0 20=0 21=0 22=0 23=0 24=100.000 25=1000.000 26=250 27=1.000 30=255 31=0 32=1 100=80.000 101=80.000 102=80.000 110=5000.000 111=5000.000 112=5000.000 120=800.000 121=800.000 122=5000.000 130=400.000 131=300.000 132=200.000".Split(" "c)
-            settings(CInt(s.Split("="c)(0))) = s.Split("="c)(1)
-        Next
+        Defaults()
         Dim worker As New Thread(AddressOf Work) With {.IsBackground = True}
         worker.Start()
         SyncLock gate
@@ -66,6 +64,13 @@ Module GrblDevice
                 End SyncLock
             Next
         Loop
+    End Sub
+
+    ' Grbl's default settings, at start and after $RST=$ or $RST=*.
+    Sub Defaults()
+        For Each s In "0=10 1=25 2=0 3=0 4=0 5=0 6=0 10=3 11=0.020 12=0.020 13=0 20=0 21=0 22=0 23=0 24=100.000 25=1000.000 26=250 27=1.000 30=255 31=0 32=1 100=80.000 101=80.000 102=80.000 110=5000.000 111=5000.000 112=5000.000 120=800.000 121=800.000 122=5000.000 130=400.000 131=300.000 132=200.000".Split(" "c)
+            settings(CInt(s.Split("="c)(0))) = s.Split("="c)(1)
+        Next
     End Sub
 
     ' Writes whole lines to the port; called with gate held.
@@ -237,6 +242,7 @@ Module GrblDevice
                 Return "ok"
             Case "$RST=$", "$RST=#", "$RST=*"
                 If l <> "$RST=$" Then g54 = New Double(2) {} : g92 = New Double(2) {}
+                If l <> "$RST=#" Then Defaults()
                 Return "ok"
         End Select
         Dim m = Regex.Match(l, "^\$(\d+)=(.*)$")
