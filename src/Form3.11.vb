@@ -10,17 +10,19 @@ Partial Public Class Form3
     ''' bytes wait, until the port closes or a later Open starts a new loop.
     ''' </summary>
     Private Sub StartReceiver()
-        receiver = New Thread(Sub()
-                                  Try
-                                      Do While SerialPort.IsOpen AndAlso receiver Is Thread.CurrentThread
-                                          If SerialPort.BytesToRead > 0 Then SerialPort_DataReceived(SerialPort, Nothing) Else Thread.Sleep(5)
-                                      Loop
-                                  Catch ex As Exception
-                                      ' The port or the window closed under the loop.
-                                  End Try
-                              End Sub)
+        receiver = New Thread(AddressOf ReceiveLoop)
         receiver.IsBackground = True
         receiver.Start()
+    End Sub
+
+    Private Sub ReceiveLoop()
+        Try
+            Do While SerialPort.IsOpen AndAlso receiver Is Thread.CurrentThread
+                If SerialPort.BytesToRead > 0 Then SerialPort_DataReceived(SerialPort, Nothing) Else Thread.Sleep(5)
+            Loop
+        Catch ex As Exception
+            ' The port or the window closed under the loop.
+        End Try
     End Sub
 
 End Class

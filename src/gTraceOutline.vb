@@ -49,7 +49,11 @@ Namespace Global.gTraceOutline
             Next
             If found Is Nothing Then Return Nothing
             found.Add(found(0))
-            Return String.Join("", found.Select(Function(c) c.A.x.ToString("0") & "," & c.A.y.ToString("0") & ";"))
+            Dim outline As String = ""
+            For Each c In found
+                outline &= c.A.x.ToString("0") & "," & c.A.y.ToString("0") & ";"
+            Next
+            Return outline
         End Function
 
     End Class
