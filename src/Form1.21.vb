@@ -3,7 +3,7 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class Form1
 
-    ' Image jobs (issue 3)
+    ' Image jobs
 
     ''' <summary>
     ''' Loads a picture (the shipped sample when loadsamples is 1, otherwise the one picked in the dialog; a

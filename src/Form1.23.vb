@@ -1,6 +1,6 @@
 Partial Public Class Form1
 
-    ' Vector jobs (issue 5)
+    ' Vector jobs
 
     ''' <summary>
     ''' Lays out the arc of one bulged polyline segment from p1 to p2 for GraphicsPath.AddArc: sets
@@ -29,7 +29,7 @@ Partial Public Class Form1
     End Sub
 
     ' Mono raises Click for a menu item that has its own submenu but, unlike Windows, does not tick it first
-    ' (CheckOnClick), so on Mono these items are ticked on the mouse release, before their Click handlers read it.
+    ' (CheckOnClick), so on Mono these items are ticked on the mouse press, before their Click handlers read it.
     Private Sub CheckOnClickSubmenu_MouseDown(sender As Object, e As MouseEventArgs) Handles DXFOptimizerToolStripMenuItem.MouseDown, OverrideDXFUnitsToolStripMenuItem.MouseDown, UseAbsoluteToolStripMenuItem.MouseDown, VectorFeedRateToolStripMenuItem.MouseDown, CustomSpacingToolStripMenuItem.MouseDown
         If e.Button = MouseButtons.Left AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then sender.Checked = Not sender.Checked
     End Sub

@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class Form1
 
-    ' Sketch output (issue 7)
+    ' Sketch output
 
     ''' <summary>
     ''' Writes FileLines as a complete vector program, in the manner of DXF2GCode, from the sketch's

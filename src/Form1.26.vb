@@ -1,6 +1,6 @@
 Partial Public Class Form1
 
-    ' Tracing (issue 8)
+    ' Tracing
 
     ''' <summary>
     ''' Turns the outlines in PolygonS into vector G-code through WriteVectorGCode. Pixels become millimetres

@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-' Image jobs (issue 3): open, modes, adjust/rotate/flip/invert, raster G-code through Control Laser, clear.
+' Image jobs: open, modes, adjust/rotate/flip/invert, raster G-code through Control Laser, clear.
 Public Class ImageTests
 
     ' A picture made by the test: a black 6x6 block in the top-left corner of a white w x h field, and a

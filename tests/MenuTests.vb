@@ -1,6 +1,6 @@
 Imports System.Text
 
-' Help > Change Language, Profiles, Help and the Settings items (issue 4, jobs J2-J5).
+' Help > Change Language, Profiles, Help and the Settings items (jobs J2-J5).
 Public Class MenuTests
 
     ' Starts the main window again in this process, as the program's start builds it (Form1_Load reads the

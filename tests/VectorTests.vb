@@ -1,4 +1,4 @@
-' Vector jobs (issue 5): DXF, PLT, Gerber and PDF imports, the sample drawings and the DXF options, driven
+' Vector jobs: DXF, PLT, Gerber and PDF imports, the sample drawings and the DXF options, driven
 ' through the menu items on files the tests write.
 Public Class VectorTests
 
