@@ -53,7 +53,13 @@ Partial Public Class Form1
         PBOriginal.SizeMode = PictureBoxSizeMode.Normal
         If matchdxf2sketch Then
             PBOriginal.BackgroundImageLayout = ImageLayout.Zoom
-            If IO.File.Exists(OpenFileDialog1.FileName) Then templatelines = IO.File.ReadAllLines(OpenFileDialog1.FileName).Skip(dxfstartline).ToList
+            If IO.File.Exists(OpenFileDialog1.FileName) Then
+                Dim arrLines() As String = IO.File.ReadAllLines(OpenFileDialog1.FileName)
+                templatelines = New List(Of String)
+                For k As Integer = dxfstartline To arrLines.Length - 1
+                    templatelines.Add(arrLines(k))
+                Next
+            End If
         ElseIf SketchPlus AndAlso LoadedImage IsNot Nothing Then
             PBOriginal.BackgroundImage = LoadedImage
             PBOriginal.BackgroundImageLayout = ImageLayout.Stretch
@@ -117,7 +123,9 @@ Partial Public Class Form1
         For j As Integer = 1 To gShapeDef.Count
             Dim i As Integer = j Mod gShapeDef.Count
             Dim f() As String = Split(gShapeDef(i), "/,")
-            Dim c As Color = If(i = gShapeSelected, Color.Red, If(i = 0, Color.Gray, Color.Black))
+            Dim c As Color = Color.Black
+            If i = 0 Then c = Color.Gray
+            If i = gShapeSelected Then c = Color.Red
             Using br As New SolidBrush(c), pn As New Pen(c)
                 If f(0) = "A" Then
                     Dim p As Integer = CInt(Val(f(1)))
@@ -148,7 +156,11 @@ Partial Public Class Form1
                 Dim fp As GraphicsPath = CType(gPath(i).Clone, GraphicsPath)
                 fp.Flatten(New Matrix(CSng(1 / (mag * Resolution)), 0, 0, CSng(1 / (mag * Resolution)), 0, 0), 0.5F)
                 For Each poly As PointF() In SketchFigures(fp)
-                    PolygonS.Add(String.Join("", poly.Select(Function(q) q.X.ToString("0") & "," & q.Y.ToString("0") & ";")))
+                    Dim outline As String = ""
+                    For Each q As PointF In poly
+                        outline &= q.X.ToString("0") & "," & q.Y.ToString("0") & ";"
+                    Next
+                    PolygonS.Add(outline)
                     ReDim Preserve atPolyParent(PolygonS.Count)
                     atPolyParent(PolygonS.Count - 1) = i
                 Next
@@ -201,7 +213,8 @@ Partial Public Class Form1
     End Function
 
     Private Function SketchFont(ByVal name As String, ByVal size As Single, ByVal style As Integer) As Font
-        Return New Font(If(name = "", FontFamily.GenericSansSerif.Name, name), Math.Max(1, size), CType(style, Drawing.FontStyle), GraphicsUnit.Pixel)
+        If name = "" Then name = FontFamily.GenericSansSerif.Name
+        Return New Font(name, Math.Max(1, size), CType(style, Drawing.FontStyle), GraphicsUnit.Pixel)
     End Function
 
     ' The figures of a path as point lists; a closed figure ends with its first point again.
@@ -258,10 +271,17 @@ Partial Public Class Form1
             If sz.Width > seglen Then Exit While
             If ch <> "_" Then
                 Dim glyph As New GraphicsPath
-                glyph.AddString(ch, font.FontFamily, CInt(font.Style), font.Size, New PointF(If(cw, 0, -sz.Width), If(above = cw, -sz.Height, 0)), sf)
+                Dim org As New PointF(0, 0)
+                Dim angle As Single = CSng(Math.Atan2(dy, dx) * 180 / Math.PI)
+                If Not cw Then
+                    org.X = -sz.Width
+                    angle += 180
+                End If
+                If above = cw Then org.Y = -sz.Height
+                glyph.AddString(ch, font.FontFamily, CInt(font.Style), font.Size, org, sf)
                 Dim m As New Matrix
                 m.Translate(p1.X, p1.Y)
-                m.Rotate(CSng(Math.Atan2(dy, dx) * 180 / Math.PI) + If(cw, 0, 180))
+                m.Rotate(angle)
                 glyph.Transform(m)
                 If filled Then gr.FillPath(brush, glyph) Else gr.DrawPath(New Pen(brush), glyph)
                 If atPath IsNot Nothing Then atPath.AddPath(glyph, False)
@@ -312,7 +332,8 @@ Partial Public Class Form1
                 FontStyle.SelectedIndex = CInt(Val(f(7)))
             End If
             gShapeSelected = hit
-            gMovePos = If(hit > 0, e.Location, Point.Empty)
+            gMovePos = Point.Empty
+            If hit > 0 Then gMovePos = e.Location
             gRedraw()
             Return
         End If
