@@ -46,7 +46,8 @@ Partial Public Class Form1
             ElseIf DiagonalLinesToolStripMenuItem.Checked Then
                 angles = {45}
             ElseIf CrossHatchToolStripMenuItem.Checked Then
-                angles = If(CrossHatchToolStripMenuItem.Text = "Cross Hatch (X)", {45.0F, -45.0F}, {0.0F, 90.0F})
+                angles = {0, 90}
+                If CrossHatchToolStripMenuItem.Text = "Cross Hatch (X)" Then angles = {45, -45}
             End If
             For Each a As Single In angles
                 cuts.AddRange(SketchHatch(outlines, a, spc))
@@ -65,14 +66,18 @@ Partial Public Class Form1
         Dim back As New Matrix
         back.Rotate(angle)
         Dim rp As New List(Of PointF())
+        Dim ymin As Single = Single.MaxValue
+        Dim ymax As Single = Single.MinValue
         For Each o As PointF() In outlines
             Dim q() As PointF = CType(o.Clone, PointF())
             toh.TransformPoints(q)
             rp.Add(q)
+            For Each t As PointF In q
+                ymin = Math.Min(ymin, t.Y)
+                ymax = Math.Max(ymax, t.Y)
+            Next
         Next
         If rp.Count = 0 OrElse spc <= 0 Then Return hl
-        Dim ymin As Single = rp.Min(Function(q) q.Min(Function(t) t.Y))
-        Dim ymax As Single = rp.Max(Function(q) q.Max(Function(t) t.Y))
         Dim n As Integer = 0
         For y As Single = ymin + spc / 2 To ymax Step spc
             Dim xs As New List(Of Single)
@@ -103,7 +108,12 @@ Partial Public Class Form1
         SaveFileDialog1.Title = "Save Sketch"
         If SaveFileDialog1.ShowDialog() = DialogResult.Cancel Or SaveFileDialog1.FileName = "" Then Exit Sub
         Dim plt As Boolean = matchdxf2sketch AndAlso templatelines IsNot Nothing AndAlso Not templatelines.Contains("SECTION")
-        Dim head As String = If(matchdxf2sketch AndAlso templatelines IsNot Nothing, If(plt, "ValleRio TemplateP", "ValleRio Template"), "ValleRio Sketch v2")
+        Dim head As String = "ValleRio Sketch v2"
+        If plt Then
+            head = "ValleRio TemplateP"
+        ElseIf matchdxf2sketch AndAlso templatelines IsNot Nothing Then
+            head = "ValleRio Template"
+        End If
         Dim sfile As New List(Of String) From {head & "," & sketchW & "," & sketchH}
         For i As Integer = 0 To gObjects
             sfile.Add(gShapeDef(i).Replace(vbCrLf, "|").Replace(vbLf, "|").Replace(vbCr, "|") & "{|}" & gRotate(i) & "{|}" & gFlip(i))
