@@ -234,7 +234,7 @@ Public Class VectorTests
     End Sub
 
     ' J16: Relocate Origin moves the drawing to 0,0; the optimizer joins segments into one path; Reverse DXF
-    ' Paths runs a circle the other way round.
+    ' Paths runs a circle the other way round; Edit's rotate and flip turn and mirror the drawing.
     <Fact>
     Public Sub OptionsChangeGCode()
         Defaults()
@@ -268,6 +268,16 @@ Public Class VectorTests
         Import(c)
         Assert.Equal("G01 X30 Y20 F2000", GCode()(13))
         Assert.Equal(-way, turn())
+
+        ' Edit > Rotate CW turns an L a quarter clockwise; Flip Horizontal mirrors it left and right.
+        Defaults()
+        Dim l = Dxf("ell", Line(0, 0, 20, 0) & " " & Line(20, 0, 20, 10))
+        Import(l)
+        Run(Sub() F1.RotateCWToolStripMenuItem.PerformClick())
+        Assert.Equal({"G01 X0 Y20 F2000", "M03 S0", "X0 Y0 M03 S255 F1000", "X10 Y0 M03 S255 F1000"}, GCode().Skip(13).Take(4))
+        Import(l)
+        Run(Sub() F1.FlipHToolStripMenuItem.PerformClick())
+        Assert.Equal({"G01 X20 Y0 F2000", "M03 S0", "X0 Y0 M03 S255 F1000", "X0 Y10 M03 S255 F1000"}, GCode().Skip(13).Take(4))
     End Sub
 
     ' A left click on a menu item as Mono delivers it: the press, then Click.
