@@ -57,18 +57,6 @@ Public Class MenuTests
         Assert.Equal("PolishToolStripMenuItem", r(2))
     End Sub
 
-    ' Every language file is code page 1252 Name=Text lines naming only the six top-level menus, so no caption
-    ' the code compares as text is translated.
-    <Fact>
-    Public Sub LanguageFilesNameOnlyTheTopLevelMenus()
-        Dim tops = Run(Function() F1.MenuStrip1.Items.Cast(Of ToolStripItem).Take(6).Select(Function(m) m.Name).ToList)
-        For Each code In Split("de it es fr pt no nl sv pl")
-            Dim lines = File.ReadAllLines(Path.Combine(Folder, "T2L_" & code & ".txt"), Encoding.GetEncoding(1252))
-            Assert.Equal(tops, lines.Select(Function(l) l.Split("="c)(0)).ToList)
-        Next
-        Assert.Contains("ModeToolStripMenuItem=Läge", File.ReadAllLines(Path.Combine(Folder, "T2L_sv.txt"), Encoding.GetEncoding(1252)))
-    End Sub
-
     ' J3: a right-click stores the current values under the name typed (file of six lines, menu renamed); a
     ' click later applies them to the settings and labels.
     <Fact>

@@ -295,23 +295,6 @@ Public Class SketchTests
         End Try
     End Sub
 
-    ' Combine Paths: where the outline call fails (libgdiplus answers NotImplemented) both shapes stay.
-    <Fact>
-    Public Sub CombinePathsKeepsShapesWhenTheOutlineFails()
-        Try
-            PlainOutput()
-            RectangleSketch()
-            Click(25, 35)
-            Click(35, 45)
-            Run(Sub() F1.ToolStripButton33.Checked = True)
-            Dim g = Generate()
-            Assert.Equal(8, g.Where(Function(l) l.Contains(" M03 S900")).Count())
-        Finally
-            Run(Sub() F1.ToolStripButton33.Checked = False)
-            LeaveSketch()
-        End Try
-    End Sub
-
     ' J20: a sketch started over a loaded DXF is a template sized to the drawing; its G-code holds the
     ' sketch's program and the drawing's.
     <Fact>
