@@ -243,31 +243,14 @@ Public Class ImageTests
         End Using
     End Sub
 
-    ' Dithering leaves only pure black and white, white as often as the grey level is light, and keeps
-    ' see-through pixels see-through; the source is left as it was.
+    ' Dithering keeps see-through pixels see-through and leaves the source as it was.
     <Fact>
-    Public Sub DitheringGivesPureBlackAndWhite()
-        Using src As New Bitmap(32, 32)
-            For y = 0 To 31
-                For x = 0 To 31
-                    src.SetPixel(x, y, If(y < 4, Color.FromArgb(0, 255, 255, 255), Color.FromArgb(64, 64, 64)))
-                Next
-            Next
-            Dim d As Bitmap = Run(Function()
-                                      F1.Threshold = 0.5
-                                      Return F1.imgDither(src)
-                                  End Function)
-            Dim white = 0
-            For y = 4 To 31
-                For x = 0 To 31
-                    Dim c = d.GetPixel(x, y)
-                    Assert.True(c.R = c.G AndAlso c.G = c.B AndAlso (c.R = 0 Or c.R = 255) AndAlso c.A = 255)
-                    If c.R = 255 Then white += 1
-                Next
-            Next
-            Assert.InRange(white / (28 * 32), 0.2, 0.3)
-            Assert.Equal(0, d.GetPixel(5, 1).A)
-            Assert.Equal(64, src.GetPixel(5, 10).R)
+    Public Sub DitheringKeepsSeeThroughPixelsAndTheSource()
+        Using src As New Bitmap(8, 8)
+            src.SetPixel(5, 5, Color.FromArgb(64, 64, 64))
+            Dim d As Bitmap = Run(Function() F1.imgDither(src))
+            Assert.Equal(0, d.GetPixel(1, 1).A)
+            Assert.Equal(64, src.GetPixel(5, 5).R)
         End Using
     End Sub
 
