@@ -45,11 +45,11 @@ Public Class TraceTests
     Public Sub ManualTraceClickInRing()
         Prepare(Ring())
         Run(Sub()
-                SetField(F1, "PolygonS", New List(Of String))
-                SetField(F1, "TraceMode", True)
-                F1.TraceClick(New Point(25, 50))
-                F1.TraceClick(New Point(50, 50))
-                SetField(F1, "TraceMode", False)
+                F1.TraceImageToolStripMenuItem.PerformClick()
+                For Each p In {New Point(25, 50), New Point(50, 50)}
+                    CallPrivate(F1, "PBOriginal_MouseDown", F1.PBOriginal, New MouseEventArgs(MouseButtons.Left, 1, p.X, p.Y, 0))
+                Next
+                F1.TraceImageToolStripMenuItem.PerformClick()
             End Sub)
         Assert.Equal({"20..80 x 20..80", "35..65 x 35..65"}, Polygons.Select(Function(p) Bounds(p.Split({";"c}, StringSplitOptions.RemoveEmptyEntries).ToList)))
     End Sub
