@@ -451,9 +451,10 @@ Partial Public Class Form1
                             polylineclosure = False
                             linetypegen = 0
                         End If
-                        ' Bulge and closure point belong to one entity and must not leak into the
-                        ' next.
+                        ' Bulge, closed flag and closure point belong to one entity and must not
+                        ' leak into the next.
                         bulge = 0
+                        polylineclosed = False
                         possibleclosureX = -999999
                         possibleclosureY = -999999
                     End If

@@ -60,19 +60,20 @@ Public Class VectorTests
         Return Run(Function() New Single() {F1.minx, F1.miny, F1.maxx, F1.maxy})
     End Function
 
-    ' J11: a LINE chain, a blue CIRCLE, an ARC and a closed LWPOLYLINE with a half-circle bulge.
+    ' J11: a LINE chain, a blue CIRCLE, an ARC, a closed LWPOLYLINE with a half-circle bulge and an open one.
     <Fact>
     Public Sub ImportDxfDrawsEachEntity()
         Defaults()
         Dim f = Dxf("mixed", Line(0, 0, 50, 0) & " " & Line(50, 0, 50, 50) &
                     " 0 CIRCLE 8 0 62 5 10 75 20 35 40 10" &
                     " 0 ARC 8 0 10 25 20 25 40 10 50 0 51 180" &
-                    " 0 LWPOLYLINE 8 0 90 4 70 1 10 60 20 0 10 100 20 0 42 1 10 100 20 20 10 60 20 20")
+                    " 0 LWPOLYLINE 8 0 90 4 70 1 10 60 20 0 10 100 20 0 42 1 10 100 20 20 10 60 20 20" &
+                    " 0 LWPOLYLINE 8 0 90 2 10 60 20 40 10 100 20 40")
         Dim n = Boxes.Count
         Import(f)
         Dim count = Points().Count
         Assert.True(count > 20)
-        Assert.Equal("0,0 - 110,50  (mixed) | " & count & " segments / 4 shapes", Label())
+        Assert.Equal("0,0 - 110,50  (mixed) | " & count & " segments / 5 shapes", Label())
         Dim g = GCode()
         Assert.Equal({"G21", "G90", "F1000", "M05", "G01 X0 Y0 F2000", "M03 S0", "X50 Y0 M03 S255 F1000", "X50 Y50 M03 S255 F1000",
                       "X85 Y35 M03 S0 F2000"}, g.Skip(9).Take(9))
@@ -81,6 +82,9 @@ Public Class VectorTests
         Assert.Contains("X25 Y35 M03 S255 F1000", g)
         Assert.Contains("X110 Y10 M03 S255 F1000", g)
         Assert.Contains("X60 Y0 M03 S255 F1000", g)
+        ' The open polyline after the closed one stays open: no cut back to its start.
+        Assert.Contains("X100 Y40 M03 S255 F1000", g)
+        Assert.DoesNotContain("X60 Y40 M03 S255 F1000", g)
         Assert.Equal({"M03 S0", "M05", "G00 X0 Y0 F2000"}, g.Skip(g.Count - 3))
         Assert.DoesNotContain(Boxes.Skip(n), Function(b) b.Contains("Invalid format."))
         ' The preview, at 1 px/mm, has DXF Y upward: the line along y 0 is the bottom row.
