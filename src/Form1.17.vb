@@ -540,7 +540,7 @@ Partial Public Class Form1
                 OpenFileDialog1.Dispose()
             Catch ex As Exception
                 MessageBox.Show("Invalid file.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                gObjects = 0
+                ResetSketch()
                 OpenFileDialog1.Dispose()
                 Exit Sub
             End Try

@@ -197,6 +197,13 @@ Public Class SketchTests
             Assert.Equal(1.0F, Run(Function() F1.gFlip(2)))
             Assert.Equal(New RectangleF(10, 20, 30, 40), Run(Function() F1.gPath(1).GetBounds(New Matrix(1.0F / F1.gMagX, 0, 0, 1.0F / F1.gMagY, 0, 0))))
             Assert.Equal(New Size(100 * Run(Function() F1.gMagX), 80 * Run(Function() F1.gMagY)), Run(Function() F1.PBOriginal.Image.Size))
+            ' One blank line too many: the file is refused and leaves an empty sketch, which the mouse can draw on.
+            File.AppendAllText(f, vbCrLf)
+            Answer("Yes", f)
+            Run(Sub() F1.OpenSketch.PerformClick())
+            Assert.EndsWith("Invalid file.", Boxes.Last)
+            Mouse("Move", 10, 10, MouseButtons.None)
+            Assert.Equal({"X/,0/,0/,0/,0/,0/,0/,0"}, Defs())
         Finally
             LeaveSketch()
         End Try
