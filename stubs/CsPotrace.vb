@@ -79,6 +79,8 @@ Namespace Global.CsPotrace
                     End If
                     pts.Add(New Point(x, y))
                 Loop
+                ' A hole's edge turns the other way round than a dark area's, as Potrace gives it.
+                If Not ink(i) Then pts.Reverse()
                 Dim area As Long = 0
                 Dim path As New List(Of Curve)
                 For j = 0 To pts.Count - 1

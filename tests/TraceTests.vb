@@ -37,6 +37,15 @@ Public Class TraceTests
         Assert.Equal(2, shp.Count)
         Assert.Equal({"2..8 x 2..8", "3.5..6.5 x 3.5..6.5"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
         Assert.All(shp, Sub(s) Assert.Equal(s.First, s.Last))
+        ' Hatched, the rows through the hole (3.5..6.5 mm) stop at it: none crosses its middle.
+        Prepare(Ring())
+        Run(Sub()
+                F1.SketchPseudoFilledToolStripMenuItem.Checked = True
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+            End Sub)
+        Dim rows = Shapes().Where(Function(s) s.Count = 2 AndAlso Val(s(0).Split(","c)(1)) > 3.5 AndAlso Val(s(0).Split(","c)(1)) < 6.5).ToList
+        Assert.NotEmpty(rows)
+        Assert.DoesNotContain(rows, Function(s) Math.Min(Val(s(0)), Val(s(1))) < 5 AndAlso Math.Max(Val(s(0)), Val(s(1))) > 5)
     End Sub
 
     ' A manual trace click gives the innermost outline around the clicked pixel: on the ring its outer
