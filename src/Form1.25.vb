@@ -138,11 +138,24 @@ Partial Public Class Form1
     Private Sub SketchFilledToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SketchFilledToolStripMenuItem.Click
         My.Settings.sketchfilled = SketchFilledToolStripMenuItem.Checked
         LinesGenerated = False
+        ' The filled G-code rasterises the sketch as last drawn, so it is drawn again in the new mode.
+        UpdateImage()
     End Sub
 
     Private Sub SketchPseudoFilledToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SketchPseudoFilledToolStripMenuItem.Click
         My.Settings.pseudofilled = SketchPseudoFilledToolStripMenuItem.Checked
         LinesGenerated = False
+        ' A trace is hatched only as drawTrace draws it: its hatch segments go and it is drawn again on
+        ' the picture rebuilt without its red outlines, as Delete redraws a trace.
+        If ImageTraced Then
+            For i As Integer = PolygonS.Count - 1 To 0 Step -1
+                If PolygonS(i).EndsWith("0,0;0,0;") And PolygonS(i).Split(";").Length = 5 Then PolygonS.RemoveAt(i)
+            Next
+            adjustimage()
+            AdjustedImage = blackwhite(AdjustedImage)
+            drawTrace()
+        End If
+        UpdateImage()
     End Sub
 
     Private Sub SketchPlusOverlayToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SketchPlusOverlayToolStripMenuItem.Click

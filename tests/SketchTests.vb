@@ -385,6 +385,15 @@ Public Class SketchTests
             Dim rows = g.Where(Function(l) l.Contains(" S900") AndAlso l.Contains(" Y")).Select(Function(l) Val(l.Substring(l.IndexOf(" Y") + 2))).Distinct.ToList
             Assert.InRange(rows.Count, 10, 11)
             Assert.All(rows, Sub(y) Assert.InRange(y, 59, 70))
+            ' Chosen only after the sketch is drawn and generated, Filled gives the same program at Control Laser.
+            RectangleSketch()
+            Generate()
+            Run(Sub()
+                    F1.SketchFilledToolStripMenuItem.PerformClick()
+                    F1.ControlLaserToolStripMenuItem.PerformClick()
+                    ValleRio.My.MyProject.Forms.Form3.Close()
+                End Sub)
+            Assert.Equal(g, Run(Function() F1.FileLines))
         Finally
             Run(Sub() F1.SketchFilledToolStripMenuItem.Checked = False)
             LeaveSketch()

@@ -90,6 +90,16 @@ Public Class TraceTests
             End Sub)
         Assert.Equal("2..6 x 4..8", Bounds(Shapes()(0)))
         Assert.Equal(5, Shapes.Count)
+        ' Ticked only after the trace, Sketch (Hatch) gives the same program at Control Laser.
+        Dim before = Run(Function() New List(Of String)(F1.FileLines))
+        Prepare(Picture(100, 100, Sub(g) g.FillRectangle(Brushes.Black, 20, 20, 40, 40)))
+        Run(Sub()
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+                F1.SketchPseudoFilledToolStripMenuItem.PerformClick()
+                F1.ControlLaserToolStripMenuItem.PerformClick()
+                ValleRio.My.MyProject.Forms.Form3.Close()
+            End Sub)
+        Assert.Equal(before, Run(Function() F1.FileLines))
     End Sub
 
     ' A picture with a white background, drawn by the test.
