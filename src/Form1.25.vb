@@ -149,7 +149,7 @@ Partial Public Class Form1
         ' the picture rebuilt without its red outlines, as Delete redraws a trace.
         If ImageTraced Then
             For i As Integer = PolygonS.Count - 1 To 0 Step -1
-                If PolygonS(i).EndsWith("0,0;0,0;") And PolygonS(i).Split(";").Length = 5 Then PolygonS.RemoveAt(i)
+                If isHatch(PolygonS(i)) Then PolygonS.RemoveAt(i)
             Next
             adjustimage()
             AdjustedImage = blackwhite(AdjustedImage)

@@ -11,10 +11,7 @@ Partial Public Class Form1
     ''' </summary>
     Sub GenerateTraceGCode()
         Dim traceOutline As gTraceOutline.gTraceOutline = New gTraceOutline.gTraceOutline
-        ' Only a hatch segment has exactly 4 points and ends in the 0,0 padding; a traced outline has at least
-        ' 4 corners and repeats its first point.
-        Dim isHatch = Function(s As String) s.EndsWith("0,0;0,0;") AndAlso s.Split(";"c).Length = 5
-        Dim hatched As Boolean = PolygonS.Exists(isHatch)
+        Dim hatched As Boolean = PolygonS.Exists(AddressOf isHatch)
         Dim cuts As New List(Of PointF())
         For Each outline In PolygonS
             Dim ppts() As System.Drawing.Point = traceOutline.StringOutline2Polygon(outline)
@@ -29,6 +26,12 @@ Partial Public Class Form1
         Next
         WriteVectorGCode("( Trace2Gcode for Grbl )", cuts, AdjustedImage.Width * Resolution, AdjustedImage.Height * Resolution, ToolStripMenuItem1.Checked)
     End Sub
+
+    ' Only a hatch segment has exactly 4 points and ends in the 0,0 padding; a traced outline has at least 4
+    ' corners and repeats its first point.
+    Function isHatch(ByVal s As String) As Boolean
+        Return s.EndsWith("0,0;0,0;") AndAlso s.Split(";"c).Length = 5
+    End Function
 
     ''' <summary>
     ''' Writes FileLines as a vector program in the style of DXF2GCode from paths in millimetres on a work of
