@@ -197,6 +197,13 @@ Public Class SketchTests
             Assert.Equal(1.0F, Run(Function() F1.gFlip(2)))
             Assert.Equal(New RectangleF(10, 20, 30, 40), Run(Function() F1.gPath(1).GetBounds(New Matrix(1.0F / F1.gMagX, 0, 0, 1.0F / F1.gMagY, 0, 0))))
             Assert.Equal(New Size(100 * Run(Function() F1.gMagX), 80 * Run(Function() F1.gMagY)), Run(Function() F1.PBOriginal.Image.Size))
+            ' One blank line too many: the file is refused and leaves an empty sketch, which the mouse can draw on.
+            File.AppendAllText(f, vbCrLf)
+            Answer("Yes", f)
+            Run(Sub() F1.OpenSketch.PerformClick())
+            Assert.EndsWith("Invalid file.", Boxes.Last)
+            Mouse("Move", 10, 10, MouseButtons.None)
+            Assert.Equal({"X/,0/,0/,0/,0/,0/,0/,0"}, Defs())
         Finally
             LeaveSketch()
         End Try
@@ -361,6 +368,15 @@ Public Class SketchTests
             Dim rows = g.Where(Function(l) l.Contains(" S900") AndAlso l.Contains(" Y")).Select(Function(l) Val(l.Substring(l.IndexOf(" Y") + 2))).Distinct.ToList
             Assert.InRange(rows.Count, 10, 11)
             Assert.All(rows, Sub(y) Assert.InRange(y, 59, 70))
+            ' Chosen only after the sketch is drawn and generated, Filled gives the same program at Control Laser.
+            RectangleSketch()
+            Generate()
+            Run(Sub()
+                    F1.SketchFilledToolStripMenuItem.PerformClick()
+                    F1.ControlLaserToolStripMenuItem.PerformClick()
+                    ValleRio.My.MyProject.Forms.Form3.Close()
+                End Sub)
+            Assert.Equal(g, Run(Function() F1.FileLines))
         Finally
             Run(Sub() F1.SketchFilledToolStripMenuItem.Checked = False)
             LeaveSketch()

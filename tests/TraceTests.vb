@@ -37,6 +37,15 @@ Public Class TraceTests
         Assert.Equal(2, shp.Count)
         Assert.Equal({"2..8 x 2..8", "3.5..6.5 x 3.5..6.5"}, shp.Select(Function(s) Bounds(s)).OrderBy(Function(b) b.Length))
         Assert.All(shp, Sub(s) Assert.Equal(s.First, s.Last))
+        ' Hatched, the rows through the hole (3.5..6.5 mm) stop at it: none crosses its middle.
+        Prepare(Ring())
+        Run(Sub()
+                F1.SketchPseudoFilledToolStripMenuItem.Checked = True
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+            End Sub)
+        Dim rows = Shapes().Where(Function(s) s.Count = 2 AndAlso Val(s(0).Split(","c)(1)) > 3.5 AndAlso Val(s(0).Split(","c)(1)) < 6.5).ToList
+        Assert.NotEmpty(rows)
+        Assert.DoesNotContain(rows, Function(s) Math.Min(Val(s(0)), Val(s(1))) < 5 AndAlso Math.Max(Val(s(0)), Val(s(1))) > 5)
     End Sub
 
     ' A manual trace click gives the innermost outline around the clicked pixel: on the ring its outer
@@ -81,6 +90,16 @@ Public Class TraceTests
             End Sub)
         Assert.Equal("2..6 x 4..8", Bounds(Shapes()(0)))
         Assert.Equal(5, Shapes.Count)
+        ' Ticked only after the trace, Sketch (Hatch) gives the same program at Control Laser.
+        Dim before = Run(Function() New List(Of String)(F1.FileLines))
+        Prepare(Picture(100, 100, Sub(g) g.FillRectangle(Brushes.Black, 20, 20, 40, 40)))
+        Run(Sub()
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+                F1.SketchPseudoFilledToolStripMenuItem.PerformClick()
+                F1.ControlLaserToolStripMenuItem.PerformClick()
+                ValleRio.My.MyProject.Forms.Form3.Close()
+            End Sub)
+        Assert.Equal(before, Run(Function() F1.FileLines))
     End Sub
 
     ' A picture with a white background, drawn by the test.
