@@ -195,7 +195,9 @@ Public Class MenuTests
         Dim frame = OneLineGCode(Function() F1.ToolStripMenuItem1)
         Assert.Contains(frame, Function(l) l.StartsWith("G01 X0 Y0 F"))
         Dim corner = Run(Function() F1.CornerStartPointToolStripMenuItem.Checked)
-        Dim centre = OneLineGCode(Function() F1.CenterOriginToolStripMenuItem, Function() If(corner, F1.CornerStartPointToolStripMenuItem, F1.CenterOriginToolStripMenuItem))
+        Dim centre = OneLineGCode(Function() F1.CenterOriginToolStripMenuItem, Function() F1.CornerStartPointToolStripMenuItem)
+        ' A click never unticks Center or Corner, so the start point goes back by hand.
+        Run(Sub() F1.CornerStartPointToolStripMenuItem.Checked = corner)
         Assert.Contains("( Start Point: Center  )", centre)
         Assert.Contains("G92X5Y0", centre)
     End Sub
