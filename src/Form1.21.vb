@@ -190,8 +190,6 @@ Partial Public Class Form1
         If AdjustedImage Is Nothing Then Exit Sub
 
         adjustimage()
-        AdjustedImage = imgDither(AdjustedImage)
-        PBOriginal.Image = AdjustedImage
     End Sub
 
     ''' <summary>
@@ -225,11 +223,10 @@ Partial Public Class Form1
     Private Sub AdjustmentsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AdjustmentsToolStripMenuItem.Click, AdjustImageToolStripMenuItem.Click
         If TraceMode Or AdjustedImage Is Nothing Then Exit Sub
 
-        ' The sliders adjust the picture live through adjustimage, which does not dither.
+        ' The sliders adjust the picture live through adjustimage, which dithers in Dithered mode.
         Form2.Text = "Adjust Image"
         Form2.ShowDialog(Me)
         LinesGenerated = False
-        If DitheredToolStripMenuItem.Checked Then dither()
     End Sub
 
     ''' <summary>

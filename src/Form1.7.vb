@@ -57,6 +57,7 @@ Partial Public Class Form1
 
 
             AdjustedImage = imgBalance(OriginalImage, bvalue, cvalue, gvalue)
+            AdjustedImage = imgDither(AdjustedImage)
 
         Else
 

@@ -179,6 +179,15 @@ Public Class ImageTests
         Assert.All(s.Where(Function(v) v <> 0), Sub(v) Assert.InRange(v, 10, 200))
         Assert.Contains(10, s)
         Assert.Contains(200, s)
+        ' Dithered stays dithered through the Generate G-Code box: the grey band burns in many short runs.
+        Answer("Yes")
+        Run(Sub()
+                F1.SilentModeToolStripMenuItem.Checked = False
+                F1.DitheredToolStripMenuItem.PerformClick()
+                F1.ControlLaserToolStripMenuItem.PerformClick()
+            End Sub)
+        Run(Sub() ValleRio.My.MyProject.Forms.Form3.Close())
+        Assert.InRange(Run(Function() F1.FileLines.Where(Function(l) l.EndsWith(" S10")).Count), 40, 200)
     End Sub
 
     ' J10: File > Clear drops the picture, the drawing, the sketch and the lines, and leaves every mode.
