@@ -101,6 +101,12 @@ Partial Public Class Form1
         SetPasses(CustomToolStripMenuItem, CustomPasses())
     End Sub
 
+    ' Mono leaves the keyboard with a menu's text box after its menu has closed, and the next Alt key then
+    ' ends the program; the form takes the keyboard back.
+    Private Sub MenuTextBox_DropDownClosed(sender As Object, e As EventArgs) Handles MultiPassToolStripMenuItem.DropDownClosed, CoolDownDelaysecsToolStripMenuItem.DropDownClosed, UseAbsoluteToolStripMenuItem.DropDownClosed, VectorFeedRateToolStripMenuItem.DropDownClosed, CustomSpacingToolStripMenuItem.DropDownClosed
+        Me.Focus()
+    End Sub
+
     Private Sub ToolStripTextBox1_LostFocus(sender As Object, e As EventArgs) Handles ToolStripTextBox1.LostFocus
         Dim n As Integer = CustomPasses()
         If CustomToolStripMenuItem.Checked Then SetPasses(CustomToolStripMenuItem, n)

@@ -224,6 +224,17 @@ Public Class MenuTests
                     F1.CustomToolStripMenuItem.PerformClick()
                 End Sub)
             Assert.Equal("Custom|1|True|2", state())
+            ' When the menu of a box closes, the form takes the keyboard back: Mono's menu keys fail elsewhere.
+            For Each box In {F1.ToolStripTextBox1, F1.ToolStripTextBox2, F1.AbsCPA, F1.VFRPercentage, F1.hatchcustomspacingvalue}
+                Run(Sub()
+                        CType(box.OwnerItem, ToolStripMenuItem).ShowDropDown()
+                        box.Focus()
+                        CType(box.OwnerItem, ToolStripMenuItem).HideDropDown()
+                    End Sub)
+                Assert.True(Run(Function() F1.ContainsFocus), box.Name)
+                ' The box goes without a handle again, as before: Mono's exit-time finalizer fails on one that has one.
+                Run(Sub() CallPrivate(box.Control, "DestroyHandle"))
+            Next
             Run(Sub()
                     F1.ToolStripTextBox1.Text = "0"
                     CallPrivate(F1.ToolStripTextBox1, "OnLostFocus", EventArgs.Empty)
