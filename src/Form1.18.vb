@@ -239,7 +239,8 @@ Partial Public Class Form1
     End Sub
     Private Sub YouTubeChannelToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles YouTubeChannelToolStripMenuItem.Click
         Dim uri = "https://video.example/channel"
-        Process.Start(uri)
+        ' Mono on Linux opens no URL itself; the desktop's xdg-open does.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", uri) Else Process.Start(uri)
     End Sub
 
     Private Sub AutomaticToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AutomaticToolStripMenuItem.Click

@@ -257,7 +257,8 @@ Public Class Form2
         ' where GetIDs has already set every hardware field, to "FAILED" if needed.
         Dim mystring As String = "http://www.paypal.com/cgi-bin/webscr?item_number=" & UserTB.Text.ToString & "&on0=pid&os0=" & hardwarePID.ToString & "&on1=cid&os1=" & hardwareCID.ToString & _
                                 "&on2=dsn&os2=" & hardwareDSN.ToString & " &on3=hid&os3=" & hardwareHID.ToString & "&cmd=_s-xclick&hosted_button_id=YOUR_BUTTON_ID"
-        Process.Start(mystring)
+        ' Mono on Linux opens no URL itself; xdg-open gets it as one argument (it holds a space).
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Process.Start("xdg-open", """" & mystring & """") Else Process.Start(mystring)
         Me.Close()
     End Sub
     Private Sub Button10_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button10.Click

@@ -162,6 +162,7 @@ Public Class MenuTests
         IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & viewer & ".txt""" & vbLf)
         Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Dim searchPath = Environment.GetEnvironmentVariable("PATH")
         Try
             Run(Sub() F1.ManualToolStripMenuItem.PerformClick())
             Dim until = DateTime.Now.AddSeconds(10)
@@ -169,8 +170,27 @@ Public Class MenuTests
                 Threading.Thread.Sleep(100)
             End While
             Assert.Equal(Path.Combine(Folder, "resources", "ValleRio.chm"), IO.File.ReadAllText(viewer & ".txt").Trim)
+
+            ' The YouTube link and the Register panel's PayPal button hand their link to xdg-open, whole.
+            IO.File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & viewer & ".url""" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", dir & ":" & searchPath)
+            Answer(New Action(Of Form)(Sub(f) CType(f, ValleRio.Form2).Button9.PerformClick()))
+            Run(Sub()
+                    F1.YouTubeChannelToolStripMenuItem.PerformClick()
+                    F1.RegisterToolStripMenuItem.PerformClick()
+                End Sub)
+            until = DateTime.Now.AddSeconds(10)
+            While (Not IO.File.Exists(viewer & ".url") OrElse IO.File.ReadAllLines(viewer & ".url").Length < 2) AndAlso DateTime.Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Dim urls = IO.File.ReadAllLines(viewer & ".url")
+            Assert.Contains("https://video.example/channel", urls)
+            Assert.Contains(urls, Function(u) u.StartsWith("http://www.paypal.com/cgi-bin/webscr?item_number=") AndAlso u.EndsWith("YOUR_BUTTON_ID"))
+            Assert.True(Run(Function() F1.Enabled AndAlso F1.MenuStrip1.Enabled))
         Finally
             Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+            Environment.SetEnvironmentVariable("PATH", searchPath)
         End Try
     End Sub
 
