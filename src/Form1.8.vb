@@ -745,6 +745,7 @@ Partial Public Class Form1
             ' Settings are reset before LoadSettings so the form shows the defaults.
             My.Settings.Reset()
             LoadSettings()
+            UpdateImage()
         End If
     End Sub
 

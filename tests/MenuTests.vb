@@ -100,6 +100,11 @@ Public Class MenuTests
             Assert.Equal(New Object() {1234.0, 4321.0, 987.0, 5, 777, 0.25}, New Object() {s.setfeed, s.setfeed2, s.setfeed3, s.setminpwr, s.setmaxpwr, s.setres})
             Assert.Equal({"1234" & vbCrLf & "987", "5" & vbCrLf & "777", "0.25"}, Run(Function() {F1.FLabel.Text, F1.PLabel.Text, F1.OLabel.Text}))
             Assert.False(Run(Function() F1.LinesGenerated))
+            ' Help > Restore Defaults shows the default values in the labels too.
+            Answer("Yes")
+            Run(Sub() F1.ResetDefaultsToolStripMenuItem.PerformClick())
+            Assert.Equal(Run(Function() {F1.FeedRate & vbCrLf & F1.FeedRate3, F1.LaserMin & vbCrLf & F1.LaserMax, F1.Resolution.ToString}), Run(Function() {F1.FLabel.Text, F1.PLabel.Text, F1.OLabel.Text}))
+            Assert.NotEqual("0.25", Run(Function() F1.OLabel.Text))
         Finally
             If before Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllBytes(file, before)
             s.setfeed = stored(0) : s.setfeed2 = stored(1) : s.setfeed3 = stored(2) : s.setminpwr = stored(3) : s.setmaxpwr = stored(4) : s.setres = stored(5)
