@@ -11,6 +11,7 @@ Partial Public Class Form1
     ''' and the adjusted picture at one pixel per scan line in the current mode.
     ''' </summary>
     Sub OpenImage()
+        Dim shown As String = OpenFileDialog1.FileName
         If loadsamples = 1 Then
             loadsamples = 0
             OpenFileDialog1.FileName = Path.Combine(Application.StartupPath, "resources", "Greyscale.png")
@@ -25,6 +26,7 @@ Partial Public Class Form1
                 LoadedImage = New Bitmap(b)
             End Using
         Catch ex As Exception
+            OpenFileDialog1.FileName = shown
             MessageBox.Show("Invalid format.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try

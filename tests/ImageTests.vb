@@ -55,6 +55,13 @@ Public Class ImageTests
         Dim b = Adjusted()
         Assert.True(IsBlack(b, 2, 2))
         Assert.False(IsBlack(b, 30, 10))
+        ' A refused file leaves the picture shown, under its own name.
+        Dim fake = Path.Combine(TempDir(), "fake.bmp")
+        IO.File.WriteAllText(fake, "not a picture")
+        Answer(fake)
+        Run(Sub() F1.OpenToolStripMenuItem.PerformClick())
+        Run(Sub() F1.UpdateImage())
+        Assert.Equal("40px X 30px  (pic)", Run(Function() F1.ImageLabel.Text))
         ' The shipped sample opens from Help > Samples.
         Run(Sub() F1.GreyscaleImageToolStripMenuItem.PerformClick())
         Assert.StartsWith("120px X 90px", Run(Function() F1.ImageLabel.Text))
