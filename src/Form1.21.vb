@@ -11,6 +11,7 @@ Partial Public Class Form1
     ''' and the adjusted picture at one pixel per scan line in the current mode.
     ''' </summary>
     Sub OpenImage()
+        Dim shown As String = OpenFileDialog1.FileName
         If loadsamples = 1 Then
             loadsamples = 0
             OpenFileDialog1.FileName = Path.Combine(Application.StartupPath, "resources", "Greyscale.png")
@@ -25,6 +26,7 @@ Partial Public Class Form1
                 LoadedImage = New Bitmap(b)
             End Using
         Catch ex As Exception
+            OpenFileDialog1.FileName = shown
             MessageBox.Show("Invalid format.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
@@ -190,8 +192,6 @@ Partial Public Class Form1
         If AdjustedImage Is Nothing Then Exit Sub
 
         adjustimage()
-        AdjustedImage = imgDither(AdjustedImage)
-        PBOriginal.Image = AdjustedImage
     End Sub
 
     ''' <summary>
@@ -225,11 +225,10 @@ Partial Public Class Form1
     Private Sub AdjustmentsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AdjustmentsToolStripMenuItem.Click, AdjustImageToolStripMenuItem.Click
         If TraceMode Or AdjustedImage Is Nothing Then Exit Sub
 
-        ' The sliders adjust the picture live through adjustimage, which does not dither.
+        ' The sliders adjust the picture live through adjustimage, which dithers in Dithered mode.
         Form2.Text = "Adjust Image"
         Form2.ShowDialog(Me)
         LinesGenerated = False
-        If DitheredToolStripMenuItem.Checked Then dither()
     End Sub
 
     ''' <summary>

@@ -55,6 +55,13 @@ Public Class ImageTests
         Dim b = Adjusted()
         Assert.True(IsBlack(b, 2, 2))
         Assert.False(IsBlack(b, 30, 10))
+        ' A refused file leaves the picture shown, under its own name.
+        Dim fake = Path.Combine(TempDir(), "fake.bmp")
+        IO.File.WriteAllText(fake, "not a picture")
+        Answer(fake)
+        Run(Sub() F1.OpenToolStripMenuItem.PerformClick())
+        Run(Sub() F1.UpdateImage())
+        Assert.Equal("40px X 30px  (pic)", Run(Function() F1.ImageLabel.Text))
         ' The shipped sample opens from Help > Samples.
         Run(Sub() F1.GreyscaleImageToolStripMenuItem.PerformClick())
         Assert.StartsWith("120px X 90px", Run(Function() F1.ImageLabel.Text))
@@ -179,6 +186,15 @@ Public Class ImageTests
         Assert.All(s.Where(Function(v) v <> 0), Sub(v) Assert.InRange(v, 10, 200))
         Assert.Contains(10, s)
         Assert.Contains(200, s)
+        ' Dithered stays dithered through the Generate G-Code box: the grey band burns in many short runs.
+        Answer("Yes")
+        Run(Sub()
+                F1.SilentModeToolStripMenuItem.Checked = False
+                F1.DitheredToolStripMenuItem.PerformClick()
+                F1.ControlLaserToolStripMenuItem.PerformClick()
+            End Sub)
+        Run(Sub() ValleRio.My.MyProject.Forms.Form3.Close())
+        Assert.InRange(Run(Function() F1.FileLines.Where(Function(l) l.EndsWith(" S10")).Count), 40, 200)
     End Sub
 
     ' J10: File > Clear drops the picture, the drawing, the sketch and the lines, and leaves every mode.

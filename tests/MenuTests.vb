@@ -88,6 +88,11 @@ Public Class MenuTests
             Assert.Equal(New Object() {1234.0, 4321.0, 987.0, 5, 777, 0.25}, New Object() {s.setfeed, s.setfeed2, s.setfeed3, s.setminpwr, s.setmaxpwr, s.setres})
             Assert.Equal({"1234" & vbCrLf & "987", "5" & vbCrLf & "777", "0.25"}, Run(Function() {F1.FLabel.Text, F1.PLabel.Text, F1.OLabel.Text}))
             Assert.False(Run(Function() F1.LinesGenerated))
+            ' Help > Restore Defaults shows the default values in the labels too.
+            Answer("Yes")
+            Run(Sub() F1.ResetDefaultsToolStripMenuItem.PerformClick())
+            Assert.Equal(Run(Function() {F1.FeedRate & vbCrLf & F1.FeedRate3, F1.LaserMin & vbCrLf & F1.LaserMax, F1.Resolution.ToString}), Run(Function() {F1.FLabel.Text, F1.PLabel.Text, F1.OLabel.Text}))
+            Assert.NotEqual("0.25", Run(Function() F1.OLabel.Text))
         Finally
             If before Is Nothing Then IO.File.Delete(file) Else IO.File.WriteAllBytes(file, before)
             s.setfeed = stored(0) : s.setfeed2 = stored(1) : s.setfeed3 = stored(2) : s.setminpwr = stored(3) : s.setmaxpwr = stored(4) : s.setres = stored(5)
@@ -150,6 +155,7 @@ Public Class MenuTests
         IO.File.WriteAllText(viewer, "#!/bin/sh" & vbLf & "echo ""$@"" > """ & viewer & ".txt""" & vbLf)
         Process.Start("chmod", "+x " & viewer).WaitForExit()
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", viewer)
+        Dim searchPath = Environment.GetEnvironmentVariable("PATH")
         Try
             Run(Sub() F1.ManualToolStripMenuItem.PerformClick())
             Dim until = DateTime.Now.AddSeconds(10)
@@ -157,8 +163,27 @@ Public Class MenuTests
                 Threading.Thread.Sleep(100)
             End While
             Assert.Equal(Path.Combine(Folder, "resources", "ValleRio.chm"), IO.File.ReadAllText(viewer & ".txt").Trim)
+
+            ' The YouTube link and the Register panel's PayPal button hand their link to xdg-open, whole.
+            IO.File.WriteAllText(Path.Combine(dir, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> """ & viewer & ".url""" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(dir, "xdg-open")).WaitForExit()
+            Environment.SetEnvironmentVariable("PATH", dir & ":" & searchPath)
+            Answer(New Action(Of Form)(Sub(f) CType(f, ValleRio.Form2).Button9.PerformClick()))
+            Run(Sub()
+                    F1.YouTubeChannelToolStripMenuItem.PerformClick()
+                    F1.RegisterToolStripMenuItem.PerformClick()
+                End Sub)
+            until = DateTime.Now.AddSeconds(10)
+            While (Not IO.File.Exists(viewer & ".url") OrElse IO.File.ReadAllLines(viewer & ".url").Length < 2) AndAlso DateTime.Now < until
+                Threading.Thread.Sleep(100)
+            End While
+            Dim urls = IO.File.ReadAllLines(viewer & ".url")
+            Assert.Contains("https://video.example/channel", urls)
+            Assert.Contains(urls, Function(u) u.StartsWith("http://www.paypal.com/cgi-bin/webscr?item_number=") AndAlso u.EndsWith("YOUR_BUTTON_ID"))
+            Assert.True(Run(Function() F1.Enabled AndAlso F1.MenuStrip1.Enabled))
         Finally
             Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+            Environment.SetEnvironmentVariable("PATH", searchPath)
         End Try
     End Sub
 
@@ -214,6 +239,17 @@ Public Class MenuTests
                     F1.CustomToolStripMenuItem.PerformClick()
                 End Sub)
             Assert.Equal("Custom|1|True|2", state())
+            ' When the menu of a box closes, the form takes the keyboard back: Mono's menu keys fail elsewhere.
+            For Each box In {F1.ToolStripTextBox1, F1.ToolStripTextBox2, F1.AbsCPA, F1.VFRPercentage, F1.hatchcustomspacingvalue}
+                Run(Sub()
+                        CType(box.OwnerItem, ToolStripMenuItem).ShowDropDown()
+                        box.Focus()
+                        CType(box.OwnerItem, ToolStripMenuItem).HideDropDown()
+                    End Sub)
+                Assert.True(Run(Function() F1.ContainsFocus), box.Name)
+                ' The box goes without a handle again, as before: Mono's exit-time finalizer fails on one that has one.
+                Run(Sub() CallPrivate(box.Control, "DestroyHandle"))
+            Next
             Run(Sub()
                     F1.ToolStripTextBox1.Text = "0"
                     CallPrivate(F1.ToolStripTextBox1, "OnLostFocus", EventArgs.Empty)
