@@ -74,7 +74,8 @@ Partial Public Class Form1
             drawDXF()
         Else
             ' The traced result is shown only outside trace mode, as on MouseUp.
-            Dim img As Bitmap = If(ImageTraced AndAlso Not TraceMode, TracedImage, AdjustedImage)
+            Dim img As Bitmap = AdjustedImage
+            If ImageTraced AndAlso Not TraceMode Then img = TracedImage
             If img Is Nothing Then Exit Sub
             OutputLabel.Text = OutputW.ToString("0.0") + "mm X " + OutputH.ToString("0.0") + "mm"
             ImageLabel.Text = OriginalImage.Width & "px X " & OriginalImage.Height & "px  (" & Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName) & ")"
@@ -95,30 +96,36 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Copies img to a new 32-bit bitmap and lets f work on its pixels, 4 bytes each (B, G, R, A, row after
-    ''' row with no padding); the source is untouched. The pixels are worked here because libgdiplus
-    ''' wraps colour-matrix results below 0 around to white instead of clipping them.
+    ''' The pixels of a 32-bit bitmap, 4 bytes each (B, G, R, A, row after row with no padding); imgSetBytes
+    ''' puts them back. The image functions below work on a copy's pixels, so the source is untouched: the
+    ''' pixels are worked here because libgdiplus wraps colour-matrix results below 0 around to white instead
+    ''' of clipping them.
     ''' </summary>
-    Private Function imgBytes(ByVal img As Bitmap, ByVal f As Action(Of Byte())) As Bitmap
-        Dim result As New Bitmap(img)
-        Dim data As BitmapData = result.LockBits(New Rectangle(0, 0, result.Width, result.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
-        Dim px(data.Stride * result.Height - 1) As Byte
+    Private Function imgGetBytes(ByVal bmp As Bitmap) As Byte()
+        Dim data As BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), ImageLockMode.ReadOnly, PixelFormat.Format32bppArgb)
+        Dim px(data.Stride * bmp.Height - 1) As Byte
         Marshal.Copy(data.Scan0, px, 0, px.Length)
-        f(px)
-        Marshal.Copy(px, 0, data.Scan0, px.Length)
-        result.UnlockBits(data)
-        Return result
+        bmp.UnlockBits(data)
+        Return px
     End Function
+
+    Private Sub imgSetBytes(ByVal bmp As Bitmap, ByVal px As Byte())
+        Dim data As BitmapData = bmp.LockBits(New Rectangle(0, 0, bmp.Width, bmp.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
+        Marshal.Copy(px, 0, data.Scan0, px.Length)
+        bmp.UnlockBits(data)
+    End Sub
 
     ''' <summary>
     ''' Maps each colour channel through a table of 256 levels; alpha is kept.
     ''' </summary>
     Private Function imgLevels(ByVal img As Bitmap, ByVal lut As Byte()) As Bitmap
-        Return imgBytes(img, Sub(px)
-                                 For i As Integer = 0 To px.Length - 1
-                                     If i Mod 4 <> 3 Then px(i) = lut(px(i))
-                                 Next
-                             End Sub)
+        Dim result As New Bitmap(img)
+        Dim px() As Byte = imgGetBytes(result)
+        For i As Integer = 0 To px.Length - 1
+            If i Mod 4 <> 3 Then px(i) = lut(px(i))
+        Next
+        imgSetBytes(result, px)
+        Return result
     End Function
 
     ''' <summary>
@@ -139,12 +146,14 @@ Partial Public Class Form1
     ''' Luminance grey, 0.299 R + 0.587 G + 0.114 B in every channel; alpha is kept (A = 0 is blank).
     ''' </summary>
     Function imgGrayscale(ByVal img As Bitmap) As Bitmap
-        Return imgBytes(img, Sub(px)
-                                 For i As Integer = 0 To px.Length - 1 Step 4
-                                     Dim v As Byte = CByte(0.114 * px(i) + 0.587 * px(i + 1) + 0.299 * px(i + 2))
-                                     px(i) = v : px(i + 1) = v : px(i + 2) = v
-                                 Next
-                             End Sub)
+        Dim result As New Bitmap(img)
+        Dim px() As Byte = imgGetBytes(result)
+        For i As Integer = 0 To px.Length - 1 Step 4
+            Dim v As Byte = CByte(0.114 * px(i) + 0.587 * px(i + 1) + 0.299 * px(i + 2))
+            px(i) = v : px(i + 1) = v : px(i + 2) = v
+        Next
+        imgSetBytes(result, px)
+        Return result
     End Function
 
     ''' <summary>
@@ -153,24 +162,27 @@ Partial Public Class Form1
     ''' </summary>
     Function imgDither(ByVal img As Bitmap) As Bitmap
         Dim w As Integer = img.Width, n As Integer = img.Width * img.Height
-        Return imgBytes(img, Sub(px)
-                                 Dim v(n - 1) As Single
-                                 For i As Integer = 0 To n - 1
-                                     v(i) = px(i * 4 + 2)
-                                 Next
-                                 For i As Integer = 0 To n - 1
-                                     Dim x As Integer = i Mod w
-                                     Dim o As Byte = If(v(i) >= Threshold * 255, 255, 0)
-                                     Dim e As Single = v(i) - o
-                                     px(i * 4) = o : px(i * 4 + 1) = o : px(i * 4 + 2) = o
-                                     If x < w - 1 Then v(i + 1) += e * 7 / 16
-                                     If i + w < n Then
-                                         If x > 0 Then v(i + w - 1) += e * 3 / 16
-                                         v(i + w) += e * 5 / 16
-                                         If x < w - 1 Then v(i + w + 1) += e / 16
-                                     End If
-                                 Next
-                             End Sub)
+        Dim result As New Bitmap(img)
+        Dim px() As Byte = imgGetBytes(result)
+        Dim v(n - 1) As Single
+        For i As Integer = 0 To n - 1
+            v(i) = px(i * 4 + 2)
+        Next
+        For i As Integer = 0 To n - 1
+            Dim x As Integer = i Mod w
+            Dim o As Byte = 0
+            If v(i) >= Threshold * 255 Then o = 255
+            Dim e As Single = v(i) - o
+            px(i * 4) = o : px(i * 4 + 1) = o : px(i * 4 + 2) = o
+            If x < w - 1 Then v(i + 1) += e * 7 / 16
+            If i + w < n Then
+                If x > 0 Then v(i + w - 1) += e * 3 / 16
+                v(i + w) += e * 5 / 16
+                If x < w - 1 Then v(i + w + 1) += e / 16
+            End If
+        Next
+        imgSetBytes(result, px)
+        Return result
     End Function
 
     ''' <summary>
@@ -248,7 +260,11 @@ Partial Public Class Form1
             ' libgdiplus ignores a flip that comes with no turn, so the mirror is made as a transpose
             ' (Rotate90FlipX) followed by a quarter turn.
             LoadedImage.RotateFlip(RotateFlipType.Rotate90FlipX)
-            LoadedImage.RotateFlip(If(rf = RotateFlipType.RotateNoneFlipX, RotateFlipType.Rotate90FlipNone, RotateFlipType.Rotate270FlipNone))
+            If rf = RotateFlipType.RotateNoneFlipX Then
+                LoadedImage.RotateFlip(RotateFlipType.Rotate90FlipNone)
+            Else
+                LoadedImage.RotateFlip(RotateFlipType.Rotate270FlipNone)
+            End If
         End If
         imagesized()
     End Sub
