@@ -18,7 +18,10 @@ Partial Public Class Form1
         Else
             OpenFileDialog1.Filter = "Image files|*.jpg;*.bmp|All files (*.*)|*.*"
             OpenFileDialog1.FileName = ""
-            If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+            If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
+                OpenFileDialog1.FileName = shown
+                Exit Sub
+            End If
         End If
         Try
             ' A copy, so the file is not kept open while the picture is in use.
