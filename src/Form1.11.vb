@@ -34,7 +34,7 @@ Partial Public Class Form1
             ' angbase and angdir stay 0 when the header lacks them.
             Dim angbase%, angdir%
             Dim bulgeincludedangle!, bulgelinelength!, bulgeradius!, bulgestartdegree!, bulgestopdegree!
-            Dim bulgeclockwise, drawcurve, bulgeexists, splinefit, polylineclosed, polylineclosure As Boolean
+            Dim bulgeclockwise, drawcurve, bulgeexists, splinefit, polylineclosed, polylineclosure, invertex As Boolean
             Dim lastX!, lastY!, last3dX!, last3dY!, pathstartx!, pathstarty!
             Dim viewportdrawx!, viewportdrawy!, viewportdrawxrot!, viewportdrawxoffset!, textingmirror!
             Dim textelementsincluded, complexentitiesincluded As Boolean
@@ -144,9 +144,11 @@ Partial Public Class Form1
                     ' Inside a POLYLINE each VERTEX starts with group code 0. Relabelling that
                     ' code to 100 keeps the vertex from ending the polyline, so vertices keep
                     ' chaining until the next non-VERTEX code 0 flushes the entity. For the same
-                    ' reason the bulge is not reset between vertices.
+                    ' reason the bulge is not reset between vertices. From the first VERTEX on,
+                    ' code 70 is a vertex flag, not the polyline's closed flag.
                     If value = "VERTEX" AndAlso ViewPortMode = 7 Then
                         j = 100
+                        invertex = True
                     End If
                     ' Group code 0 starts a new entity, so the pending one is finished first:
                     ' polyline closure for modes 2 and 7, path flattening for modes 3 to 6. Only
@@ -284,6 +286,7 @@ Partial Public Class Form1
                                     mat.RotateAt(viewportdrawxrot, New PointF(currentviewportx, currentviewporty))
                                 End If
                             ElseIf ViewPortMode = 6 Then
+                                drawfont.Dispose()
                                 Try
                                     ' An inline "\f" font name wins over the style table;
                                     ' otherwise the code 7 style name is looked up in vpn. A
@@ -455,6 +458,7 @@ Partial Public Class Form1
                         ' leak into the next.
                         bulge = 0
                         polylineclosed = False
+                        invertex = False
                         possibleclosureX = -999999
                         possibleclosureY = -999999
                     End If
@@ -609,7 +613,7 @@ Partial Public Class Form1
                             bulgeexists = True
                             bulge = CSng(Val(value))
                         End If
-                        If j = 70 Then
+                        If j = 70 AndAlso Not invertex Then
                             If Val(value) Mod 2 = 1 Then
                                 polylineclosed = True
                             Else

@@ -103,6 +103,8 @@ Partial Public Class Form1
             End If
             g1.DrawLine(P1, lx1, ly1, lx2, ly2)
         Next
+        g1.Dispose()
+        P1.Dispose()
 
         ' DXF Y grows upward and bitmap Y grows downward, so the finished image is flipped
         ' vertically. libgdiplus ignores a flip that comes with no turn, so it is made as a

@@ -153,7 +153,8 @@ Partial Public Class Form1
                 Exit Sub
             End Try
 
-            ' If either minimum is negative, or relocation applies, both axes are shifted so the
+            ' If either minimum is negative, or relocation applies (never to a sketch template,
+            ' whose drawing keeps its place on the sketch), both axes are shifted so the
             ' smallest x and y become 0. The bounds are then scaled like every point. For example,
             ' minx -400 gives xoffset 400, and maxx 3600 becomes (3600+400)/40 = 100.
             If xoffset < 0 Or yoffset < 0 Then
@@ -165,7 +166,7 @@ Partial Public Class Form1
                 minx = (minx + xoffset) / 40
                 miny = (miny + yoffset) / 40
 
-            ElseIf RelocateOriginToolStripMenuItem.Checked = True AndAlso matchdxf2sketch = False Then
+            ElseIf RelocateOriginToolStripMenuItem.Checked = True AndAlso Strings.Left(fileReader(0), 17) <> "ValleRio Template" Then
 
                 xoffset = -xoffset
                 yoffset = -yoffset

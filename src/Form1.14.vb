@@ -15,9 +15,8 @@ Partial Public Class Form1
         Dim apermode As Integer = 0
         Dim metric As Boolean = False
         Dim rectmode As Integer = 1
-        ' These are Integer, so every size assigned to them is rounded to a whole number.
-        Dim aperx As Integer = 1
-        Dim apery As Integer = 1
+        Dim aperx As Single = 1
+        Dim apery As Single = 1
         Dim need_jog As Boolean = False
         Dim interpolateD As Integer = 2
         Dim TempX As Integer = 0
@@ -99,9 +98,9 @@ Partial Public Class Form1
                     ' from the file itself. Units come from %MOMM alone. The first % line
                     ' unchecks the metric menu, so inch is the default.
                     metric = True
-                    ' Passes two and three start after the last % line, so drawing commands
-                    ' that come before a later % line are never read.
-                    cmdstart = linecount + 1
+                    ' Passes two and three start after the leading run of % lines and skip
+                    ' the % lines placed between drawing commands.
+                    If cmdstart = linecount Then cmdstart = linecount + 1
 
                     If Strings.Left(GerberLines(linecount), 3) = "%FS" Then
                         ipos = GerberLines(linecount).IndexOf("X")
@@ -122,12 +121,6 @@ Partial Public Class Form1
 
                     If Strings.Left(GerberLines(linecount), 5) = "%MOMM" Then
                         GBRMetricUnitsToolStripMenuItem.Checked = True
-                    End If
-
-                    ' Clear polarity swaps foreground and background for the whole image, not
-                    ' just for the commands after this line.
-                    If Strings.Left(GerberLines(linecount), 4) = "%LPC" Then
-                        lpc = True
                     End If
 
                     If Strings.Left(GerberLines(linecount), 4) = "%ADD" Then
@@ -209,10 +202,12 @@ Partial Public Class Form1
             End If
 
             Dim ForeColor As Color = Nothing
-            ' Clear polarity draws white on a black background.
+            ' Dark polarity draws black on white; %LPC and %LPD in the drawing pass switch it
+            ' for the objects that follow.
             If lpc = False Then ForeColor = Color.Black Else ForeColor = Color.White
 
             For linecount As Integer = cmdstart To GerberLines.Length - 1
+                If Strings.Left(GerberLines(linecount), 1) = "%" Then Continue For
                 cpos = GerberLines(linecount).IndexOf("D")
                 If cpos > -1 Then
                     AD = getvalue(GerberLines(linecount), cpos + 1)
@@ -335,6 +330,11 @@ Partial Public Class Form1
 
             For linecount As Integer = cmdstart To GerberLines.Length - 1
 
+                ' Clear polarity draws the following objects in the background colour.
+                If Strings.Left(GerberLines(linecount), 4) = "%LPC" Then ForeColor = Color.White
+                If Strings.Left(GerberLines(linecount), 4) = "%LPD" Then ForeColor = Color.Black
+                If Strings.Left(GerberLines(linecount), 1) = "%" Then Continue For
+
                 cpos = GerberLines(linecount).IndexOf("M")
                 If cpos > -1 Then
                     AD = getvalue(GerberLines(linecount), cpos + 1)
@@ -421,7 +421,7 @@ Partial Public Class Form1
                                     ' Here sizes become pixels directly. Below 1 they are
                                     ' inches, or millimetres in metric; otherwise they are
                                     ' thousandths of an inch. Example: 0.010 inch at 0.1 mm
-                                    ' per pixel is 2.54, stored as 3.
+                                    ' per pixel is 2.54.
                                     If Val(Temp2(2)) < 1 Then
                                         If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(Temp2(2)) * 25.4) / Resolution Else aperx = Val(Temp2(2)) / Resolution
                                     Else
@@ -500,16 +500,15 @@ SkipDraw:
                     TempY = TempFloat2
                     If isclosed Then 'polygon list
                         ' A move inside a region with three or more vertices fills and clears
-                        ' that contour without adding the move point. With fewer vertices, the
-                        ' point is added as a vertex.
+                        ' that contour. The move point then starts the next contour; with
+                        ' fewer vertices it is added to the current one.
                         If closedpath.Count > 2 Then
                             Using BackBrush As New SolidBrush(ForeColor)
                                 GraphicsContext.FillPolygon(BackBrush, closedpath.ToArray)
                             End Using
                             closedpath.Clear()
-                        Else
-                            closedpath.Add(New PointF(TempFloat1, TempFloat2))
                         End If
+                        closedpath.Add(New PointF(TempFloat1, TempFloat2))
                     End If
                 ElseIf interpolateD = 3 Then 'draw flash
                     TempX = TempFloat1
@@ -573,61 +572,49 @@ SkipDraw:
             End If
 
             If Not IsNothing(ApertureFile) Then
-                ' There are eleven slots, 0 to 10, and only 0 to 9 are used. Tools with no
-                ' T<n>C line get the default of 0.039 or 1.
-                Dim drill_size(10) As Single
+                ' Tools 0 to 99. Tools with no T<n>C line get the default of 0.039 or 1.
+                Dim drill_size(99) As Single
                 Dim drill_select As Integer = 0
+                ' The Gerber's automatic power-of-ten scaling, which holes and positions follow too.
+                Dim drillscale As Single
+                If GBRMetricUnitsToolStripMenuItem.Checked = False Then drillscale = unitscale / resolutiscale / 25.4 Else drillscale = unitscale / resolutiscale
                 ' Drill units are separate from the Gerber units. They are millimetres unless
-                ' an INCH line appears, and that line only affects the lines after it. No
-                ' decimal-digit scaling is applied to drill coordinates.
+                ' an INCH line appears, and that line only affects the lines after it.
+                ' Coordinates written without a decimal point carry the Gerber's decimal digits.
                 unitscale = 1
-                For i As Integer = 0 To 9
+                For i As Integer = 0 To 99
                     If GBRMetricUnitsToolStripMenuItem.Checked = False Then drill_size(i) = 0.039 Else drill_size(i) = 1
                 Next
                 ' The first line of the drill file is skipped.
                 For lines As Integer = 1 To ApertureFile.Length - 1
                     If Strings.Left(ApertureFile(lines), 4) = "INCH" Then unitscale = 25.4
-                    If Strings.Left(ApertureFile(lines), 3) = "T0C" Then drill_size(0) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T1C" Then drill_size(1) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T2C" Then drill_size(2) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T3C" Then drill_size(3) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T4C" Then drill_size(4) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T5C" Then drill_size(5) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T6C" Then drill_size(6) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T7C" Then drill_size(7) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T8C" Then drill_size(8) = getvalue(ApertureFile(lines), 3)
-                    If Strings.Left(ApertureFile(lines), 3) = "T9C" Then drill_size(9) = getvalue(ApertureFile(lines), 3)
-                    ' Only the first digit after T counts, so T12 selects tool 1. The T<n>C
-                    ' definition lines also select their own tool.
-                    If Strings.Left(ApertureFile(lines), 2) = "T0" Then drill_select = 0
-                    If Strings.Left(ApertureFile(lines), 2) = "T1" Then drill_select = 1
-                    If Strings.Left(ApertureFile(lines), 2) = "T2" Then drill_select = 2
-                    If Strings.Left(ApertureFile(lines), 2) = "T3" Then drill_select = 3
-                    If Strings.Left(ApertureFile(lines), 2) = "T4" Then drill_select = 4
-                    If Strings.Left(ApertureFile(lines), 2) = "T5" Then drill_select = 5
-                    If Strings.Left(ApertureFile(lines), 2) = "T6" Then drill_select = 6
-                    If Strings.Left(ApertureFile(lines), 2) = "T7" Then drill_select = 7
-                    If Strings.Left(ApertureFile(lines), 2) = "T8" Then drill_select = 8
-                    If Strings.Left(ApertureFile(lines), 2) = "T9" Then drill_select = 9
+                    ' A T<n> line selects tool n (T01 and T1 alike); with C<size> it also
+                    ' defines the tool's size.
+                    If Strings.Left(ApertureFile(lines), 1) = "T" Then
+                        drill_select = getvalue(ApertureFile(lines), 1)
+                        If ApertureFile(lines).IndexOf("C") > -1 Then drill_size(drill_select) = getvalue(ApertureFile(lines), ApertureFile(lines).IndexOf("C") + 1)
+                    End If
 
                     ipos = ApertureFile(lines).IndexOf("X")
                     If ipos > -1 Then
                         TempFloat1 = getvalue(ApertureFile(lines), ipos + 1)
-                        TempFloat1 = TempFloat1 * unitscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat1 = TempFloat1 * resolutiscale
+                        TempFloat1 = TempFloat1 * unitscale * drillscale
                         TempFloat1 = TempFloat1 - TempX1
                         TempFloat1 = TempFloat1 / Resolution
                     End If
                     ipos1 = ApertureFile(lines).IndexOf("Y")
                     If ipos1 > -1 Then
                         TempFloat2 = getvalue(ApertureFile(lines), ipos1 + 1)
-                        TempFloat2 = TempFloat2 * unitscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat2 = TempFloat2 * resolutiscale
+                        TempFloat2 = TempFloat2 * unitscale * drillscale
                         TempFloat2 = TempFloat2 - TempY1
                         TempFloat2 = TempFloat2 / Resolution
                     End If
 
                     If ipos > -1 And ipos1 > -1 Then
                         DrillDiameter = drill_size(drill_select)
-                        DrillDiameter = DrillDiameter * unitscale
+                        DrillDiameter = DrillDiameter * unitscale * drillscale
                         DrillDiameter = DrillDiameter / Resolution
                         ' Holes use the background colour so they cut through the copper drawn
                         ' above.
@@ -683,6 +670,7 @@ SkipDraw:
         Catch ex As Exception
             ' Any failure, from a malformed line to an unusable image size, ends here with the
             ' same message.
+            If GraphicsContext IsNot Nothing Then GraphicsContext.Dispose()
             MessageBox.Show("Invalid format.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ToolStripStatusLabel.Text = "Ready"
             Me.Refresh()

@@ -91,6 +91,10 @@ Public Class VectorTests
         Dim view = Run(Function() New Bitmap(F1.PBOriginal.BackgroundImage))
         Assert.Equal(255, view.GetPixel(25, view.Height - 1).A)
         Assert.Equal(0, view.GetPixel(25, 0).A)
+        ' A closed POLYLINE whose vertices carry their own flag 70 (32, 3D vertex) keeps its closing edge.
+        Import(Dxf("poly", "0 POLYLINE 8 0 66 1 10 0 20 0 70 1 0 VERTEX 8 0 10 0 20 0 70 32 0 VERTEX 8 0 10 30 20 0 70 32" &
+                   " 0 VERTEX 8 0 10 30 20 30 70 32 0 SEQEND"))
+        Assert.Equal({"0.00,0.00,30.00,0.00,0", "30.00,0.00,30.00,30.00,0", "30.00,30.00,0.00,0.00,0"}, Points())
     End Sub
 
     ' The bulge picks the side and size of the arc: its sagitta is bulge times half the chord, on the
@@ -166,6 +170,19 @@ Public Class VectorTests
         Dim g = GCode()
         Assert.Contains("X100 Y100 M03 S255 F1000", g)
         Assert.Equal({"X25 Y25 M03 S0 F2000", "X75 Y75 M03 S204 F1000"}, g.Skip(g.Count - 5).Take(2))
+        ' A PLT sketch template (File > Sketch Template...) keeps its place under Relocate Origin.
+        Dim t = Path.Combine(TempDir(), "t.t2s")
+        File.WriteAllLines(t, {"ValleRio TemplateP,60,40", "X/,0/,0/,0/,0/,0/,0/,0{|}0{|}0", "IN;", "SP1;", "PU400,400;", "PD2000,400;"})
+        Run(Sub() F1.RelocateOriginToolStripMenuItem.Checked = True)
+        Answer(t)
+        Run(Sub() F1.SketchTemplateToolStripMenuItem.PerformClick())
+        Assert.Equal({"10.00,10.00,50.00,10.00,7"}, Points())
+        Run(Sub()
+                F1.ToolStrip3.Visible = False
+                F1.ToolStrip2.Visible = False
+                F1.ToolStrip1.Visible = True
+                F1.SketchMode = False
+            End Sub)
     End Sub
 
     ' J13: a Gerber file with a stroke and a 2 x 1 mm pad, and a drill file with a 1.2 mm hole in the pad.
@@ -181,7 +198,8 @@ Public Class VectorTests
         Run(Sub() F1.ImportGBRToolStripMenuItem.PerformClick())
         Assert.DoesNotContain(Boxes.Skip(n), Function(b) b.Contains("Invalid format."))
         Assert.False(Run(Function() F1.VectorMode))
-        Assert.Matches("^15[01]px X 10[01]px .*\| 30\.\dmm X 20\.\dmm$", Label())
+        ' The box holds the 0.5 mm strokes' edges: 30.25 mm wide (the move to 0,0 adds nothing), 20.5 mm high.
+        Assert.Matches("^152px X 103px .*\| 30\.4mm X 20\.6mm$", Label())
         Dim img = Run(Function() New Bitmap(CType(GetField(F1, "LoadedImage"), Bitmap)))
         Dim y = img.Height \ 2
         ' Gerber Y grows upward: the stroke along y 0 is the bottom row.
@@ -192,6 +210,30 @@ Public Class VectorTests
         Assert.Equal(255, img.GetPixel(75, y).R)
         Assert.Equal(255, img.GetPixel(73, y).R)
         Assert.Equal(255, img.GetPixel(77, y).R)
+
+        ' Attribute, aperture and polarity lines between the commands, as X2 tools write them: the strokes before
+        ' them are drawn, clear polarity clears only its stroke across the 6 mm pad, the region's second contour
+        ' keeps its start point, and drill T12 (after T01) with integer coordinates punches a 3 mm hole at 15,11.
+        File.WriteAllLines(Path.Combine(d, "x.gbr"), {"%FSLAX24Y24*%", "%MOMM*%", "%ADD10C,0.5*%", "D10*", "X0Y0D02*", "%TO.N,GND*%",
+                                                      "X300000Y0D01*", "%TD*%", "X300000Y200000D01*", "%ADD11R,6.0X6.0*%", "D11*",
+                                                      "X150000Y100000D03*", "%LPC*%", "D10*", "X130000Y80000D02*", "X170000Y80000D01*",
+                                                      "%LPD*%", "G36*", "X20000Y140000D02*", "X60000Y140000D01*", "X60000Y180000D01*",
+                                                      "X20000Y180000D01*", "X20000Y140000D01*", "X200000Y140000D02*", "X260000Y140000D01*",
+                                                      "X260000Y180000D01*", "G37*", "M02*"})
+        File.WriteAllLines(Path.Combine(d, "x.drl"), {"M48", "METRIC", "T01C0.5", "T12C3.0", "%", "T12", "X150000Y110000", "M30"})
+        Answer(Path.Combine(d, "x.gbr"))
+        Run(Sub() F1.ImportGBRToolStripMenuItem.PerformClick())
+        Assert.Matches("^152px X 103px ", Label())
+        img = Run(Function() New Bitmap(CType(GetField(F1, "LoadedImage"), Bitmap)))
+        ' Column 5x and row 100.75-5y for x,y in mm.
+        Assert.Equal(255, img.GetPixel(0, 0).R)
+        Assert.Equal(0, img.GetPixel(51, img.Height - 1).R)
+        Assert.Equal(0, img.GetPixel(151, 51).R)
+        Assert.Equal(0, img.GetPixel(64, 42).R)
+        Assert.Equal(255, img.GetPixel(71, 61).R)
+        Assert.Equal(255, img.GetPixel(79, 46).R)
+        Assert.Equal(0, img.GetPixel(21, 21).R)
+        Assert.Equal(0, img.GetPixel(126, 26).R)
     End Sub
 
     ' J14: File > Convert PDF asks once for Convert2DxfCmd.exe (the stand-in in stubs/), then converts a
