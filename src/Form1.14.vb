@@ -123,6 +123,12 @@ Partial Public Class Form1
                         GBRMetricUnitsToolStripMenuItem.Checked = True
                     End If
 
+                    ' Clear polarity in the leading % lines swaps foreground and background for
+                    ' the whole image; later %LPC and %LPD lines switch it per object below.
+                    If Strings.Left(GerberLines(linecount), 4) = "%LPC" And cmdstart = linecount + 1 Then
+                        lpc = True
+                    End If
+
                     If Strings.Left(GerberLines(linecount), 4) = "%ADD" Then
 
                         Dim linetemp = GerberLines(linecount)
@@ -202,8 +208,8 @@ Partial Public Class Form1
             End If
 
             Dim ForeColor As Color = Nothing
-            ' Dark polarity draws black on white; %LPC and %LPD in the drawing pass switch it
-            ' for the objects that follow.
+            ' Dark polarity draws black on white, clear polarity white on black; %LPC and %LPD in
+            ' the drawing pass switch it for the objects that follow.
             If lpc = False Then ForeColor = Color.Black Else ForeColor = Color.White
 
             For linecount As Integer = cmdstart To GerberLines.Length - 1
