@@ -503,7 +503,7 @@ Partial Public Class Form1
             ' An empty answer, which is also what Cancel returns, leaves the resolution unchanged.
             ' Text that is not a number throws, and the exception is swallowed.
             If s = "" Then Exit Sub
-            Resolution = CDbl(Replace(s, ",", "."))
+            Resolution = Double.Parse(Replace(s, ",", "."), Globalization.CultureInfo.InvariantCulture)
 
             ' Clamping to 0.05–2 mm runs only when the value changed. A resolution of 0.1 means 10
             ' scan lines per mm.
@@ -601,8 +601,8 @@ Partial Public Class Form1
             ' inverted tones.
             OriginalImage = imgGrayscale(LoadedImage)
             OriginalImage = imgResize(OriginalImage, nx, ny)
-            adjustimage()
             If iInverted Then invertnow()
+            adjustimage()
             If BW1bitToolStripMenuItem.Checked Then
                 AdjustedImage = blackwhite(AdjustedImage)
             Else

@@ -55,6 +55,18 @@ Public Class ImageTests
         Dim b = Adjusted()
         Assert.True(IsBlack(b, 2, 2))
         Assert.False(IsBlack(b, 30, 10))
+        ' A resolution typed with a dot in a comma-decimal culture halves the pixels at 0.2 mm.
+        Answer("0.2")
+        Run(Sub()
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Try
+                    F1.ResolutionToolStripMenuItem.PerformClick()
+                Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+                End Try
+            End Sub)
+        Assert.Equal(New Size(20, 15), Adjusted().Size)
+        Open(file)
         ' A refused file leaves the picture shown, under its own name.
         Dim fake = Path.Combine(TempDir(), "fake.bmp")
         IO.File.WriteAllText(fake, "not a picture")
@@ -116,6 +128,17 @@ Public Class ImageTests
         Next
         Assert.InRange(CInt(grey.GetPixel(20, 27).R), 120, 136)
         Assert.InRange(band.Where(Function(v) v = 255).Count / band.Count, 0.35, 0.65)
+        ' Threshold (B/W) typed with a dot in a comma-decimal culture keeps its value.
+        Answer("0.6")
+        Run(Sub()
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Try
+                    F1.ThresholdBWToolStripMenuItem.PerformClick()
+                Finally
+                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+                End Try
+            End Sub)
+        Assert.Equal(0.6, Run(Function() F1.Threshold), 6)
     End Sub
 
     ' J8: Adjust Image brightens, Rotate CW turns a quarter clockwise, the flips mirror, Invert swaps
@@ -161,6 +184,22 @@ Public Class ImageTests
         ' The inversion lasts through a later adjustment.
         Run(Sub() F1.adjustimage())
         Assert.True(IsBlack(Adjusted(), 30, 15))
+        ' Inverted in B/W mode: cancelling the resolution prompt leaves the picture as shown (the grey band
+        ' at the threshold included).
+        Run(Sub()
+                F1.BW1bitToolStripMenuItem.PerformClick()
+                F1.InvertToolStripMenuItem.PerformClick()
+                F1.InvertToolStripMenuItem.PerformClick()
+            End Sub)
+        b = Adjusted()
+        Answer("Cancel")
+        Run(Sub() F1.ResolutionToolStripMenuItem.PerformClick())
+        Dim after = Adjusted()
+        For y = 0 To 29
+            For x = 0 To 39
+                Assert.Equal(b.GetPixel(x, y), after.GetPixel(x, y))
+            Next
+        Next
     End Sub
 
     ' J9: Control Laser in Silent Mode generates raster G-code: header first, every S within the power range.
@@ -186,6 +225,16 @@ Public Class ImageTests
         Assert.All(s.Where(Function(v) v <> 0), Sub(v) Assert.InRange(v, 10, 200))
         Assert.Contains(10, s)
         Assert.Contains(200, s)
+        ' CNC Mode (Z-Axis): the program stops the spindle after lifting to Z0.
+        Run(Sub()
+                F1.CNCModeZToolStripMenuItem.Checked = True
+                F1.LinesGenerated = False
+                F1.ControlLaserToolStripMenuItem.PerformClick()
+                ValleRio.My.MyProject.Forms.Form3.Close()
+                F1.CNCModeZToolStripMenuItem.Checked = False
+            End Sub)
+        Dim cnc As List(Of String) = Run(Function() New List(Of String)(F1.FileLines))
+        Assert.Equal({"G00 Z0", "M05"}, cnc.Skip(cnc.LastIndexOf("G00 Z0")).Take(2))
         ' Dithered stays dithered through the Generate G-Code box: the grey band burns in many short runs.
         Answer("Yes")
         Run(Sub()
