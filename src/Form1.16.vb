@@ -97,7 +97,10 @@ Partial Public Class Form1
 
                 ' filledcheck
 
-                traceg.Clip = New Region(gpath)
+                ' The Graphics keeps its own copy of the clip, so the region is released at once.
+                Using clipRegion As New Region(gpath)
+                    traceg.Clip = clipRegion
+                End Using
                 ' traceg is now clipped to the union of the shapes. GraphicsPath fills in
                 ' Alternate mode, so nested outlines become holes. Every IsVisible call below is
                 ' therefore the inside/outside test, and the fill paints exactly that region.
@@ -202,8 +205,8 @@ Partial Public Class Form1
                                 End If
                             Next
                             ' Closes a run that is still inside the shape when the scan reaches
-                            ' its end.
-                            If tstRay Then
+                            ' its end; a single-sample run is dropped here too, as it has no end.
+                            If tstRay And highBorder >= 0 Then
                                 Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
                                 Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
                                 Dim pzL As PointF = ps2
@@ -262,7 +265,7 @@ Partial Public Class Form1
                                     highBorder = -999999
                                 End If
                             Next
-                            If tstRay Then
+                            If tstRay And highBorder >= 0 Then
                                 Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                 Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                 Dim pzL As PointF = ps2
@@ -352,8 +355,8 @@ Partial Public Class Form1
                                     End If
                                 Else
                                     blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                    blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX + 1))
-                                    blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX - 1))
+                                    blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                    blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
                                     If (blng1 + blng2 + blng2a = 0) Then
@@ -397,7 +400,7 @@ Partial Public Class Form1
                                     highBorder = -999999
                                 End If
                             Next
-                            If tstRay Then
+                            If tstRay And highBorder >= 0 Then
 
                                 If genHatchD = False Then
                                     Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
@@ -493,7 +496,7 @@ Partial Public Class Form1
                                         highBorder = -999999
                                     End If
                                 Next
-                                If tstRay Then
+                                If tstRay And highBorder >= 0 Then
                                     Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                     Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                     Dim pzL As PointF = ps2
@@ -572,8 +575,8 @@ Partial Public Class Form1
                                         End If
                                     Else
                                         blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                        blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX + 1))
-                                        blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX - 1))
+                                        blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                        blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
                                         If (blng1 + blng2 + blng2a = 0) Then
@@ -615,7 +618,7 @@ Partial Public Class Form1
                                         highBorder = -999999
                                     End If
                                 Next
-                                If tstRay Then
+                                If tstRay And highBorder >= 0 Then
 
                                     If genHatchD = True Then
                                         Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
@@ -675,6 +678,10 @@ Partial Public Class Form1
 
             End If
         End If
+
+        traceg.Dispose()
+        toImageg.Dispose()
+        gpath.Dispose()
 
         ' The transparent trace layer goes behind, and AdjustedImage with its red outlines is
         ' shown in front.

@@ -194,23 +194,24 @@ Partial Public Class Form1
         If result = DialogResult.OK And OpenFileDialog1.FileName <> "" Then
             pdffile = OpenFileDialog1.FileName
             Try
-                Dim p = New Process
-                Dim pStart As ProcessStartInfo = New ProcessStartInfo
-                pStart.FileName = convertpdfpath
-                ' Quoted so a path containing spaces reaches the converter as one argument.
-                pStart.Arguments = """" & pdffile & """"
-                pStart.UseShellExecute = False
-                p.StartInfo = pStart
-                p.Start()
-                ' Waits at most three minutes. If the converter is still running then, reading
-                ' ExitCode throws and the catch block reports the failure.
-                p.WaitForExit(180000)
+                Using p = New Process
+                    Dim pStart As ProcessStartInfo = New ProcessStartInfo
+                    pStart.FileName = convertpdfpath
+                    ' Quoted so a path containing spaces reaches the converter as one argument.
+                    pStart.Arguments = """" & pdffile & """"
+                    pStart.UseShellExecute = False
+                    p.StartInfo = pStart
+                    p.Start()
+                    ' Waits at most three minutes. If the converter is still running then, it is stopped,
+                    ' reading ExitCode throws and the catch block reports the failure.
+                    If Not p.WaitForExit(180000) Then p.Kill()
 
-                Dim exitCode As Integer = p.ExitCode
-                If exitCode <> 0 Then
-                    MessageBox.Show("Error during conversion.", "Conversion Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    Exit Sub
-                End If
+                    Dim exitCode As Integer = p.ExitCode
+                    If exitCode <> 0 Then
+                        MessageBox.Show("Error during conversion.", "Conversion Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        Exit Sub
+                    End If
+                End Using
             Catch ex As Exception
                 MessageBox.Show("Exception error during conversion.", "Conversion Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
@@ -397,7 +398,9 @@ Partial Public Class Form1
         TempBitmap = CType(AdjustedImage.Clone(), Bitmap)
         ' 32-bit ARGB is reduced to 24-bit before tracing; other formats are passed unchanged.
         If TempBitmap.PixelFormat = Imaging.PixelFormat.Format32bppArgb Then
-            TempBitmap = ConvertTo24bpp(TempBitmap)
+            Dim argbBitmap As Bitmap = TempBitmap
+            TempBitmap = ConvertTo24bpp(argbBitmap)
+            argbBitmap.Dispose()
         End If
         Potrace.turnpolicy = TurnPolicy.Black
         Potrace.curveoptimizing = False
@@ -405,6 +408,7 @@ Partial Public Class Form1
         ' With alphamax 0, Potrace keeps every corner sharp.
         Potrace.alphamax = 0
         Potrace.Potrace_Trace(TempBitmap, ListOfPaths)
+        TempBitmap.Dispose()
         ' When nothing is traced the preview stays as it was, but trace mode has already been
         ' switched off.
         If ListOfPaths.Count < 1 Then Exit Sub

@@ -116,18 +116,19 @@ Partial Public Class Form1
         Me.Refresh()
 
         Dim result As Bitmap = New Bitmap(original.Width, original.Height)  ' create new
-        Dim g As Graphics = Graphics.FromImage(result)
-        Dim attributes As New ImageAttributes
+        Using g As Graphics = Graphics.FromImage(result)
+            Using attributes As New ImageAttributes
 
-        ' Without this clear, pixels left uncovered by the thresholded draw stay transparent.
-        ' Clearing to black makes transparent source areas engrave as black.
-        If Not TransparencyToWhiteToolStripMenuItem.Checked Then g.Clear(Color.Black)
+                ' Without this clear, pixels left uncovered by the thresholded draw stay transparent.
+                ' Clearing to black makes transparent source areas engrave as black.
+                If Not TransparencyToWhiteToolStripMenuItem.Checked Then g.Clear(Color.Black)
 
-        ' SetThreshold sends each colour channel to 0 or 255. The input is already grey, so every
-        ' pixel ends up pure black or white, but the bitmap stays 32-bit ARGB.
-        attributes.SetThreshold(Threshold)
-        g.DrawImage(original, New Rectangle(0, 0, original.Width, original.Height), 0, 0, original.Width, original.Height, GraphicsUnit.Pixel, attributes)
-        g.Dispose()
+                ' SetThreshold sends each colour channel to 0 or 255. The input is already grey, so every
+                ' pixel ends up pure black or white, but the bitmap stays 32-bit ARGB.
+                attributes.SetThreshold(Threshold)
+                g.DrawImage(original, New Rectangle(0, 0, original.Width, original.Height), 0, 0, original.Width, original.Height, GraphicsUnit.Pixel, attributes)
+            End Using
+        End Using
 
         ToolStripStatusLabel.Text = "Ready"
         Return result
@@ -602,6 +603,9 @@ Partial Public Class Form1
             OriginalImage = imgGrayscale(LoadedImage)
             OriginalImage = imgResize(OriginalImage, nx, ny)
             If iInverted Then invertnow()
+            ' adjustimage leaves the picture as it is while adjustments are disabled, so the resized
+            ' one is taken unadjusted.
+            If DisableImageAdjustmentsToolStripMenuItem.Checked Then AdjustedImage = New Bitmap(OriginalImage)
             adjustimage()
             If BW1bitToolStripMenuItem.Checked Then
                 AdjustedImage = blackwhite(AdjustedImage)

@@ -67,6 +67,12 @@ Public Class ImageTests
             End Sub)
         Assert.Equal(New Size(20, 15), Adjusted().Size)
         Open(file)
+        ' So it is with Disable Image Adjustments ticked.
+        Run(Sub() F1.DisableImageAdjustmentsToolStripMenuItem.PerformClick())
+        Answer("0.2")
+        Run(Sub() F1.ResolutionToolStripMenuItem.PerformClick())
+        Assert.Equal(New Size(20, 15), Adjusted().Size)
+        Open(file)
         ' A refused file leaves the picture shown, under its own name.
         Dim fake = Path.Combine(TempDir(), "fake.bmp")
         IO.File.WriteAllText(fake, "not a picture")

@@ -100,6 +100,21 @@ Public Class TraceTests
                 ValleRio.My.MyProject.Forms.Form3.Close()
             End Sub)
         Assert.Equal(before, Run(Function() F1.FileLines))
+        ' Diagonal Lines turned to "\" by a right-click: a line whose last sample alone lies inside (in the
+        ' one-pixel bar right of the rectangle) adds no segment to a point far off the picture.
+        Prepare(Picture(100, 100, Sub(g)
+                                      g.FillRectangle(Brushes.Black, 20, 20, 30, 40)
+                                      g.FillRectangle(Brushes.Black, 59, 20, 1, 40)
+                                  End Sub))
+        Dim turn = Sub() CallPrivate(F1, "DiagonalLinesToolStripMenuItem_MouseDown", F1.DiagonalLinesToolStripMenuItem, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+        Run(Sub()
+                F1.SketchPseudoFilledToolStripMenuItem.Checked = True
+                F1.DiagonalLinesToolStripMenuItem.PerformClick()
+                turn()
+                F1.AutoTraceToolStripMenuItem.PerformClick()
+                turn()
+            End Sub)
+        Assert.All(Polygons, Sub(p) Assert.All(p.Split({";"c, ","c}, StringSplitOptions.RemoveEmptyEntries), Sub(v) Assert.InRange(Val(v), 0, 100)))
     End Sub
 
     ' A picture with a white background, drawn by the test.
