@@ -18,7 +18,7 @@ Partial Public Class Form1
         Dim threst As Object = InputBox("Enter Threshold 0.1 to 1 :" + vbNewLine + vbNewLine + "This threshold value determines if the pixel is" + vbNewLine + "converted to black or white, 0.4-0.7 recommended.", "B/W Threshold", Threshold)
         ' Val of cancelled or non-numeric input is 0, so the old threshold stays.
         If Val(threst) >= 0.1 And Val(threst) <= 1 Then
-            Threshold = Val(threst)
+            Threshold = threst
             My.Settings.setthres = Threshold
             If BW1bitToolStripMenuItem.Checked = True Then
                 If AdjustedImage Is Nothing Then Exit Sub

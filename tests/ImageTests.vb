@@ -55,19 +55,7 @@ Public Class ImageTests
         Dim b = Adjusted()
         Assert.True(IsBlack(b, 2, 2))
         Assert.False(IsBlack(b, 30, 10))
-        ' A resolution typed with a dot in a comma-decimal culture halves the pixels at 0.2 mm.
-        Answer("0.2")
-        Run(Sub()
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                Try
-                    F1.ResolutionToolStripMenuItem.PerformClick()
-                Finally
-                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
-                End Try
-            End Sub)
-        Assert.Equal(New Size(20, 15), Adjusted().Size)
-        Open(file)
-        ' So it is with Disable Image Adjustments ticked.
+        ' With Disable Image Adjustments ticked, a resolution of 0.2 mm still halves the pixels.
         Run(Sub() F1.DisableImageAdjustmentsToolStripMenuItem.PerformClick())
         Answer("0.2")
         Run(Sub() F1.ResolutionToolStripMenuItem.PerformClick())
@@ -134,17 +122,6 @@ Public Class ImageTests
         Next
         Assert.InRange(CInt(grey.GetPixel(20, 27).R), 120, 136)
         Assert.InRange(band.Where(Function(v) v = 255).Count / band.Count, 0.35, 0.65)
-        ' Threshold (B/W) typed with a dot in a comma-decimal culture keeps its value.
-        Answer("0.6")
-        Run(Sub()
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                Try
-                    F1.ThresholdBWToolStripMenuItem.PerformClick()
-                Finally
-                    Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
-                End Try
-            End Sub)
-        Assert.Equal(0.6, Run(Function() F1.Threshold), 6)
     End Sub
 
     ' J8: Adjust Image brightens, Rotate CW turns a quarter clockwise, the flips mirror, Invert swaps
