@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.Threading
 
 Partial Public Class Form3
@@ -333,10 +334,12 @@ Partial Public Class Form3
                 ' 200 is the reduced value and 800 the normal one.
                 SendLine("$120=200")
                 ' Pumps UI events until the ok for $120 is counted, so $121 is sent only after
-                ' $120 is acknowledged. There is no timeout.
-                Do While WasOK < 1
+                ' $120 is acknowledged. The wait ends when the port closes, and an error reply
+                ' (WasOK 999) leaves $121 and the check mark as they were.
+                Do While WasOK < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
+                If WasOK < 1 OrElse WasOK >= 999 Then Exit Sub
                 SendLine("$121=200")
                 ' The check mark changes only when the port is open.
                 ReducedAccelerationToolStripMenuItem.Checked = True
@@ -345,9 +348,10 @@ Partial Public Class Form3
             If SerialPort.IsOpen Then
                 WasOK = 0
                 SendLine("$120=800")
-                Do While WasOK < 1
+                Do While WasOK < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
+                If WasOK < 1 OrElse WasOK >= 999 Then Exit Sub
                 SendLine("$121=800")
                 ReducedAccelerationToolStripMenuItem.Checked = False
             End If
@@ -362,7 +366,7 @@ Partial Public Class Form3
         LinesSent = LinesTotal 'trip end of file code at next rx ok
         If benbox = False Then
             ' Lets the queued lines drain before the stream state is cleared.
-            Do While GrblFree < 110
+            Do While GrblFree < 110 AndAlso SerialPort.IsOpen
                 Application.DoEvents()
             Loop
         End If
@@ -381,7 +385,7 @@ Partial Public Class Form3
         LinesOK = 0
 
         'return to center
-        SendLine("G90G00X" + framecenterx.ToString + "Y" + framecentery.ToString)
+        SendLine("G90G00X" + framecenterx.ToString(CultureInfo.InvariantCulture) + "Y" + framecentery.ToString(CultureInfo.InvariantCulture))
         SendLine("G92X0Y0") 'reset origin
 
     End Sub

@@ -473,8 +473,8 @@ Partial Public Class Form3
                 mprocess.StartInfo = pStartInfo
                 mprocess.Start()
                 ' Waits at most 180000 ms (3 minutes), blocking this thread. If avrdude is still
-                ' running then, reading ExitCode throws and the Catch below ends the upload with
-                ' no message.
+                ' running then, reading ExitCode throws and the Catch below reports the failed
+                ' upload.
                 mprocess.WaitForExit(180000)
                 Dim result As Integer = mprocess.ExitCode
                 ' Exit code 0 means the first attempt succeeded and nothing more is done. Any
@@ -519,7 +519,10 @@ Partial Public Class Form3
                 End If
 
             Catch ex As Exception
-
+                MessageBox.Show("Firmware was not uploaded correctly." + vbCrLf + vbCrLf + ex.Message, "Upload Failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                If mprocess IsNot Nothing Then mprocess.Dispose()
+                If mprocess2 IsNot Nothing Then mprocess2.Dispose()
             End Try
 
 
@@ -597,7 +600,7 @@ Partial Public Class Form3
                 ' next check. The controls are reset on the UI thread through rxError.
                 SerialPort.Close()
                 BeginInvoke((New EventHandler(AddressOf rxError)))
-                disablemenus()
+                BeginInvoke(New MethodInvoker(AddressOf disablemenus))
             End Try
 
 

@@ -13,6 +13,8 @@ Partial Public Class Form3
     Private SendGrbl As Boolean = False
     Private StopWatch As New Stopwatch
     Private TxAdd As Integer = 1
+    ' Set when the first of the two replies to a two-line entry has come.
+    Private firstOK As Boolean = False
 
     ''' <summary>
     ''' The inverse masks clear a single bit in a byte, e.g. 254 = 255 - 1 clears the X bit.
@@ -364,14 +366,25 @@ Partial Public Class Form3
                 MessageTB.AppendText("Error Detected!" & vbCrLf)
                 System.Media.SystemSounds.Asterisk.Play()
                 AbortSend()
+                Exit Sub
             End If
         End If
 
-        ' Only replies with "ok" at either end advance the stream; all other replies are ignored
-        ' here.
-        If Strings.Left(rx, 2) = "ok" = False AndAlso Strings.Right(rx, 2) = "ok" = False Then Exit Sub
-        ' Each "ok" acknowledges the oldest unacknowledged line, so its bytes are freed in order.
-        ' This relies on exactly one "ok" per sent line.
+        ' Only replies with "ok" at either end, or an "error" reply, advance the stream: Grbl answers
+        ' each line with one of them. All other replies are ignored here.
+        If Strings.Left(rx, 2) = "ok" = False AndAlso Strings.Right(rx, 2) = "ok" = False AndAlso Strings.Left(rx, 5) <> "error" Then
+            RXworking = False
+            Exit Sub
+        End If
+        ' Each reply acknowledges the oldest unacknowledged line, so its bytes are freed in order.
+        ' This relies on exactly one reply per sent line; an entry that holds two lines (LaserBot's
+        ' power command after a CRLF) gets two, and is freed at the second.
+        If SendLines.Item(LinesOK).Contains(vbCrLf) AndAlso Not firstOK Then
+            firstOK = True
+            RXworking = False
+            Exit Sub
+        End If
+        firstOK = False
         GrblFree += SendLines.Item(LinesOK).Length + TxAdd
         LinesOK += 1
         If LinesOK >= LinesTotal Then 'sendcompleted

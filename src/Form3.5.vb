@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.Threading
 
 Partial Public Class Form3
@@ -137,7 +138,7 @@ Partial Public Class Form3
             End If
             SendLine("M03 S" & My.Forms.Form1.LaserPower.ToString)
             ' P is in seconds here, so a PulseTime of 250 ms is sent as "G04 P0.25".
-            SendLine("G04 P" & (My.Forms.Form1.PulseTime / 1000).ToString)
+            SendLine("G04 P" & (My.Forms.Form1.PulseTime / 1000).ToString(CultureInfo.InvariantCulture))
             ' Power drops to S0 before M05, the same pair LaserOffButton and AbortSend send.
             SendLine("M03 S0")
             SendLine("M05")
@@ -496,7 +497,7 @@ Partial Public Class Form3
                         ' other feed in the line stays as it is.
                         Modvalue = My.Forms.Form1.FeedRate
                         Modvalue2 = mFeedRate
-                        sTemp = sTemp.Replace("F" & Modvalue.ToString, "F" & Modvalue2.ToString)
+                        If getvalue(sTemp, CInt(sloc + 1)) = Modvalue Then sTemp = sTemp.Replace("F" & Modvalue.ToString, "F" & Modvalue2.ToString)
                     End If
                 End If
                 If String.IsNullOrEmpty(sTemp) Then
@@ -529,8 +530,8 @@ Partial Public Class Form3
 
 
     ''' <summary>
-    ''' Returns 0 when no digit or point follows startpos, including when startpos is at or past the
-    ''' end of the string.
+    ''' Returns 0 when no sign, digit or point follows startpos, including when startpos is at or
+    ''' past the end of the string.
     ''' </summary>
     Private Function getvalue(stmp As String, startpos As Integer) As Single
         Dim ch As Integer
@@ -539,10 +540,10 @@ Partial Public Class Form3
         ch = 0
         getvalue = 0
         For gl = startpos To Len(stmp) - 1
-            ' GetChar is 1-based, so GetChar(stmp, gl + 1) is the character at index gl. Digits
-            ' and decimal points are counted until any other character. For "G01X12.5Y3" with
-            ' startpos 4, the run is "12.5" and the result is 12.5.
-            If Char.IsDigit(stmp, gl) Or GetChar(stmp, gl + 1) = "." Then
+            ' GetChar is 1-based, so GetChar(stmp, gl + 1) is the character at index gl. A leading
+            ' minus sign, digits and decimal points are counted until any other character. For
+            ' "G01X12.5Y3" with startpos 4, the run is "12.5" and the result is 12.5.
+            If Char.IsDigit(stmp, gl) Or GetChar(stmp, gl + 1) = "." Or (gl = startpos And GetChar(stmp, gl + 1) = "-") Then
                 ch = ch + 1
             Else
                 ' Mid is also 1-based, so startpos + 1 starts the substring at index startpos.

@@ -42,7 +42,7 @@ Partial Public Class Form3
         EMOButton.Left = Me.Width - (1.5 * dpiX)
         EMOButton.Top = Me.Height - (1.7083333333333333 * dpiY)
         DebugCB.Left = Me.Width - (0.31666666666666665 * dpiX)
-        DebugCB.Top = Me.Height - (0.5416666666666666 * dpiX)
+        DebugCB.Top = Me.Height - (0.5416666666666666 * dpiY)
 
         'Resize jog controls if Z axis is enabled.
         If Form1.LaserEnableZAxisToolStripMenuItem.Checked = True Then
@@ -96,8 +96,8 @@ Partial Public Class Form3
             YPos.Location = New Point(0, 0.2 * dpiY)
 
 
-            XPos.Font = New Font("Lucida Console", 10.8!)
-            YPos.Font = New Font("Lucida Console", 10.8!)
+            If XPos.Font.Size <> 10.8! Then XPos.Font = New Font("Lucida Console", 10.8!)
+            If YPos.Font.Size <> 10.8! Then YPos.Font = New Font("Lucida Console", 10.8!)
         Else
             Button6.Visible = False
             Button7.Visible = False
@@ -133,8 +133,8 @@ Partial Public Class Form3
             XPos.Location = New Point(0, 0.05 * dpiY)
             YPos.Location = New Point(0, 0.3 * dpiY)
 
-            XPos.Font = New Font("Lucida Console", 13.8!)
-            YPos.Font = New Font("Lucida Console", 13.8!)
+            If XPos.Font.Size <> 13.8! Then XPos.Font = New Font("Lucida Console", 13.8!)
+            If YPos.Font.Size <> 13.8! Then YPos.Font = New Font("Lucida Console", 13.8!)
         End If
     End Sub
 

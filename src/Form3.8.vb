@@ -1,3 +1,5 @@
+Imports System.Globalization
+
 Partial Public Class Form3
     Inherits Form
 
@@ -31,8 +33,8 @@ Partial Public Class Form3
     ''' <summary>
     ''' Pushes a fixed list of settings one line at a time. Status timers are stopped and mode is 2
     ''' so that only replies to these lines advance WasOK. Each wait loop blocks until WasOK reaches
-    ''' the number of lines sent so far, pumping messages so serial events can run. Inserting or
-    ''' removing a line means renumbering every later threshold.
+    ''' the number of lines sent so far, or the port closes, pumping messages so serial events can
+    ''' run. Inserting or removing a line means renumbering every later threshold.
     ''' </summary>
     Private Sub grbldefaultsettings()
         RunStatusTimer.Enabled = False
@@ -44,181 +46,181 @@ Partial Public Class Form3
         MessageTB.AppendText("Upload in progress, please wait..." & vbCrLf)
 
         SendLine("$0=10")
-        Do Until WasOK >= 1
+        Do Until WasOK >= 1 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$1=25")
-        Do Until WasOK >= 2
+        Do Until WasOK >= 2 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$2=0")
-        Do Until WasOK >= 3
+        Do Until WasOK >= 3 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$3=0")
-        Do Until WasOK >= 4
+        Do Until WasOK >= 4 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$4=0")
-        Do Until WasOK >= 5
+        Do Until WasOK >= 5 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$5=0")
-        Do Until WasOK >= 6
+        Do Until WasOK >= 6 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$6=0")
-        Do Until WasOK >= 7
+        Do Until WasOK >= 7 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$10=3")
-        Do Until WasOK >= 8
+        Do Until WasOK >= 8 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$11=0.02")
-        Do Until WasOK >= 9
+        Do Until WasOK >= 9 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$12=0.02")
-        Do Until WasOK >= 10
+        Do Until WasOK >= 10 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$13=0")
-        Do Until WasOK >= 11
+        Do Until WasOK >= 11 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$20=0")
-        Do Until WasOK >= 12
+        Do Until WasOK >= 12 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$21=0")
-        Do Until WasOK >= 13
+        Do Until WasOK >= 13 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$22=0")
-        Do Until WasOK >= 14
+        Do Until WasOK >= 14 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$23=0")
-        Do Until WasOK >= 15
+        Do Until WasOK >= 15 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$24=100.000")
-        Do Until WasOK >= 16
+        Do Until WasOK >= 16 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$25=1000.000")
-        Do Until WasOK >= 17
+        Do Until WasOK >= 17 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$26=250")
-        Do Until WasOK >= 18
+        Do Until WasOK >= 18 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$27=1.000")
-        Do Until WasOK >= 19
+        Do Until WasOK >= 19 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$100=80.000")
-        Do Until WasOK >= 20
+        Do Until WasOK >= 20 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$101=80.000")
-        Do Until WasOK >= 21
+        Do Until WasOK >= 21 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$102=80.000")
-        Do Until WasOK >= 22
+        Do Until WasOK >= 22 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$110=5000.000")
-        Do Until WasOK >= 23
+        Do Until WasOK >= 23 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$111=5000.000")
-        Do Until WasOK >= 24
+        Do Until WasOK >= 24 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$112=5000.000")
-        Do Until WasOK >= 25
+        Do Until WasOK >= 25 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$120=800.000")
-        Do Until WasOK >= 26
+        Do Until WasOK >= 26 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$121=800.000")
-        Do Until WasOK >= 27
+        Do Until WasOK >= 27 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$122=5000.000")
-        Do Until WasOK >= 28
+        Do Until WasOK >= 28 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$130=400.000")
-        Do Until WasOK >= 29
+        Do Until WasOK >= 29 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$131=300.000")
-        Do Until WasOK >= 30
+        Do Until WasOK >= 30 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$132=200.000")
-        Do Until WasOK >= 31
+        Do Until WasOK >= 31 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         ' The extra settings and the unchecked menu items apply only when grblver is 1.
         If grblver = 1 Then
             SendLine("$30=255")
-            Do Until WasOK >= 32
+            Do Until WasOK >= 32 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             SendLine("$31=0")
-            Do Until WasOK >= 33
+            Do Until WasOK >= 33 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             SendLine("$32=1")
-            Do Until WasOK >= 34
+            Do Until WasOK >= 34 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             ' $23 was already sent as 0 above. This second value replaces it, but only when
             ' grblver is 1.
             SendLine("$23=3")
-            Do Until WasOK >= 35
+            Do Until WasOK >= 35 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
@@ -378,11 +380,9 @@ Partial Public Class Form3
     Private Sub GCodeExtents()
 
         Dim xpos
-        ' posX and posY are Integer, so each coordinate is stored as a whole number before it is
-        ' compared.
-        Dim posX As Integer = -1
+        Dim posX As Single = -1
         Dim ypos
-        Dim posY As Integer = -1
+        Dim posY As Single = -1
 
         framemaxx = -99999
         framemaxy = -99999
@@ -447,32 +447,32 @@ Partial Public Class Form3
         SendLine("G21")
         SendLine("M05")
         SendLine("G90")
-        Do Until WasOK >= 3
+        Do Until WasOK >= 3 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
         SendLine("G00 X0Y0 F" & Form1.FeedRate2.ToString)
 
         ' G92 declares the point reached by G00 X0Y0 to be the frame anchor. The min/max corners
         ' below are then reached relative to the current origin.
-        SendLine("G92 X" & framecenterx.ToString & "Y" & framecentery.ToString)
+        SendLine("G92 X" & framecenterx.ToString(CultureInfo.InvariantCulture) & "Y" & framecentery.ToString(CultureInfo.InvariantCulture))
         SendLine("G90")
-        Do Until WasOK >= 6
+        Do Until WasOK >= 6 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
-        SendLine("G01 X" & frameminx.ToString & "Y" & frameminy.ToString & " F" & Form1.FeedRate3.ToString)
+        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & " F" & Form1.FeedRate3.ToString)
         SendLine(Laser & " S" & Power.ToString)
-        SendLine("G01 X" & frameminx.ToString & "Y" & framemaxy.ToString & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & framemaxy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
 
-        Do Until WasOK >= 9
+        Do Until WasOK >= 9 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
-        SendLine("G01 X" & framemaxx.ToString & "Y" & framemaxy.ToString & Laser & " S" & Power.ToString)
-        SendLine("G01 X" & framemaxx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
-        SendLine("G01 X" & frameminx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & framemaxx.ToString(CultureInfo.InvariantCulture) & "Y" & framemaxy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & framemaxx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
 
-        Do Until WasOK >= 12
+        Do Until WasOK >= 12 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
@@ -481,7 +481,7 @@ Partial Public Class Form3
         ' Returns to the anchor and resets it to X0Y0, so the origin is the same point it was
         ' before the trace. These four lines are not waited on, and the counters are reset
         ' straight away.
-        SendLine("G00 X" & framecenterx.ToString & "Y" & framecentery.ToString)
+        SendLine("G00 X" & framecenterx.ToString(CultureInfo.InvariantCulture) & "Y" & framecentery.ToString(CultureInfo.InvariantCulture))
         SendLine("G92 X0Y0")
 
         mode = 1

@@ -1,3 +1,4 @@
+Imports System.Globalization
 Imports System.IO.Ports
 Imports System.Text
 Imports System.IO
@@ -204,7 +205,7 @@ Partial Public Class Form3
                             ' but a feed inside "G1 X10 F800" is not seen. The largest value found
                             ' becomes loadedfrate.
                             If Microsoft.VisualBasic.Left(templine, 1) = "F" Then
-                                sval = Microsoft.VisualBasic.Right(templine, Len(templine) - 1)
+                                sval = Val(Microsoft.VisualBasic.Right(templine, Len(templine) - 1))
 
                                 If sval > loadedfrate Then
                                     loadedfrate = CType(sval, Single)
@@ -287,7 +288,7 @@ Partial Public Class Form3
                 temps = Replace(temps, "\", " ")
                 ' Each saved position is one line of seven backslash-separated fields: name,
                 ' machine X, Y, Z, then work X, Y, Z. For example: "Corner\0\0\0\-10\5\0".
-                defaultlist(p) = temps + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
+                defaultlist(p) = temps + "\" + mposx.ToString(CultureInfo.InvariantCulture) + "\" + mposy.ToString(CultureInfo.InvariantCulture) + "\" + mposz.ToString(CultureInfo.InvariantCulture) + "\" + wposx.ToString(CultureInfo.InvariantCulture) + "\" + wposy.ToString(CultureInfo.InvariantCulture) + "\" + wposz.ToString(CultureInfo.InvariantCulture)
 
             End If
         Catch ex As Exception
@@ -306,7 +307,7 @@ Partial Public Class Form3
             File.WriteAllLines(strExeFilePath, defaultlist, fileEncoding)
             UseDefaults()
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Save Default", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub
@@ -337,19 +338,19 @@ Partial Public Class Form3
 
                     ' G53 moves in machine coordinates for this block only. G90 moves to absolute
                     ' work coordinates.
-                    SendLine("G53G00X" + sposx.ToString + "Y" + sposy.ToString + "Z" + sposz.ToString + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G53G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "Z" + sposz.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
 
                 Else
-                    SendLine("G90G00X" + sposx.ToString + "Y" + sposy.ToString + "Z" + sposz.ToString + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G90G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "Z" + sposz.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
 
                 End If
             Else
                 ' Without the Z axis option, Z is left out, so the head keeps its current height.
                 If UseMachinePositionsToolStripMenuItem.Checked Then
-                    SendLine("G53G00X" + sposx.ToString + "Y" + sposy.ToString + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G53G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
 
                 Else
-                    SendLine("G90G00X" + sposx.ToString + "Y" + sposy.ToString + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G90G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
 
                 End If
             End If
@@ -565,8 +566,8 @@ Partial Public Class Form3
                 ' Blocks here, pumping UI messages through Application.DoEvents, until WasOK
                 ' reaches 1, so $131 is sent only after that change. WasOK is zeroed just above so
                 ' the wait needs a fresh change. If the port is closed nothing is sent and no
-                ' message is shown.
-                Do While WasOK < 1
+                ' message is shown; the wait also ends when it closes meanwhile.
+                Do While WasOK < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
                 SendLine("$131=" + tempsy.ToString)

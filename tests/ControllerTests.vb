@@ -274,6 +274,19 @@ Public Class ControllerTests
             Assert.True(Run(Function() F3.RotaryAxisToolStripMenuItem.Checked))
             Press("RotaryAxisToolStripMenuItem_MouseDown", F3.RotaryAxisToolStripMenuItem)
             Assert.Equal({"$100=51", "$100=80"}, Sent)
+
+            ' Reduced Acceleration waits for the ok to $120=800 (queued behind a dwell); when the link
+            ' goes meanwhile (the right-click e-stop closes the port), it stops waiting and leaves the tick.
+            Run(Sub()
+                    F3.UserSendTB.Text = "G04 P2"
+                    CallPrivate(F3, "UserSendTB_KeyDown", F3.UserSendTB, New KeyEventArgs(Keys.Return))
+                End Sub)
+            Dim click = F1.BeginInvoke(New Action(Sub() F3.ReducedAccelerationToolStripMenuItem.PerformClick()))
+            Thread.Sleep(500)
+            Press("EMOButton_MouseDown", F3.EMOButton, MouseButtons.Right)
+            Assert.True(click.AsyncWaitHandle.WaitOne(5000), "Reduced Acceleration still waits")
+            Assert.True(Run(Function() F3.ReducedAccelerationToolStripMenuItem.Checked))
+            Assert.Equal({"G04 P2", "$120=800", "0x18"}, Sent)
         Finally
             Close()
         End Try
@@ -311,6 +324,18 @@ Public Class ControllerTests
             Assert.Contains("GCode Lines: 5", msg)
             Assert.Contains("G01 X10 Y5 S200", Run(Function() F3.GCodeTB.Text))
             Assert.Equal({"G21", "G90", "F1500", "G01X10Y5S200", "M05"}, Run(Function() F3.SendLines2.ToArray))
+            ' Override Feed Rate replaces only a feed equal to the job's feed rate, not one that starts with it.
+            Dim fr = Run(Function() F1.FeedRate)
+            Try
+                Run(Sub() F1.FeedRate = 150)
+                Answer("300")
+                Run(Sub() F3.OverrideFeedRateToolStripMenuItem.PerformClick())
+                Assert.Equal("F1500", Run(Function() F3.SendLines2(2)))
+                Answer("Cancel")
+                Run(Sub() F3.OverrideFeedRateToolStripMenuItem.PerformClick())
+            Finally
+                Run(Sub() F1.FeedRate = fr)
+            End Try
         Finally
             Close()
         End Try
@@ -331,7 +356,21 @@ Public Class ControllerTests
             Dim counts = Received.Select(Function(l) CInt(l.Split(vbTab(0))(1))).ToList
             Assert.Equal(152, counts.Count)
             Assert.InRange(counts.Max, 100, 117)
+
+            ' LaserBot puts a long line's power command on a line of its own within the same entry, which
+            ' the device answers twice: the job completes only when every line is acknowledged.
+            Run(Sub()
+                    F1.FileLines = Enumerable.Range(1, 40).Select(Function(i) "G01X" & (i Mod 7) & "Y5M03S200").ToList
+                    F3.LaserBotExperimentalToolStripMenuItem.PerformClick()
+                End Sub)
+            Assert.True(Run(Function() F3.LaserBotExperimentalToolStripMenuItem.Checked))
+            Run(Sub() F3.SendGCode.PerformClick())
+            WaitFor("complete", Function() F3.MessageTB.Text.Contains("Complete (40 lines"), 30)
+            counts = Received.Select(Function(l) CInt(l.Split(vbTab(0))(1))).ToList
+            Assert.Equal(80, counts.Count)
+            Assert.InRange(counts.Max, 1, 117)
         Finally
+            Run(Sub() F3.GrbldefaultToolStripMenuItem.PerformClick())
             Close()
         End Try
     End Sub
@@ -341,6 +380,13 @@ Public Class ControllerTests
     Public Sub FailSafeAbortsOnAnError()
         Open(New List(Of String) From {"G21", "G90", "G01X5Y5F1000", "G05X1", "G01X0Y0", "G01X5Y0", "G01X0Y5"})
         Try
+            ' With Fail-Safe off the error reply acknowledges its line, and the send goes on to the end.
+            Run(Sub()
+                    F3.FailSafeModeToolStripMenuItem.Checked = False
+                    F3.SendGCode.PerformClick()
+                End Sub)
+            WaitFor("complete", Function() F3.MessageTB.Text.Contains("Complete (7 lines"))
+            Assert.Equal(7, Sent.Count)
             Run(Sub()
                     F3.FailSafeModeToolStripMenuItem.Checked = True
                     F3.SendGCode.PerformClick()
@@ -436,6 +482,26 @@ Public Class ControllerTests
             Run(Sub() F3.Default2ToolStripMenuItem.PerformClick())
             WaitFor("X 5 again", Function() F3.XPos.Text = "X:    5.0")
             Assert.Equal("G90G00X5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
+
+            ' With a comma as decimal separator a fractional position is saved, read back and sent with a point.
+            Run(Sub()
+                    F3.UserSendTB.Text = "G90G00X2.5"
+                    CallPrivate(F3, "UserSendTB_KeyDown", F3.UserSendTB, New KeyEventArgs(Keys.Return))
+                End Sub)
+            WaitFor("X 2.5", Function() F3.XPos.Text = "X:    2.5")
+            Answer("Half")
+            Run(Sub()
+                    Dim culture = Thread.CurrentThread.CurrentCulture
+                    Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                    Try
+                        CallPrivate(F3, "Default3ToolStripMenuItem_MouseDown", F3.Default3ToolStripMenuItem, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))
+                        F3.Default3ToolStripMenuItem.PerformClick()
+                    Finally
+                        Thread.CurrentThread.CurrentCulture = culture
+                    End Try
+                End Sub)
+            Assert.Equal("Half\2.5\0\0\2.5\0\0", IO.File.ReadAllLines(file)(2))
+            Assert.Equal("G90G00X2.5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
         Finally
             Close()
             IO.File.WriteAllLines(file, shipped)
