@@ -504,7 +504,7 @@ Partial Public Class Form1
             ' An empty answer, which is also what Cancel returns, leaves the resolution unchanged.
             ' Text that is not a number throws, and the exception is swallowed.
             If s = "" Then Exit Sub
-            Resolution = Double.Parse(Replace(s, ",", "."), Globalization.CultureInfo.InvariantCulture)
+            Resolution = CDbl(Replace(s, ",", "."))
 
             ' Clamping to 0.05–2 mm runs only when the value changed. A resolution of 0.1 means 10
             ' scan lines per mm.

@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.Threading
 
 Partial Public Class Form3
@@ -385,7 +384,7 @@ Partial Public Class Form3
         LinesOK = 0
 
         'return to center
-        SendLine("G90G00X" + framecenterx.ToString(CultureInfo.InvariantCulture) + "Y" + framecentery.ToString(CultureInfo.InvariantCulture))
+        SendLine("G90G00X" + framecenterx.ToString + "Y" + framecentery.ToString)
         SendLine("G92X0Y0") 'reset origin
 
     End Sub

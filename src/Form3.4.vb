@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.IO.Ports
 
 Partial Public Class Form3
@@ -100,7 +99,7 @@ Partial Public Class Form3
                     sloc = SendLines(LinesSent).IndexOf("F") 'first line make sure we retain last feed
                     If sloc > -1 Then
                     Else
-                        SendLines(LinesSent) = SendLines(LinesSent) & "F" + lastFsent.ToString(CultureInfo.InvariantCulture)
+                        SendLines(LinesSent) = SendLines(LinesSent) & "F" + lastFsent.ToString
                     End If
                     ' pausedSent was already decremented above, so sending restarts at the
                     ' rewritten line rather than after it.
@@ -641,7 +640,7 @@ Partial Public Class Form3
                         ' While a job is paused and the centre or corner origin option is on, the
                         ' head returns to the frame centre rather than to 0,0.
                         If Form1.CenterOriginToolStripMenuItem.Checked Or Form1.CornerStartPointToolStripMenuItem.Checked Then
-                            SendLine("G90G00X" & framecenterx.ToString(CultureInfo.InvariantCulture) & "Y" & framecentery.ToString(CultureInfo.InvariantCulture))
+                            SendLine("G90G00X" & framecenterx.ToString & "Y" & framecentery.ToString)
                         Else
                             SendLine("G90G00X0Y0 F" & Form1.FeedRate2.ToString)
                         End If

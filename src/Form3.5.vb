@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.Threading
 
 Partial Public Class Form3
@@ -138,7 +137,7 @@ Partial Public Class Form3
             End If
             SendLine("M03 S" & My.Forms.Form1.LaserPower.ToString)
             ' P is in seconds here, so a PulseTime of 250 ms is sent as "G04 P0.25".
-            SendLine("G04 P" & (My.Forms.Form1.PulseTime / 1000).ToString(CultureInfo.InvariantCulture))
+            SendLine("G04 P" & (My.Forms.Form1.PulseTime / 1000).ToString)
             ' Power drops to S0 before M05, the same pair LaserOffButton and AbortSend send.
             SendLine("M03 S0")
             SendLine("M05")

@@ -1,5 +1,3 @@
-Imports System.Globalization
-
 Partial Public Class Form3
     Inherits Form
 
@@ -454,23 +452,23 @@ Partial Public Class Form3
 
         ' G92 declares the point reached by G00 X0Y0 to be the frame anchor. The min/max corners
         ' below are then reached relative to the current origin.
-        SendLine("G92 X" & framecenterx.ToString(CultureInfo.InvariantCulture) & "Y" & framecentery.ToString(CultureInfo.InvariantCulture))
+        SendLine("G92 X" & framecenterx.ToString & "Y" & framecentery.ToString)
         SendLine("G90")
         Do Until WasOK >= 6 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
-        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & " F" & Form1.FeedRate3.ToString)
+        SendLine("G01 X" & frameminx.ToString & "Y" & frameminy.ToString & " F" & Form1.FeedRate3.ToString)
         SendLine(Laser & " S" & Power.ToString)
-        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & framemaxy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & frameminx.ToString & "Y" & framemaxy.ToString & Laser & " S" & Power.ToString)
 
         Do Until WasOK >= 9 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
-        SendLine("G01 X" & framemaxx.ToString(CultureInfo.InvariantCulture) & "Y" & framemaxy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
-        SendLine("G01 X" & framemaxx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
-        SendLine("G01 X" & frameminx.ToString(CultureInfo.InvariantCulture) & "Y" & frameminy.ToString(CultureInfo.InvariantCulture) & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & framemaxx.ToString & "Y" & framemaxy.ToString & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & framemaxx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
+        SendLine("G01 X" & frameminx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
 
         Do Until WasOK >= 12 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
@@ -481,7 +479,7 @@ Partial Public Class Form3
         ' Returns to the anchor and resets it to X0Y0, so the origin is the same point it was
         ' before the trace. These four lines are not waited on, and the counters are reset
         ' straight away.
-        SendLine("G00 X" & framecenterx.ToString(CultureInfo.InvariantCulture) & "Y" & framecentery.ToString(CultureInfo.InvariantCulture))
+        SendLine("G00 X" & framecenterx.ToString & "Y" & framecentery.ToString)
         SendLine("G92 X0Y0")
 
         mode = 1

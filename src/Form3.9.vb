@@ -1,4 +1,3 @@
-Imports System.Globalization
 Imports System.IO.Ports
 Imports System.Text
 Imports System.IO
@@ -288,7 +287,7 @@ Partial Public Class Form3
                 temps = Replace(temps, "\", " ")
                 ' Each saved position is one line of seven backslash-separated fields: name,
                 ' machine X, Y, Z, then work X, Y, Z. For example: "Corner\0\0\0\-10\5\0".
-                defaultlist(p) = temps + "\" + mposx.ToString(CultureInfo.InvariantCulture) + "\" + mposy.ToString(CultureInfo.InvariantCulture) + "\" + mposz.ToString(CultureInfo.InvariantCulture) + "\" + wposx.ToString(CultureInfo.InvariantCulture) + "\" + wposy.ToString(CultureInfo.InvariantCulture) + "\" + wposz.ToString(CultureInfo.InvariantCulture)
+                defaultlist(p) = temps + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
 
             End If
         Catch ex As Exception
@@ -338,19 +337,19 @@ Partial Public Class Form3
 
                     ' G53 moves in machine coordinates for this block only. G90 moves to absolute
                     ' work coordinates.
-                    SendLine("G53G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "Z" + sposz.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G53G00X" + sposx.ToString + "Y" + sposy.ToString + "Z" + sposz.ToString + "F" + Form1.FeedRate2.ToString)
 
                 Else
-                    SendLine("G90G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "Z" + sposz.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G90G00X" + sposx.ToString + "Y" + sposy.ToString + "Z" + sposz.ToString + "F" + Form1.FeedRate2.ToString)
 
                 End If
             Else
                 ' Without the Z axis option, Z is left out, so the head keeps its current height.
                 If UseMachinePositionsToolStripMenuItem.Checked Then
-                    SendLine("G53G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G53G00X" + sposx.ToString + "Y" + sposy.ToString + "F" + Form1.FeedRate2.ToString)
 
                 Else
-                    SendLine("G90G00X" + sposx.ToString(CultureInfo.InvariantCulture) + "Y" + sposy.ToString(CultureInfo.InvariantCulture) + "F" + Form1.FeedRate2.ToString)
+                    SendLine("G90G00X" + sposx.ToString + "Y" + sposy.ToString + "F" + Form1.FeedRate2.ToString)
 
                 End If
             End If

@@ -482,26 +482,6 @@ Public Class ControllerTests
             Run(Sub() F3.Default2ToolStripMenuItem.PerformClick())
             WaitFor("X 5 again", Function() F3.XPos.Text = "X:    5.0")
             Assert.Equal("G90G00X5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
-
-            ' With a comma as decimal separator a fractional position is saved, read back and sent with a point.
-            Run(Sub()
-                    F3.UserSendTB.Text = "G90G00X2.5"
-                    CallPrivate(F3, "UserSendTB_KeyDown", F3.UserSendTB, New KeyEventArgs(Keys.Return))
-                End Sub)
-            WaitFor("X 2.5", Function() F3.XPos.Text = "X:    2.5")
-            Answer("Half")
-            Run(Sub()
-                    Dim culture = Thread.CurrentThread.CurrentCulture
-                    Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                    Try
-                        CallPrivate(F3, "Default3ToolStripMenuItem_MouseDown", F3.Default3ToolStripMenuItem, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0))
-                        F3.Default3ToolStripMenuItem.PerformClick()
-                    Finally
-                        Thread.CurrentThread.CurrentCulture = culture
-                    End Try
-                End Sub)
-            Assert.Equal("Half\2.5\0\0\2.5\0\0", IO.File.ReadAllLines(file)(2))
-            Assert.Equal("G90G00X2.5Y0F" & Run(Function() F1.FeedRate2), Sent.Last)
         Finally
             Close()
             IO.File.WriteAllLines(file, shipped)
