@@ -186,6 +186,7 @@ Public Class Form4
         If Form3.SendLines2.Count < 1 Then Exit Sub
         If gcodedisplayed = False Then Exit Sub
 
+        If GCodeDisplay.BackgroundImage IsNot Nothing Then GCodeDisplay.BackgroundImage.Dispose()
         GCodeDisplay.BackgroundImage = Nothing
         GCodeDisplay.Image = Nothing
         Dim bm As New Bitmap(GCodeDisplay.Width, GCodeDisplay.Height)
@@ -257,6 +258,8 @@ Public Class Form4
             Else
                 sval = psval
             End If
+            ' The word as read, before the scaling below, is the default for the next line.
+            psval = sval
 
             ' assume m5 if m value is not 3 4 or 5
             If mval <> 3 And mval <> 4 And mval <> 5 Then
@@ -325,12 +328,11 @@ Public Class Form4
                 myPen.Width = laserwidth
                 gr.DrawLine(myPen, pxval + 1, ysize - pyval + 1, xval + 1, ysize - yval + 1)
             End If
-' Every move reaches here, drawn or not, so the previous point and power always follow the path.
+' Every move reaches here, drawn or not, so the previous point always follows the path.
 skipdraw1:
             pxval = xval
             pyval = yval
             pmval = mval
-            psval = sval
             pfval = fval
             ' At speeds 3 and 4 the wait happens only on every 4th or 10th line. Speeds 1 and 2
             ' wait on every line.
@@ -343,20 +345,24 @@ skipdraw1:
                 StepTimer.Start()
                 ukp = False
                 ' DoEvents lets timer, key, resize and close events run inside this wait,
-                ' including handlers that call DrawGCode again. Only StepTimer_Tick and
-                ' FormClosing set ukp to end it.
+                ' including handlers that call DrawGCode again. StepTimer_Tick, FormClosing
+                ' and the end of such a nested DrawGCode set ukp to end it; after the last two
+                ' step mode is off and this pass stops, the nested pass having drawn the path.
                 Do While Not ukp
                     Application.DoEvents()
                 Loop
+                If stepmode = False Then Exit Sub
 skipstep:
                 ' Shows the partial bitmap after each line, whether the line was waited on or
                 ' skipped.
                 GCodeDisplay.Image = bm
             End If
         Next
-        ' Playback is one pass, so the next redraw draws the whole path at once.
+        ' Playback is one pass, so the next redraw draws the whole path at once. An outer pass
+        ' waiting on a line is let go.
         stepmode = False
         StepTimer.Stop()
+        ukp = True
 
         ' The frame is drawn after the path, so it lies on top.
         If showframe = True Then
@@ -399,6 +405,7 @@ skipstep:
         Cursor.Current = System.Windows.Forms.Cursors.Default
 
         myPen.Dispose()
+        gr.Dispose()
 
     End Sub
 
@@ -416,6 +423,9 @@ skipstep:
         smin = 999
         fmin = 99999
         fmax = 0
+        pxval = 0
+        pyval = 0
+        psval = 0
 
         For Each sdtmp In Form3.SendLines2
             xloc = sdtmp.IndexOf("X")
@@ -460,6 +470,10 @@ skipstep:
                 If fval < fmin Then fmin = fval
                 If fval > fmax Then fmax = fval
             End If
+            pxval = xval
+            pyval = yval
+            psval = sval
+            pfval = fval
         Next
 
         ' The frame counts toward the extents only while it is shown.

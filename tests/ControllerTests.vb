@@ -279,7 +279,9 @@ Public Class ControllerTests
         End Try
     End Sub
 
-    ' J27: View opens the viewer (Form4) on the lines to send.
+    ' J27: View opens the viewer (Form4) on the lines to send. Viewed again after an edit, the extents are
+    ' the new lines' own; S pressed again during step playback ends it with the whole path drawn; a line
+    ' without an S word keeps the last S word's shade.
     <Fact>
     Public Sub ViewOpensTheViewerOnTheLines()
         Open(New List(Of String) From {"G21", "G90", "G00X0Y0", "M03S255", "G01X20Y0F1000", "G01X20Y10", "G01X0Y10", "M03S0"})
@@ -287,10 +289,40 @@ Public Class ControllerTests
             Dim seen As String = ""
             Answer(New Action(Of Form)(Sub(f)
                                            seen = f.GetType.Name & " " & CStr(GetField(f, "xmax")) & " " & CStr(GetField(f, "ymax"))
+                                           CallPrivate(f, "GCodeDisplay_DoubleClick", f, EventArgs.Empty)
                                            f.Close()
                                        End Sub))
             Run(Sub() F3.GcodeSim.PerformClick())
             Assert.Equal("Form4 20 10", seen)
+            Dim hung = False, shades As New List(Of Color)
+            Answer(New Action(Of Form)(Sub(f)
+                                           Dim f4 = CType(f, ValleRio.Form4), ticks = 0, t As New Windows.Forms.Timer With {.Interval = 300}
+                                           seen = CStr(GetField(f, "xmax")) & " " & CStr(GetField(f, "ymax"))
+                                           f4.StepTimer.Interval = 1000
+                                           AddHandler t.Tick, Sub()
+                                                                  ticks += 1
+                                                                  If ticks = 1 Then CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
+                                                                  If ticks = 3 Then hung = True : SetField(f, "ukp", True)
+                                                              End Sub
+                                           t.Start()
+                                           CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
+                                           t.Stop()
+                                           Dim bm = CType(f4.GCodeDisplay.BackgroundImage, Bitmap)
+                                           For x = 0 To bm.Width - 1
+                                               For y = 0 To bm.Height - 1
+                                                   Dim c = bm.GetPixel(x, y)
+                                                   If c.A = 255 AndAlso c.ToArgb <> Color.OrangeRed.ToArgb AndAlso Not shades.Contains(c) Then shades.Add(c)
+                                               Next
+                                           Next
+                                           f.Close()
+                                       End Sub))
+            Run(Sub()
+                    F3.GCodeTB.Text = String.Join(vbCrLf, {"G21", "G00X0Y0S1000", "G01X5Y0S500M03", "G01Y4", "G01X0", "M05"})
+                    F3.GcodeSim.PerformClick()
+                End Sub)
+            Assert.False(hung)
+            Assert.Equal({Color.FromArgb(127, 127, 128)}, shades)
+            Assert.Equal("5 4", seen)
         Finally
             Close()
         End Try
