@@ -415,7 +415,7 @@ Public Class Form2
     End Sub
     Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBox1.CheckedChanged
         If CheckBox1.Checked = False Then TextBox8.Enabled = True : Exit Sub
-        ' Checking copies only the text. Form1.FeedRate3 changes when TextBox7 next validates.
-        TextBox8.Text = TextBox7.Text : TextBox8.Enabled = False
+        ' Checking copies the engraving rate to the vector rate, both the text and Form1.FeedRate3.
+        TextBox8.Text = TextBox7.Text : Form1.FeedRate3 = Val(TextBox7.Text) : TextBox8.Enabled = False
     End Sub
 End Class

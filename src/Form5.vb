@@ -108,7 +108,7 @@ Public Class Form5
                 Me.AcceptButton = Nothing
                 BigTextBox.Text = values(3)
                 XStart.Text = Val(values(1)).ToString("0.00")
-                XWidth.Text = (Val(values(3)) + (Form1.gPath(Form1.gShapeSelected).GetBounds.Width) / (Form1.gMagX)).ToString("0.00")
+                XWidth.Text = ((Form1.gPath(Form1.gShapeSelected).GetBounds.Width) / (Form1.gMagX)).ToString("0.00")
                 ' YHeight must be set before YStart, because YStart is derived from it.
                 YHeight.Text = ((Form1.gPath(Form1.gShapeSelected).GetBounds.Height) / (Form1.gMagY)).ToString("0.00")
                 YStart.Text = (Form1.sketchH - Val(values(2)) - Val(YHeight.Text)).ToString("0.00")

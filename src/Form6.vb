@@ -6,6 +6,7 @@ Public Class Form6
         Try
             ' The box shows 3 decimals, but cir keeps full precision for the steps per mm.
             CirTB.Text = Decimal.Round((Math.PI * (Val(DiaTB.Text))), 3, MidpointRounding.AwayFromZero)
+            My.Settings.rotarydia = DiaTB.Text
             cir = Math.PI * (Val(DiaTB.Text))
             updatependingchanges()
         Catch ex As Exception
