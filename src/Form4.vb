@@ -269,11 +269,12 @@ Public Class Form4
             If Form1.CNCModeZToolStripMenuItem.Checked = False Then
                 ' smax is at least 255 and comes from S words even when P or L is read, so values
                 ' are scaled down only when an S word exceeds 255. smax 1000 and S400 give 102.
-                sval = sval / smax * 255
+                ' Feed values are not power values and are left to the feed range below.
+                If fvalcount <= 3 Then sval = sval / smax * 255
 
                 If fvalcount > 3 Then
-                    ' Inverted so a faster feed draws lighter. With smax 255, fmin 1000, fmax 3000
-                    ' and F1500 this gives 255 - 500 / 2000 * 255 = 191.
+                    ' Inverted so a faster feed draws lighter. With fmin 1000, fmax 3000 and F1500
+                    ' this gives 255 - 500 / 2000 * 255 = 191.
                     sval = 255 - ((sval - fmin) / (fmax - fmin) * 255)
                 End If
 

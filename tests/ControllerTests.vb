@@ -294,11 +294,22 @@ Public Class ControllerTests
                                        End Sub))
             Run(Sub() F3.GcodeSim.PerformClick())
             Assert.Equal("Form4 20 10", seen)
+            ' The shades drawn (the origin dot left out), in order of their red part.
+            Dim shadesOf = Function(f As Form)
+                               Dim bm = CType(CType(f, ValleRio.Form4).GCodeDisplay.BackgroundImage, Bitmap), found As New List(Of Color)
+                               For x = 0 To bm.Width - 1
+                                   For y = 0 To bm.Height - 1
+                                       Dim c = bm.GetPixel(x, y)
+                                       If c.A = 255 AndAlso c.ToArgb <> Color.OrangeRed.ToArgb AndAlso Not found.Contains(c) Then found.Add(c)
+                                   Next
+                               Next
+                               Return found.OrderBy(Function(c) c.R).ToList
+                           End Function
             Dim hung = False, shades As New List(Of Color)
             Answer(New Action(Of Form)(Sub(f)
-                                           Dim f4 = CType(f, ValleRio.Form4), ticks = 0, t As New Windows.Forms.Timer With {.Interval = 300}
+                                           Dim ticks = 0, t As New Windows.Forms.Timer With {.Interval = 300}
                                            seen = CStr(GetField(f, "xmax")) & " " & CStr(GetField(f, "ymax"))
-                                           f4.StepTimer.Interval = 1000
+                                           CType(f, ValleRio.Form4).StepTimer.Interval = 1000
                                            AddHandler t.Tick, Sub()
                                                                   ticks += 1
                                                                   If ticks = 1 Then CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
@@ -307,13 +318,7 @@ Public Class ControllerTests
                                            t.Start()
                                            CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
                                            t.Stop()
-                                           Dim bm = CType(f4.GCodeDisplay.BackgroundImage, Bitmap)
-                                           For x = 0 To bm.Width - 1
-                                               For y = 0 To bm.Height - 1
-                                                   Dim c = bm.GetPixel(x, y)
-                                                   If c.A = 255 AndAlso c.ToArgb <> Color.OrangeRed.ToArgb AndAlso Not shades.Contains(c) Then shades.Add(c)
-                                               Next
-                                           Next
+                                           shades = shadesOf(f)
                                            f.Close()
                                        End Sub))
             Run(Sub()
@@ -323,6 +328,17 @@ Public Class ControllerTests
             Assert.False(hung)
             Assert.Equal({Color.FromArgb(127, 127, 128)}, shades)
             Assert.Equal("5 4", seen)
+            ' Four feed rates shade by feed, lighter when faster, whatever the power words.
+            Answer(New Action(Of Form)(Sub(f)
+                                           CallPrivate(f, "GCodeDisplay_DoubleClick", f, EventArgs.Empty)
+                                           shades = shadesOf(f)
+                                           f.Close()
+                                       End Sub))
+            Run(Sub()
+                    F3.GCodeTB.Text = String.Join(vbCrLf, {"G21", "G00X0Y0S1000", "G01X5Y0F1000M03", "G01Y4F2000", "G01X0F3000", "G01Y0F4000"})
+                    F3.GcodeSim.PerformClick()
+                End Sub)
+            Assert.Equal({Color.FromArgb(0, 0, 255), Color.FromArgb(85, 85, 170), Color.FromArgb(170, 170, 85)}, shades)
         Finally
             Close()
         End Try
