@@ -186,6 +186,7 @@ Public Class Form4
         If Form3.SendLines2.Count < 1 Then Exit Sub
         If gcodedisplayed = False Then Exit Sub
 
+        If GCodeDisplay.BackgroundImage IsNot Nothing Then GCodeDisplay.BackgroundImage.Dispose()
         GCodeDisplay.BackgroundImage = Nothing
         GCodeDisplay.Image = Nothing
         Dim bm As New Bitmap(GCodeDisplay.Width, GCodeDisplay.Height)
@@ -257,6 +258,8 @@ Public Class Form4
             Else
                 sval = psval
             End If
+            ' The word as read, before the scaling below, is the default for the next line.
+            psval = sval
 
             ' assume m5 if m value is not 3 4 or 5
             If mval <> 3 And mval <> 4 And mval <> 5 Then
@@ -266,11 +269,12 @@ Public Class Form4
             If Form1.CNCModeZToolStripMenuItem.Checked = False Then
                 ' smax is at least 255 and comes from S words even when P or L is read, so values
                 ' are scaled down only when an S word exceeds 255. smax 1000 and S400 give 102.
-                sval = sval / smax * 255
+                ' Feed values are not power values and are left to the feed range below.
+                If fvalcount <= 3 Then sval = sval / smax * 255
 
                 If fvalcount > 3 Then
-                    ' Inverted so a faster feed draws lighter. With smax 255, fmin 1000, fmax 3000
-                    ' and F1500 this gives 255 - 500 / 2000 * 255 = 191.
+                    ' Inverted so a faster feed draws lighter. With fmin 1000, fmax 3000 and F1500
+                    ' this gives 255 - 500 / 2000 * 255 = 191.
                     sval = 255 - ((sval - fmin) / (fmax - fmin) * 255)
                 End If
 
@@ -325,12 +329,11 @@ Public Class Form4
                 myPen.Width = laserwidth
                 gr.DrawLine(myPen, pxval + 1, ysize - pyval + 1, xval + 1, ysize - yval + 1)
             End If
-' Every move reaches here, drawn or not, so the previous point and power always follow the path.
+' Every move reaches here, drawn or not, so the previous point always follows the path.
 skipdraw1:
             pxval = xval
             pyval = yval
             pmval = mval
-            psval = sval
             pfval = fval
             ' At speeds 3 and 4 the wait happens only on every 4th or 10th line. Speeds 1 and 2
             ' wait on every line.
@@ -343,20 +346,24 @@ skipdraw1:
                 StepTimer.Start()
                 ukp = False
                 ' DoEvents lets timer, key, resize and close events run inside this wait,
-                ' including handlers that call DrawGCode again. Only StepTimer_Tick and
-                ' FormClosing set ukp to end it.
+                ' including handlers that call DrawGCode again. StepTimer_Tick, FormClosing
+                ' and the end of such a nested DrawGCode set ukp to end it; after the last two
+                ' step mode is off and this pass stops, the nested pass having drawn the path.
                 Do While Not ukp
                     Application.DoEvents()
                 Loop
+                If stepmode = False Then Exit Sub
 skipstep:
                 ' Shows the partial bitmap after each line, whether the line was waited on or
                 ' skipped.
                 GCodeDisplay.Image = bm
             End If
         Next
-        ' Playback is one pass, so the next redraw draws the whole path at once.
+        ' Playback is one pass, so the next redraw draws the whole path at once. An outer pass
+        ' waiting on a line is let go.
         stepmode = False
         StepTimer.Stop()
+        ukp = True
 
         ' The frame is drawn after the path, so it lies on top.
         If showframe = True Then
@@ -399,6 +406,7 @@ skipstep:
         Cursor.Current = System.Windows.Forms.Cursors.Default
 
         myPen.Dispose()
+        gr.Dispose()
 
     End Sub
 
@@ -416,6 +424,9 @@ skipstep:
         smin = 999
         fmin = 99999
         fmax = 0
+        pxval = 0
+        pyval = 0
+        psval = 0
 
         For Each sdtmp In Form3.SendLines2
             xloc = sdtmp.IndexOf("X")
@@ -460,6 +471,10 @@ skipstep:
                 If fval < fmin Then fmin = fval
                 If fval > fmax Then fmax = fval
             End If
+            pxval = xval
+            pyval = yval
+            psval = sval
+            pfval = fval
         Next
 
         ' The frame counts toward the extents only while it is shown.
