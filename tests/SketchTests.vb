@@ -229,8 +229,17 @@ Public Class SketchTests
             Assert.NotNull(Run(Function() F1.PBOriginal.BackgroundImage))
             Assert.Single(CType(Run(Function() GetField(F1, "DXFPoints")), List(Of String)))
             Assert.False(Run(Function() F1.SaveSketch.Enabled))
+            ' A PLT template (File > Sketch Template...) keeps its place under Relocate Origin.
+            File.WriteAllLines(f, {"ValleRio TemplateP,60,40", "X/,0/,0/,0/,0/,0/,0/,0{|}0{|}0", "IN;", "SP1;", "PU400,400;", "PD2000,400;"})
+            Run(Sub() F1.RelocateOriginToolStripMenuItem.Checked = True)
+            Answer(f)
+            Run(Sub() F1.SketchTemplateToolStripMenuItem.PerformClick())
+            Assert.Equal({"10.00,10.00,50.00,10.00,7"}, CType(Run(Function() GetField(F1, "DXFPoints")), List(Of String)))
         Finally
-            Run(Sub() F1.SilentModeToolStripMenuItem.Checked = False)
+            Run(Sub()
+                    F1.SilentModeToolStripMenuItem.Checked = False
+                    F1.RelocateOriginToolStripMenuItem.Checked = False
+                End Sub)
             LeaveSketch()
         End Try
     End Sub

@@ -170,19 +170,6 @@ Public Class VectorTests
         Dim g = GCode()
         Assert.Contains("X100 Y100 M03 S255 F1000", g)
         Assert.Equal({"X25 Y25 M03 S0 F2000", "X75 Y75 M03 S204 F1000"}, g.Skip(g.Count - 5).Take(2))
-        ' A PLT sketch template (File > Sketch Template...) keeps its place under Relocate Origin.
-        Dim t = Path.Combine(TempDir(), "t.t2s")
-        File.WriteAllLines(t, {"ValleRio TemplateP,60,40", "X/,0/,0/,0/,0/,0/,0/,0{|}0{|}0", "IN;", "SP1;", "PU400,400;", "PD2000,400;"})
-        Run(Sub() F1.RelocateOriginToolStripMenuItem.Checked = True)
-        Answer(t)
-        Run(Sub() F1.SketchTemplateToolStripMenuItem.PerformClick())
-        Assert.Equal({"10.00,10.00,50.00,10.00,7"}, Points())
-        Run(Sub()
-                F1.ToolStrip3.Visible = False
-                F1.ToolStrip2.Visible = False
-                F1.ToolStrip1.Visible = True
-                F1.SketchMode = False
-            End Sub)
     End Sub
 
     ' J13: a Gerber file with a stroke and a 2 x 1 mm pad, and a drill file with a 1.2 mm hole in the pad.
