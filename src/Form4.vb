@@ -14,7 +14,7 @@ Public Class Form4
 
     Dim fvalcount As Integer
     Dim stmp As String
-    Dim ukp As Boolean
+    Dim stepreleased As Boolean
     Dim skipcount As Integer
     Dim stepmode As Boolean
     Dim stepspeed As Integer = 2
@@ -58,10 +58,10 @@ Public Class Form4
     End Sub
 
     Private Sub Form4_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Setting ukp ends the wait loop in DrawGCode so playback stops when the form closes.
+        ' Setting stepreleased ends the wait loop in DrawGCode so playback stops when the form closes.
         stepmode = False
         StepTimer.Stop()
-        ukp = True
+        stepreleased = True
     End Sub
 
     Private Sub Form4_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -344,12 +344,12 @@ skipdraw1:
 
                 skipcount = 0
                 StepTimer.Start()
-                ukp = False
+                stepreleased = False
                 ' DoEvents lets timer, key, resize and close events run inside this wait,
                 ' including handlers that call DrawGCode again. StepTimer_Tick, FormClosing
-                ' and the end of such a nested DrawGCode set ukp to end it; after the last two
+                ' and the end of such a nested DrawGCode set stepreleased to end it; after the last two
                 ' step mode is off and this pass stops, the nested pass having drawn the path.
-                Do While Not ukp
+                Do While Not stepreleased
                     Application.DoEvents()
                 Loop
                 If stepmode = False Then Exit Sub
@@ -363,7 +363,7 @@ skipstep:
         ' waiting on a line is let go.
         stepmode = False
         StepTimer.Stop()
-        ukp = True
+        stepreleased = True
 
         ' The frame is drawn after the path, so it lies on top.
         If showframe = True Then
@@ -501,7 +501,7 @@ skipstep:
 
     Private Sub StepTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StepTimer.Tick
         ' Releases one wait in the step loop of DrawGCode.
-        ukp = True
+        stepreleased = True
     End Sub
 
 End Class

@@ -326,7 +326,7 @@ Public Class ControllerTests
                                            AddHandler t.Tick, Sub()
                                                                   ticks += 1
                                                                   If ticks = 1 Then CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
-                                                                  If ticks = 3 Then hung = True : SetField(f, "ukp", True)
+                                                                  If ticks = 3 Then hung = True : SetField(f, "stepreleased", True)
                                                               End Sub
                                            t.Start()
                                            CallPrivate(f, "Form4_KeyDown", f, New KeyEventArgs(Keys.S))
