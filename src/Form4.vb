@@ -32,21 +32,21 @@ Public Class Form4
     ''' there.
     ''' </summary>
     Private Function getvalue(ByVal stmp As String, ByVal startpos As Integer) As Single
-        Dim nstc As Integer = 0
+        Dim numlen As Integer = 0
         getvalue = 0.0
         For i As Integer = startpos To Len(stmp) - 1
             ' GetChar is one-based, so i + 1 is the same character IsDigit tests. Only digits and
             ' dots count, so a leading minus sign gives 0. With "G1 X12.5 Y3" and startpos 4 the
             ' run is "12.5".
             If Char.IsDigit(stmp, i) Or GetChar(stmp, i + 1) = "." Then
-                nstc = nstc + 1
+                numlen = numlen + 1
             Else
-                getvalue = Val(Mid(stmp, startpos + 1, nstc))
+                getvalue = Val(Mid(stmp, startpos + 1, numlen))
                 Exit Function
             End If
         Next
-        If nstc > 0 Then
-            getvalue = Val(Mid(stmp, startpos + 1, nstc))
+        If numlen > 0 Then
+            getvalue = Val(Mid(stmp, startpos + 1, numlen))
         Else
             Exit Function
         End If
