@@ -179,7 +179,7 @@ Public Class Form4
     End Sub
 
     Private Sub DrawGCode()
-        Dim sdtmp As String
+        Dim gcodeline As String
 
         g92 = 0
 
@@ -212,49 +212,49 @@ Public Class Form4
         pmval = 5
         psval = 0
 
-        For Each sdtmp In Form3.SendLines2
-            xloc = sdtmp.IndexOf("X")
-            yloc = sdtmp.IndexOf("Y")
-            mloc = sdtmp.IndexOf("M")
-            If Microsoft.VisualBasic.Left(sdtmp, 3) = "G92" Then g92 = g92 + 1
+        For Each gcodeline In Form3.SendLines2
+            xloc = gcodeline.IndexOf("X")
+            yloc = gcodeline.IndexOf("Y")
+            mloc = gcodeline.IndexOf("M")
+            If Microsoft.VisualBasic.Left(gcodeline, 3) = "G92" Then g92 = g92 + 1
             If Form1.CNCModeZToolStripMenuItem.Checked = False Then
                 If Form3.benbox = False Then
                     If Form3.LaserBotExperimentalToolStripMenuItem.Checked = True Then
-                        sloc = sdtmp.IndexOf("P")
+                        sloc = gcodeline.IndexOf("P")
                     Else
-                        sloc = sdtmp.IndexOf("S")
+                        sloc = gcodeline.IndexOf("S")
                     End If
                 Else
-                    sloc = sdtmp.IndexOf("L")
+                    sloc = gcodeline.IndexOf("L")
                 End If
                 ' More than three distinct F values, as counted in GCodeExtents, make the feed
                 ' rate drive the shade instead of the power word.
-                If fvalcount > 3 Then sloc = sdtmp.IndexOf("F")
+                If fvalcount > 3 Then sloc = gcodeline.IndexOf("F")
             Else
-                sloc = sdtmp.IndexOf("Z")
+                sloc = gcodeline.IndexOf("Z")
             End If
 
             ' x y m and s values are lost if not specified in current command
             'when reading line, keep last x,y,m,s values to use as defaults
             If xloc > -1 Then
-                xval = getvalue(sdtmp, xloc + 1)
+                xval = getvalue(gcodeline, xloc + 1)
             Else
                 xval = pxval
             End If
             If yloc > -1 Then
-                yval = getvalue(sdtmp, yloc + 1)
+                yval = getvalue(gcodeline, yloc + 1)
             Else
                 yval = pyval
             End If
             ' Lines without an M word keep the previous M value, so the laser state carries over
             ' to the next M3, M4 or M5.
             If mloc > -1 Then
-                mval = getvalue(sdtmp, mloc + 1)
+                mval = getvalue(gcodeline, mloc + 1)
             Else
                 mval = pmval
             End If
             If sloc > -1 Then
-                sval = getvalue(sdtmp, sloc + 1)
+                sval = getvalue(gcodeline, sloc + 1)
             Else
                 sval = psval
             End If
@@ -411,7 +411,7 @@ skipstep:
     End Sub
 
     Private Sub GCodeExtents()
-        Dim sdtmp As String
+        Dim gcodeline As String
         fvalcount = 0
         fvallist.Clear()
         ' These sentinels are replaced by the first coordinate read. smax starts at 255 and never
@@ -428,32 +428,32 @@ skipstep:
         pyval = 0
         psval = 0
 
-        For Each sdtmp In Form3.SendLines2
-            xloc = sdtmp.IndexOf("X")
-            yloc = sdtmp.IndexOf("Y")
-            sloc = sdtmp.IndexOf("S")
-            floc = sdtmp.IndexOf("F")
+        For Each gcodeline In Form3.SendLines2
+            xloc = gcodeline.IndexOf("X")
+            yloc = gcodeline.IndexOf("Y")
+            sloc = gcodeline.IndexOf("S")
+            floc = gcodeline.IndexOf("F")
             'x,y,s,f values are lost if not specified in command
 
             'When reading a line, keep the last x,y,s,f values as defaults
 
             If xloc > -1 Then
-                xval = getvalue(sdtmp, xloc + 1)
+                xval = getvalue(gcodeline, xloc + 1)
             Else
                 xval = pxval
             End If
             If yloc > -1 Then
-                yval = getvalue(sdtmp, yloc + 1)
+                yval = getvalue(gcodeline, yloc + 1)
             Else
                 yval = pyval
             End If
             If sloc > -1 Then
-                sval = getvalue(sdtmp, sloc + 1)
+                sval = getvalue(gcodeline, sloc + 1)
             Else
                 sval = psval
             End If
             If floc > -1 Then
-                fval = getvalue(sdtmp, floc + 1)
+                fval = getvalue(gcodeline, floc + 1)
             Else
                 fval = pfval
             End If
