@@ -3,7 +3,7 @@ Imports System.ComponentModel
 Public Class Form5
     Dim useredit As Boolean 'defeat text changed at beginning and end
     Dim testv As Object
-    Dim lriprogress As Boolean
+    Dim resettingboxes As Boolean
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
         SXSize.Value = 150
         SYSize.Value = 150
@@ -174,9 +174,9 @@ Public Class Form5
             End If
             useredit = True
         ElseIf Form1.form5mode = 2 Then
-            ' lriprogress stops the TextChanged handlers from running while the boxes are reset
+            ' resettingboxes stops the TextChanged handlers from running while the boxes are reset
             ' here.
-            lriprogress = True
+            resettingboxes = True
             ' Offsets still in the boxes are cleared if they would leave the canvas under 10 in
             ' either dimension at the current size.
             If Form1.sketchH + Val(TextBox1.Text) + Val(TextBox2.Text) < 10 Then
@@ -193,7 +193,7 @@ Public Class Form5
             SketchRescalePanel.Visible = False
             SketchSetupPanel.Visible = False
             CanvasSizePanel.Visible = True
-            lriprogress = False
+            resettingboxes = False
             Me.AcceptButton = Button4
             Me.CancelButton = Button5
         ElseIf Form1.form5mode = 3 Then
@@ -396,7 +396,7 @@ Public Class Form5
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
-        If lriprogress = True Then
+        If resettingboxes = True Then
             Exit Sub
         End If
         Try
@@ -414,7 +414,7 @@ Public Class Form5
     End Sub
 
     Private Sub TextBox2_TextChanged(sender As Object, e As EventArgs) Handles TextBox2.TextChanged
-        If lriprogress = True Then
+        If resettingboxes = True Then
             Exit Sub
         End If
         Try
@@ -429,7 +429,7 @@ Public Class Form5
     End Sub
 
     Private Sub TextBox3_TextChanged(sender As Object, e As EventArgs) Handles TextBox3.TextChanged
-        If lriprogress = True Then
+        If resettingboxes = True Then
             Exit Sub
         End If
         Try
@@ -446,7 +446,7 @@ Public Class Form5
     End Sub
 
     Private Sub TextBox4_TextChanged(sender As Object, e As EventArgs) Handles TextBox4.TextChanged
-        If lriprogress = True Then
+        If resettingboxes = True Then
             Exit Sub
         End If
         Try
