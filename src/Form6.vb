@@ -93,7 +93,7 @@ Public Class Form6
     Private Sub updatependingchanges()
         Dim dmin As String
         Dim dmout As Integer
-        Dim spmstring As String
+        Dim spmsetting As String
         ' Val gives 0 for blank or non-numeric text, so this stops a divide by zero and leaves the
         ' last output lines in place.
         If cir = 0 Or spr = 0 Then
@@ -105,9 +105,9 @@ Public Class Form6
         ' 3200 / 62.832 ≈ 50.93 becomes 51.
         spm = spr / cir
         If XRB.Checked = True Then
-            spmstring = "100"
+            spmsetting = "100"
         Else
-            spmstring = "101"
+            spmsetting = "101"
         End If
         ' Bits are X=1, Y=2 and Z=4. When swapping, the rotary axis bit is the inverse of its menu
         ' swap setting, and the other axes keep theirs. For example, with X rotary and no menu
@@ -145,7 +145,7 @@ Public Class Form6
                 dmout = dmout + 4
             End If
         End If
-        Form3.f6outputline1 = "$" & spmstring & "=" & spm.ToString("#")
+        Form3.f6outputline1 = "$" & spmsetting & "=" & spm.ToString("#")
         Form3.f6outputline2 = "$3=" & dmout.ToString()
         ' Form3 always gets the $3 line, but it is shown here only when swapping direction.
         If RevCB.Checked = True Then
