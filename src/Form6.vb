@@ -92,7 +92,7 @@ Public Class Form6
     End Sub
     Private Sub updatependingchanges()
         Dim dmin As String
-        Dim dmout As Integer
+        Dim dirmask As Integer
         Dim spmsetting As String
         ' Val gives 0 for blank or non-numeric text, so this stops a divide by zero and leaves the
         ' last output lines in place.
@@ -100,7 +100,7 @@ Public Class Form6
             Exit Sub
         End If
         dmin = ""
-        dmout = 0
+        dirmask = 0
         ' spm is an Integer, so the quotient is rounded to a whole number of steps. For example,
         ' 3200 / 62.832 ≈ 50.93 becomes 51.
         spm = spr / cir
@@ -115,38 +115,38 @@ Public Class Form6
         If RevCB.Checked = True Then
             If XRB.Checked = True Then
                 If Form3.SwapXAxisDirectionToolStripMenuItem.Checked = False Then
-                    dmout = dmout + 1
+                    dirmask = dirmask + 1
                 End If
                 If Form3.SwapYAxisDirectionToolStripMenuItem.Checked = True Then
-                    dmout = dmout + 2
+                    dirmask = dirmask + 2
                 End If
                 If Form3.SwapZAxisDirectionToolStripMenuItem.Checked = True Then
-                    dmout = dmout + 4
+                    dirmask = dirmask + 4
                 End If
             Else
                 If Form3.SwapXAxisDirectionToolStripMenuItem.Checked = True Then
-                    dmout = dmout + 1
+                    dirmask = dirmask + 1
                 End If
                 If Form3.SwapYAxisDirectionToolStripMenuItem.Checked = False Then
-                    dmout = dmout + 2
+                    dirmask = dirmask + 2
                 End If
                 If Form3.SwapZAxisDirectionToolStripMenuItem.Checked = True Then
-                    dmout = dmout + 4
+                    dirmask = dirmask + 4
                 End If
             End If
         Else
             If Form3.SwapXAxisDirectionToolStripMenuItem.Checked = True Then
-                dmout = dmout + 1
+                dirmask = dirmask + 1
             End If
             If Form3.SwapYAxisDirectionToolStripMenuItem.Checked = True Then
-                dmout = dmout + 2
+                dirmask = dirmask + 2
             End If
             If Form3.SwapZAxisDirectionToolStripMenuItem.Checked = True Then
-                dmout = dmout + 4
+                dirmask = dirmask + 4
             End If
         End If
         Form3.f6outputline1 = "$" & spmsetting & "=" & spm.ToString("#")
-        Form3.f6outputline2 = "$3=" & dmout.ToString()
+        Form3.f6outputline2 = "$3=" & dirmask.ToString()
         ' Form3 always gets the $3 line, but it is shown here only when swapping direction.
         If RevCB.Checked = True Then
             ChangesLabel.Text = Form3.f6outputline1 & vbCrLf & Form3.f6outputline2
