@@ -91,7 +91,6 @@ Public Class Form6
         End Try
     End Sub
     Private Sub updatependingchanges()
-        Dim dmin As String
         Dim dirmask As Integer
         Dim spmsetting As String
         ' Val gives 0 for blank or non-numeric text, so this stops a divide by zero and leaves the
@@ -99,7 +98,6 @@ Public Class Form6
         If cir = 0 Or spr = 0 Then
             Exit Sub
         End If
-        dmin = ""
         dirmask = 0
         ' spm is an Integer, so the quotient is rounded to a whole number of steps. For example,
         ' 3200 / 62.832 ≈ 50.93 becomes 51.
