@@ -245,7 +245,6 @@ Partial Public Class Form1
         ' a mouse X of 100 gives fX = 50.
         Dim fX As Double = e.X / gMagX
         Dim fY As Double = e.Y / gMagY
-        Dim currpos As Point = New Point(CInt(fX), CInt(fY))
 
         If SketchMode = False Or ToolStrip2.Visible = False Then Exit Sub
         Panel1.Focus()
@@ -264,10 +263,10 @@ Partial Public Class Form1
                 SplitString(4) = CStr(Val(SplitString(4)) + (e.Y - gMovePos.Y) / gMagY)
             ElseIf SplitString(0) = "A" Then
                 If e.X = gMovePos.X AndAlso e.Y = gMovePos.Y Then Exit Sub
-                Dim ss1 As String() = Split(gShapeDef(CInt(SplitString(1))), "/,")
-                ss1(1) = CStr(Val(ss1(1)) + (e.X - gMovePos.X) / gMagX)
-                ss1(2) = CStr(Val(ss1(2)) + (e.Y - gMovePos.Y) / gMagY)
-                gShapeDef(CInt(SplitString(1))) = Join(ss1, "/,")
+                Dim parentDef As String() = Split(gShapeDef(CInt(SplitString(1))), "/,")
+                parentDef(1) = CStr(Val(parentDef(1)) + (e.X - gMovePos.X) / gMagX)
+                parentDef(2) = CStr(Val(parentDef(2)) + (e.Y - gMovePos.Y) / gMagY)
+                gShapeDef(CInt(SplitString(1))) = Join(parentDef, "/,")
                 ' Clearing the generated flag makes gRedraw rebuild the polygon from the moved
                 ' point. It is set back afterwards so later redraws reuse the result.
                 atPolyGenerated(gShapeSelected) = False
@@ -402,10 +401,10 @@ Partial Public Class Form1
                     ChangeShapeDef()
                     gMovePos = Nothing
                 Else
-                    Dim ss1 As String() = Split(gShapeDef(CInt(SplitString(1))), "/,", , CompareMethod.Binary)
-                    ss1(1) = CStr(Val(ss1(1)) + (e.X - gMovePos.X) / gMagX)
-                    ss1(2) = CStr(Val(ss1(2)) + (e.Y - gMovePos.Y) / gMagY)
-                    gShapeDef(CInt(SplitString(1))) = Join(ss1, "/,")
+                    Dim parentDef As String() = Split(gShapeDef(CInt(SplitString(1))), "/,", , CompareMethod.Binary)
+                    parentDef(1) = CStr(Val(parentDef(1)) + (e.X - gMovePos.X) / gMagX)
+                    parentDef(2) = CStr(Val(parentDef(2)) + (e.Y - gMovePos.Y) / gMagY)
+                    gShapeDef(CInt(SplitString(1))) = Join(parentDef, "/,")
 
                     ' Moving a point of a polygon segment needs the whole sketch polygon set
                     ' rebuilt. The rebuild replaces the selection, so it is saved first and
