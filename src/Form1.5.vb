@@ -29,7 +29,7 @@ Partial Public Class Form1
             gMovePos = Point.Empty
             ' Only entries above 0 can be deleted; -1 means nothing is selected.
             If gShapeSelected > 0 Then
-                Dim x As Integer = 0
+                Dim shift As Integer = 0
                 If Strings.Left(gShapeDef(gShapeSelected), 1) = "A" Then
                     gShapeDef.RemoveAt(gShapeSelected)
                     ' An arc occupies two entries, the arc and the one just before it, so both go.
@@ -51,10 +51,10 @@ Partial Public Class Form1
                         ' to close the gap; earlier slots copy onto themselves. With the arc at 5,
                         ' slot 4 takes slot 6.
                         If gShapeSelected - 1 = i Then
-                            x = 2
+                            shift = 2
                         End If
-                        gRotate(i) = gRotate(i + x)
-                        gFlip(i) = gFlip(i + x)
+                        gRotate(i) = gRotate(i + shift)
+                        gFlip(i) = gFlip(i + shift)
                     Next
                     gShapeSelected = -1
                     gObjects -= 2
@@ -91,13 +91,13 @@ Partial Public Class Form1
                             End If
                         End If
                         If gShapeSelected = i Then
-                            x = 1
+                            shift = 1
                         End If
                         ' Same shift as for arcs, but by one slot and also applied to
                         ' atPolyGenerated. Deleting 3 makes slot 3 take slot 4.
-                        atPolyGenerated(i) = atPolyGenerated(i + x)
-                        gRotate(i) = gRotate(i + x)
-                        gFlip(i) = gFlip(i + x)
+                        atPolyGenerated(i) = atPolyGenerated(i + shift)
+                        gRotate(i) = gRotate(i + shift)
+                        gFlip(i) = gFlip(i + shift)
                     Next
                     gShapeSelected = -1
                     gObjects -= 1
