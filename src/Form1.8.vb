@@ -15,10 +15,10 @@ Partial Public Class Form1
         ' of range.
         adjustimage()
         LinesGenerated = False
-        Dim threst As Object = InputBox("Enter Threshold 0.1 to 1 :" + vbNewLine + vbNewLine + "This threshold value determines if the pixel is" + vbNewLine + "converted to black or white, 0.4-0.7 recommended.", "B/W Threshold", Threshold)
+        Dim entry As Object = InputBox("Enter Threshold 0.1 to 1 :" + vbNewLine + vbNewLine + "This threshold value determines if the pixel is" + vbNewLine + "converted to black or white, 0.4-0.7 recommended.", "B/W Threshold", Threshold)
         ' Val of cancelled or non-numeric input is 0, so the old threshold stays.
-        If Val(threst) >= 0.1 And Val(threst) <= 1 Then
-            Threshold = threst
+        If Val(entry) >= 0.1 And Val(entry) <= 1 Then
+            Threshold = entry
             My.Settings.setthres = Threshold
             If BW1bitToolStripMenuItem.Checked = True Then
                 If AdjustedImage Is Nothing Then Exit Sub
