@@ -437,11 +437,9 @@ Partial Public Class Form1
 
     End Sub
     Private Sub UseProfiles()
-        Dim proflines As Integer
-        proflines = profileslist.Count
         ' At least six lines are needed. Fewer leaves all six menu names unchanged, and lines
         ' after the sixth are not used here.
-        If proflines > 5 Then
+        If profileslist.Count > 5 Then
             ' The menu name is the text before the first comma, e.g. "Diode,1000,255" gives
             ' "Diode". A line without a comma is used whole.
             Default1ToolStripMenuItem.Text = profileslist(0).Split(",")(0)
