@@ -54,7 +54,7 @@ Partial Public Class Form1
     Public gFlip(0) As Single
     Private atPolyGenerated(0) As Boolean
     Private atPolyParent(0) As Integer
-    Private HelpPath As String = System.Windows.Forms.Application.StartupPath.ToString + "\resources\" + "ValleRio.chm"
+    Private HelpPath As String = System.Windows.Forms.Application.StartupPath + "\resources\" + "ValleRio.chm"
 
     Private genHatch As Boolean = False
     Private genHatchD As Boolean = False
