@@ -129,9 +129,7 @@ Partial Public Class Form1
     Private Sub ImportVector()
         OpenFileDialog1.Filter = "Vector files|*.dxf;*.plt|All files (*.*)|*.*"
         OpenFileDialog1.FileName = ""
-        Dim DialogResult As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog()
-
-        If DialogResult = Windows.Forms.DialogResult.OK Then
+        If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             VectorFileName = OpenFileDialog1.FileName
 
             ' The extension check ignores case. Any file that is not .DXF, including those picked
@@ -168,9 +166,7 @@ Partial Public Class Form1
 
             OpenFileDialog1.Filter = "AutoCAD DXF files|*.dxf|All files (*.*)|*.*"
             OpenFileDialog1.FileName = ""
-            Dim DialogResult As System.Windows.Forms.DialogResult = OpenFileDialog1.ShowDialog()
-
-            If DialogResult = Windows.Forms.DialogResult.OK Then
+            If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 valid = True
 
