@@ -3,8 +3,6 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class Form1
 
-    ' Image jobs
-
     ''' <summary>
     ''' Loads a picture (the shipped sample when loadsamples is 1, otherwise the one picked in the dialog; a
     ''' cancelled dialog changes nothing), leaves vector, sketch and trace mode, and builds the grey original

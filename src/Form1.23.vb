@@ -1,7 +1,5 @@
 Partial Public Class Form1
 
-    ' Vector jobs
-
     ''' <summary>
     ''' Lays out the arc of one bulged polyline segment from p1 to p2 for GraphicsPath.AddArc: sets
     ''' rCircle to the square around the centre, startDeg to the angle of p1 and sweepDeg to the signed

@@ -3,8 +3,6 @@ Imports System.Drawing.Text
 
 Partial Public Class Form1
 
-    ' Sketch canvas
-
     ' Glyph outlines of the arc text being laid out; DrawTextOnSegment adds each character to it and
     ' gRedraw keeps it in gPath for the arc entry, so the G-code cuts what the canvas shows.
     Private atPath As GraphicsPath

@@ -5,8 +5,6 @@ Imports System.Runtime.InteropServices
 
 Partial Public Class Form1
 
-    ' Sketch output
-
     ''' <summary>
     ''' Writes FileLines as a complete vector program, in the manner of DXF2GCode, from the sketch's
     ''' shapes: their outlines (unless Exclude Outline leaves them to the hatch), hatch lines inside

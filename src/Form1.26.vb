@@ -1,7 +1,5 @@
 Partial Public Class Form1
 
-    ' Tracing
-
     ''' <summary>
     ''' Turns the outlines in PolygonS into vector G-code through WriteVectorGCode. Pixels become millimetres
     ''' through Resolution, with Y counted up from the bottom. The outlines run along pixel borders, so the
