@@ -9,7 +9,7 @@ Partial Public Class Form1
     ''' and the adjusted picture at one pixel per scan line in the current mode.
     ''' </summary>
     Sub OpenImage()
-        Dim shown As String = OpenFileDialog1.FileName
+        Dim previousName As String = OpenFileDialog1.FileName
         If loadsamples = 1 Then
             loadsamples = 0
             OpenFileDialog1.FileName = Path.Combine(Application.StartupPath, "resources", "Greyscale.png")
@@ -17,7 +17,7 @@ Partial Public Class Form1
             OpenFileDialog1.Filter = "Image files|*.jpg;*.bmp|All files (*.*)|*.*"
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog() <> Windows.Forms.DialogResult.OK Then
-                OpenFileDialog1.FileName = shown
+                OpenFileDialog1.FileName = previousName
                 Exit Sub
             End If
         End If
@@ -27,7 +27,7 @@ Partial Public Class Form1
                 LoadedImage = New Bitmap(b)
             End Using
         Catch ex As Exception
-            OpenFileDialog1.FileName = shown
+            OpenFileDialog1.FileName = previousName
             MessageBox.Show("Invalid format.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End Try
@@ -130,15 +130,15 @@ Partial Public Class Form1
     End Function
 
     ''' <summary>
-    ''' Brightness (-127..127) shifts every level by bvalue, contrast (-127..127) scales about mid grey by
-    ''' (127 + cvalue)/127, then gamma (hundredths, 50..200) above 1 lightens the mid tones. Levels are
+    ''' Brightness (-127..127) shifts every level by brightness, contrast (-127..127) scales about mid grey by
+    ''' (127 + contrast)/127, then gamma (hundredths, 50..200) above 1 lightens the mid tones. Levels are
     ''' clipped to 0..255; (0, 0, 100) gives an identical copy.
     ''' </summary>
-    Function imgBalance(ByVal img As Bitmap, ByVal bvalue As Integer, ByVal cvalue As Integer, ByVal gvalue As Integer) As Bitmap
+    Function imgBalance(ByVal img As Bitmap, ByVal brightness As Integer, ByVal contrast As Integer, ByVal gamma As Integer) As Bitmap
         Dim lut(255) As Byte
         For i As Integer = 0 To 255
-            Dim v As Double = Math.Min(Math.Max((i / 255 - 0.5) * (127 + cvalue) / 127 + 0.5 + bvalue / 255, 0), 1)
-            lut(i) = CByte(255 * v ^ (100 / gvalue))
+            Dim v As Double = Math.Min(Math.Max((i / 255 - 0.5) * (127 + contrast) / 127 + 0.5 + brightness / 255, 0), 1)
+            lut(i) = CByte(255 * v ^ (100 / gamma))
         Next
         Return imgLevels(img, lut)
     End Function
