@@ -221,14 +221,14 @@ Partial Public Class Form1
         Dim fig As New List(Of PointF)
         If p.PointCount = 0 Then Return figs
         Dim pts() As PointF = p.PathPoints
-        Dim tps() As Byte = p.PathTypes
+        Dim types() As Byte = p.PathTypes
         For k As Integer = 0 To pts.Length - 1
-            If tps(k) = 0 AndAlso fig.Count > 0 Then
+            If types(k) = 0 AndAlso fig.Count > 0 Then
                 If fig.Count > 1 Then figs.Add(fig.ToArray)
                 fig.Clear()
             End If
             fig.Add(pts(k))
-            If (tps(k) And &H80) <> 0 Then
+            If (types(k) And &H80) <> 0 Then
                 fig.Add(fig(0))
                 figs.Add(fig.ToArray)
                 fig.Clear()

@@ -58,28 +58,28 @@ Partial Public Class Form1
     ' Hatch lines at the given angle and spacing (mm) inside the closed outlines, even-odd as the
     ' canvas fills them; every other line runs back, so the head sweeps to and fro.
     Private Function SketchHatch(ByVal outlines As List(Of PointF()), ByVal angle As Single, ByVal spc As Single) As List(Of PointF())
-        Dim hl As New List(Of PointF())
-        Dim toh As New Matrix
-        toh.Rotate(-angle)
+        Dim hatchLines As New List(Of PointF())
+        Dim toLevel As New Matrix
+        toLevel.Rotate(-angle)
         Dim back As New Matrix
         back.Rotate(angle)
-        Dim rp As New List(Of PointF())
+        Dim turned As New List(Of PointF())
         Dim ymin As Single = Single.MaxValue
         Dim ymax As Single = Single.MinValue
         For Each o As PointF() In outlines
             Dim q() As PointF = CType(o.Clone, PointF())
-            toh.TransformPoints(q)
-            rp.Add(q)
+            toLevel.TransformPoints(q)
+            turned.Add(q)
             For Each t As PointF In q
                 ymin = Math.Min(ymin, t.Y)
                 ymax = Math.Max(ymax, t.Y)
             Next
         Next
-        If rp.Count = 0 OrElse spc <= 0 Then Return hl
+        If turned.Count = 0 OrElse spc <= 0 Then Return hatchLines
         Dim n As Integer = 0
         For y As Single = ymin + spc / 2 To ymax Step spc
             Dim xs As New List(Of Single)
-            For Each q As PointF() In rp
+            For Each q As PointF() In turned
                 For k As Integer = 0 To q.Length - 2
                     If (q(k).Y <= y) <> (q(k + 1).Y <= y) Then xs.Add(q(k).X + (y - q(k).Y) * (q(k + 1).X - q(k).X) / (q(k + 1).Y - q(k).Y))
                 Next
@@ -90,10 +90,10 @@ Partial Public Class Form1
             For k As Integer = 0 To xs.Count - 2 Step 2
                 Dim seg() As PointF = {New PointF(xs(k), y), New PointF(xs(k + 1), y)}
                 back.TransformPoints(seg)
-                hl.Add(seg)
+                hatchLines.Add(seg)
             Next
         Next
-        Return hl
+        Return hatchLines
     End Function
 
     ''' <summary>
