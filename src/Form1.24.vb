@@ -223,12 +223,12 @@ Partial Public Class Form1
         Dim pts() As PointF = p.PathPoints
         Dim types() As Byte = p.PathTypes
         For k As Integer = 0 To pts.Length - 1
-            If types(k) = 0 AndAlso fig.Count > 0 Then
+            If types(k) = PathPointType.Start AndAlso fig.Count > 0 Then
                 If fig.Count > 1 Then figs.Add(fig.ToArray)
                 fig.Clear()
             End If
             fig.Add(pts(k))
-            If (types(k) And &H80) <> 0 Then
+            If (types(k) And PathPointType.CloseSubpath) <> 0 Then
                 fig.Add(fig(0))
                 figs.Add(fig.ToArray)
                 fig.Clear()
