@@ -26,7 +26,7 @@ Namespace Global.gTraceOutline
         Public Function TraceOutline(ByVal bmp As Bitmap, ByVal pt As Point) As String
             Dim paths As New List(Of List(Of Curve))
             Dim found As List(Of Curve) = Nothing
-            Dim size As Double = Double.MaxValue
+            Dim smallestArea As Double = Double.MaxValue
             Dim cx As Double = pt.X + 0.5, cy As Double = pt.Y + 0.5
             Potrace.Clear()
             Potrace.turnpolicy = TurnPolicy.Black
@@ -42,9 +42,9 @@ Namespace Global.gTraceOutline
                     If (c.A.y > cy) <> (c.B.y > cy) AndAlso cx < c.A.x + (cy - c.A.y) * (c.B.x - c.A.x) / (c.B.y - c.A.y) Then inside = Not inside
                     area += c.A.x * c.B.y - c.B.x * c.A.y
                 Next
-                If inside AndAlso Math.Abs(area) < size Then
+                If inside AndAlso Math.Abs(area) < smallestArea Then
                     found = p
-                    size = Math.Abs(area)
+                    smallestArea = Math.Abs(area)
                 End If
             Next
             If found Is Nothing Then Return Nothing
