@@ -20,9 +20,9 @@ Partial Public Class Form1
         Next
         If ToolStripButton33.Checked AndAlso shapes.PointCount > 0 Then
             ' Only a success replaces the shapes; libgdiplus answers NotImplemented (6).
-            Dim np As FieldInfo = GetType(GraphicsPath).GetField("nativePath", BindingFlags.NonPublic Or BindingFlags.Instance)
-            Dim cp As GraphicsPath = CType(shapes.Clone, GraphicsPath)
-            If np IsNot Nothing AndAlso GdipWindingModeOutline(New HandleRef(cp, CType(np.GetValue(cp), IntPtr)), IntPtr.Zero, 0.25F) = 0 Then shapes = cp
+            Dim nativePathField As FieldInfo = GetType(GraphicsPath).GetField("nativePath", BindingFlags.NonPublic Or BindingFlags.Instance)
+            Dim merged As GraphicsPath = CType(shapes.Clone, GraphicsPath)
+            If nativePathField IsNot Nothing AndAlso GdipWindingModeOutline(New HandleRef(merged, CType(nativePathField.GetValue(merged), IntPtr)), IntPtr.Zero, 0.25F) = 0 Then shapes = merged
         End If
         Dim tomm As New Matrix(1.0F / gMagX, 0, 0, -1.0F / gMagY, 0, sketchH)
         shapes.Flatten(tomm, 0.02F)

@@ -195,12 +195,12 @@ Partial Public Class Form1
                 oy = (cs.Height - img.Height) / 2
         End Select
         ' The shown image may be a scaled copy of AdjustedImage.
-        Dim px As New Point(Int((pt.X - ox) / fx * AdjustedImage.Width / img.Width), Int((pt.Y - oy) / fy * AdjustedImage.Height / img.Height))
-        If px.X < 0 Or px.Y < 0 Or px.X >= AdjustedImage.Width Or px.Y >= AdjustedImage.Height Then Exit Sub
+        Dim pixel As New Point(Int((pt.X - ox) / fx * AdjustedImage.Width / img.Width), Int((pt.Y - oy) / fy * AdjustedImage.Height / img.Height))
+        If pixel.X < 0 Or pixel.Y < 0 Or pixel.X >= AdjustedImage.Width Or pixel.Y >= AdjustedImage.Height Then Exit Sub
 
         adjustimage()
         AdjustedImage = blackwhite(AdjustedImage)
-        Dim outline As String = New gTraceOutline.gTraceOutline().TraceOutline(ConvertTo24bpp(AdjustedImage), px)
+        Dim outline As String = New gTraceOutline.gTraceOutline().TraceOutline(ConvertTo24bpp(AdjustedImage), pixel)
         If outline IsNot Nothing Then PolygonS.Add(outline)
         PBOriginal.Image = AdjustedImage
         drawTrace()
