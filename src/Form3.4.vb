@@ -31,7 +31,7 @@ Partial Public Class Form3
         End If
 
         If mode <> 1 Then
-            aProgressBarSent.ProgressState = 0
+            aProgressBarSent.ProgressState = hsProgressBar.hsProgressBar.State.None
         End If
         ' In the alarm state, status polling is restarted unless the run timer is already polling.
         If (mode = 9) And (RunStatusTimer.Enabled = False) Then
@@ -54,10 +54,10 @@ Partial Public Class Form3
 
             If pausedGCode Then
                 'Continue will pick up where it left off, No restarts the job from the beginning
-                Dim dlgrType As DialogResult
-                dlgrType = MessageBox.Show("Continue sending?" & vbNewLine & vbNewLine & "No will restart from beginning.", "G-Code Resume", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-                If dlgrType = Windows.Forms.DialogResult.Yes Then
-                    aProgressBarSent.ProgressState = 0
+                Dim answer As DialogResult
+                answer = MessageBox.Show("Continue sending?" & vbNewLine & vbNewLine & "No will restart from beginning.", "G-Code Resume", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+                If answer = Windows.Forms.DialogResult.Yes Then
+                    aProgressBarSent.ProgressState = hsProgressBar.hsProgressBar.State.None
                     SendLine("M03 S0")  'make sure laser off
                     SendLine("G90")     'go to absolute mode
                     ' Step back one line so the last line sent before the pause is sent again. It
@@ -109,7 +109,7 @@ Partial Public Class Form3
                 Else
                     aProgressBarSent.Value = 0
                     aProgressBarSent.ProgressText = ""
-                    aProgressBarSent.ProgressState = 0
+                    aProgressBarSent.ProgressState = hsProgressBar.hsProgressBar.State.None
                     pausedGCode = False
                     LinesSent = 0
                     LinesOK = 0
