@@ -434,29 +434,29 @@ Partial Public Class Form3
 
     Private Sub UpdatePositions()
         Dim temp1 As String
-        Dim temp2() As String
+        Dim fields() As String
 
         ' The legacy report is comma-separated, as in "<Idle,MPos:1.000,2.000,3.000,WPos:...>".
         ' The third value after MPos ends at the next comma, while the last WPos value carries the
         ' closing ">", which is stripped off.
         If grblver = 0 Then
             temp1 = rx.Substring(rx.IndexOf("MPos:") + 5)
-            temp2 = Split(temp1, ",")
-            mposx = Val(temp2(0))
-            mposy = Val(temp2(1))
-            If Microsoft.VisualBasic.Right(temp2(2), 1) = ">" Then
-                mposz = Val(Microsoft.VisualBasic.Left(temp2(2), Len(temp2(2)) - 1))
+            fields = Split(temp1, ",")
+            mposx = Val(fields(0))
+            mposy = Val(fields(1))
+            If Microsoft.VisualBasic.Right(fields(2), 1) = ">" Then
+                mposz = Val(Microsoft.VisualBasic.Left(fields(2), Len(fields(2)) - 1))
             Else
-                mposz = Val(temp2(2))
+                mposz = Val(fields(2))
             End If
             temp1 = rx.Substring(rx.IndexOf("WPos:") + 5)
-            temp2 = Split(temp1, ",")
-            wposx = Val(temp2(0))
-            wposy = Val(temp2(1))
-            If Microsoft.VisualBasic.Right(temp2(2), 1) = ">" Then
-                wposz = Val(Microsoft.VisualBasic.Left(temp2(2), Len(temp2(2)) - 1))
+            fields = Split(temp1, ",")
+            wposx = Val(fields(0))
+            wposy = Val(fields(1))
+            If Microsoft.VisualBasic.Right(fields(2), 1) = ">" Then
+                wposz = Val(Microsoft.VisualBasic.Left(fields(2), Len(fields(2)) - 1))
             Else
-                wposz = Val(temp2(2))
+                wposz = Val(fields(2))
             End If
 
             If machinepos = False Then
@@ -470,46 +470,46 @@ Partial Public Class Form3
             End If
         Else
             'check for new structure with <>
-            Dim temp3() As String
-            temp2 = Split(rx, "|")
+            Dim values() As String
+            fields = Split(rx, "|")
 
             ' A report without any "|" that still contains "WPos:" means the older format, so
             ' parsing falls back for the next report.
-            If temp2.Length = 1 Then
+            If fields.Length = 1 Then
                 If rx.IndexOf("WPos:") <> -1 Then
                     grblver = 0  'revert
                 End If
             End If
 
-            For Each temp1 In temp2
+            For Each temp1 In fields
                 If Microsoft.VisualBasic.Left(temp1, 5) = "MPos:" Then
-                    temp3 = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 5), ",")
-                    mposx = Val(temp3(0))
-                    mposy = Val(temp3(1))
-                    mposz = Val(temp3(2))
+                    values = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 5), ",")
+                    mposx = Val(values(0))
+                    mposy = Val(values(1))
+                    mposz = Val(values(2))
                 End If
                 ' WCO is not present in every report, so the last offset seen stays in use until a
                 ' new one arrives.
                 If Microsoft.VisualBasic.Left(temp1, 4) = "WCO:" Then
-                    temp3 = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 4), ",")
-                    oposx = Val(temp3(0))
-                    oposy = Val(temp3(1))
-                    If Microsoft.VisualBasic.Right(temp3(2), 1) = ">" Then
-                        oposz = Val(Microsoft.VisualBasic.Left(temp3(2), Len(temp3(2)) - 1))
+                    values = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 4), ",")
+                    oposx = Val(values(0))
+                    oposy = Val(values(1))
+                    If Microsoft.VisualBasic.Right(values(2), 1) = ">" Then
+                        oposz = Val(Microsoft.VisualBasic.Left(values(2), Len(values(2)) - 1))
                     Else
-                        oposz = Val(temp3(2))
+                        oposz = Val(values(2))
                     End If
                 End If
                 If Microsoft.VisualBasic.Left(temp1, 3) = "Ov:" Then
-                    temp3 = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 3), ",")
+                    values = Split(Microsoft.VisualBasic.Right(temp1, Len(temp1) - 3), ",")
                     ' The override values arrive in the order feed, rapid, spindle. The spindle
                     ' value is shown as laser power.
-                    frovalue = Val(temp3(0))
-                    rrovalue = Val(temp3(1))
-                    If Microsoft.VisualBasic.Right(temp3(2), 1) = ">" Then
-                        srovalue = Val(Microsoft.VisualBasic.Left(temp3(2), Len(temp3(2)) - 1))
+                    frovalue = Val(values(0))
+                    rrovalue = Val(values(1))
+                    If Microsoft.VisualBasic.Right(values(2), 1) = ">" Then
+                        srovalue = Val(Microsoft.VisualBasic.Left(values(2), Len(values(2)) - 1))
                     Else
-                        srovalue = Val(temp3(2))
+                        srovalue = Val(values(2))
                     End If
                     FROLabel.Text = "Feed Rate: " & frovalue.ToString + "%"
                     SROLabel.Text = "Power: " & srovalue.ToString + "%"
