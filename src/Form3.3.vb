@@ -29,7 +29,7 @@ Partial Public Class Form3
 
     Private Sub ProcessRX(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim txt As String = ""
-        Dim desc As String = ""
+        Dim defaultValue As String = ""
 
         If rx.Length > 0 Then
             ' Replies starting with "<" are real-time status reports; they go to StatusMsg and
@@ -199,144 +199,144 @@ Partial Public Class Form3
                     MessageTB.AppendText(rx.ToString() + vbCrLf)     'no change for onefive
                 Else
                     txt = ""
-                    desc = ""
+                    defaultValue = ""
                     If Strings.Left(rx.ToString(), 3) = "$0=" Then
                         txt = "Step pulse, microseconds"
-                        desc = "(10)"
+                        defaultValue = "(10)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$1=" Then
                         txt = "Step idle delay, milliseconds"
-                        desc = "(25)"
+                        defaultValue = "(25)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$2=" Then
                         txt = "Step port invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$3=" Then
                         txt = "Direction port invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$4=" Then
                         txt = "Step enable invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$5=" Then
                         txt = "Limit pins invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 3) = "$6=" Then
                         txt = "Probe pin invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$10=" Then
                         txt = "Status report, mask"
-                        desc = "(1)"
+                        defaultValue = "(1)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$11=" Then
                         txt = "Junction deviation, mm"
-                        desc = "(0.020)"
+                        defaultValue = "(0.020)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$12=" Then
                         txt = "Arc tolerance, mm"
-                        desc = "(0.020)"
+                        defaultValue = "(0.020)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$13=" Then
                         txt = "Report inches, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$20=" Then
                         txt = "Soft limits, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$21=" Then
                         txt = "Hard limits, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$22=" Then
                         txt = "Homing cycle, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$23=" Then
                         txt = "Homing dir invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$24=" Then
                         txt = "Homing feed, mm/min"
-                        desc = "(100.000)"
+                        defaultValue = "(100.000)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$25=" Then
                         txt = "Homing seek, mm/min"
-                        desc = "(1000.000)"
+                        defaultValue = "(1000.000)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$26=" Then
                         txt = "Homing debounce, milliseconds"
-                        desc = "(250)"
+                        defaultValue = "(250)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$27=" Then
                         txt = "Homing pull-off, mm"
-                        desc = "(1.000)"
+                        defaultValue = "(1.000)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$30=" Then
                         txt = "Max spindle speed, RPM"
-                        desc = "(255)"
+                        defaultValue = "(255)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$31=" Then
                         txt = "Min spindle speed, RPM"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
                     If Strings.Left(rx.ToString(), 4) = "$32=" Then
                         txt = "Laser mode, boolean"
-                        desc = "(1)"
+                        defaultValue = "(1)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$100=" Then
                         txt = "X steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$101=" Then
                         txt = "Y steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$102=" Then
                         txt = "Z steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$110=" Then
                         txt = "X Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$111=" Then
                         txt = "Y Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$112=" Then
                         txt = "Z Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$120=" Then
                         txt = "X Acceleration, mm/sec^2"
-                        desc = "(800.000)"
+                        defaultValue = "(800.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$121=" Then
                         txt = "Y Acceleration, mm/sec^2"
-                        desc = "(800.000)"
+                        defaultValue = "(800.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$122=" Then
                         txt = "Z Acceleration, mm/sec^2"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$130=" Then
                         txt = "X Max travel, mm"
-                        desc = "(400)"
+                        defaultValue = "(400)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$131=" Then
                         txt = "Y Max travel, mm"
-                        desc = "(300)"
+                        defaultValue = "(300)"
                     End If
                     If Strings.Left(rx.ToString(), 5) = "$132=" Then
                         txt = "Z Max travel, mm"
-                        desc = "(200)"
+                        defaultValue = "(200)"
                     End If
-                    MessageTB.AppendText(rx.ToString() + " " + txt + " " + desc & vbCrLf)
+                    MessageTB.AppendText(rx.ToString() + " " + txt + " " + defaultValue & vbCrLf)
                 End If
 
             ElseIf Strings.Left(rx, 5) = "['$H'" Then
