@@ -38,7 +38,7 @@ Partial Public Class Form3
                 ' Only the Indeterminate state echoes status reports. CheckBox.Checked is also
                 ' True when Indeterminate, so that state echoes the other raw replies as well.
                 If DebugCB.CheckState = CheckState.Indeterminate Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 End If
                 StatusMsg()
                 If rtStatus = False Then 'ignore any other status message
@@ -101,7 +101,7 @@ Partial Public Class Form3
                 Button8.Enabled = True
                 TxAdd = 1
                 If DebugCB.Checked = True Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 Else
                     If grbl = False Then
 
@@ -110,7 +110,7 @@ Partial Public Class Form3
                         Else
                             ' Mid takes the four characters after "Grbl ", e.g. "Grbl 1.1f ['$'
                             ' for help]" shows "Grbl 1.1f Ready".
-                            MessageTB.AppendText("Grbl " & Mid(rx.ToString(), 6, 4) & " Ready" & vbCrLf)
+                            MessageTB.AppendText("Grbl " & Mid(rx, 6, 4) & " Ready" & vbCrLf)
                         End If
                     Else
                         MessageTB.AppendText("Ready" & vbCrLf)
@@ -130,7 +130,7 @@ Partial Public Class Form3
 
             ElseIf Strings.Left(rx, 5) = "error" Then
                 If DebugCB.Checked = True Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 End If
             ElseIf Strings.Left(rx, 3) = "$1=" AndAlso GetDir = True Then
                 ' A step idle delay of 255 keeps the motors enabled, shown as Hold Position. Sleep
@@ -196,147 +196,147 @@ Partial Public Class Form3
 
             ElseIf Strings.Left(rx, 1) = "$" AndAlso GetDir = False Then    'display grbl parameters in readable form, except >= =132 as this is last line
                 If grblver = 0 Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)     'no change for onefive
+                    MessageTB.AppendText(rx + vbCrLf)     'no change for onefive
                 Else
                     txt = ""
                     defaultValue = ""
-                    If Strings.Left(rx.ToString(), 3) = "$0=" Then
+                    If Strings.Left(rx, 3) = "$0=" Then
                         txt = "Step pulse, microseconds"
                         defaultValue = "(10)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$1=" Then
+                    If Strings.Left(rx, 3) = "$1=" Then
                         txt = "Step idle delay, milliseconds"
                         defaultValue = "(25)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$2=" Then
+                    If Strings.Left(rx, 3) = "$2=" Then
                         txt = "Step port invert, mask"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$3=" Then
+                    If Strings.Left(rx, 3) = "$3=" Then
                         txt = "Direction port invert, mask"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$4=" Then
+                    If Strings.Left(rx, 3) = "$4=" Then
                         txt = "Step enable invert, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$5=" Then
+                    If Strings.Left(rx, 3) = "$5=" Then
                         txt = "Limit pins invert, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$6=" Then
+                    If Strings.Left(rx, 3) = "$6=" Then
                         txt = "Probe pin invert, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$10=" Then
+                    If Strings.Left(rx, 4) = "$10=" Then
                         txt = "Status report, mask"
                         defaultValue = "(1)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$11=" Then
+                    If Strings.Left(rx, 4) = "$11=" Then
                         txt = "Junction deviation, mm"
                         defaultValue = "(0.020)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$12=" Then
+                    If Strings.Left(rx, 4) = "$12=" Then
                         txt = "Arc tolerance, mm"
                         defaultValue = "(0.020)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$13=" Then
+                    If Strings.Left(rx, 4) = "$13=" Then
                         txt = "Report inches, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$20=" Then
+                    If Strings.Left(rx, 4) = "$20=" Then
                         txt = "Soft limits, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$21=" Then
+                    If Strings.Left(rx, 4) = "$21=" Then
                         txt = "Hard limits, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$22=" Then
+                    If Strings.Left(rx, 4) = "$22=" Then
                         txt = "Homing cycle, boolean"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$23=" Then
+                    If Strings.Left(rx, 4) = "$23=" Then
                         txt = "Homing dir invert, mask"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$24=" Then
+                    If Strings.Left(rx, 4) = "$24=" Then
                         txt = "Homing feed, mm/min"
                         defaultValue = "(100.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$25=" Then
+                    If Strings.Left(rx, 4) = "$25=" Then
                         txt = "Homing seek, mm/min"
                         defaultValue = "(1000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$26=" Then
+                    If Strings.Left(rx, 4) = "$26=" Then
                         txt = "Homing debounce, milliseconds"
                         defaultValue = "(250)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$27=" Then
+                    If Strings.Left(rx, 4) = "$27=" Then
                         txt = "Homing pull-off, mm"
                         defaultValue = "(1.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$30=" Then
+                    If Strings.Left(rx, 4) = "$30=" Then
                         txt = "Max spindle speed, RPM"
                         defaultValue = "(255)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$31=" Then
+                    If Strings.Left(rx, 4) = "$31=" Then
                         txt = "Min spindle speed, RPM"
                         defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$32=" Then
+                    If Strings.Left(rx, 4) = "$32=" Then
                         txt = "Laser mode, boolean"
                         defaultValue = "(1)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$100=" Then
+                    If Strings.Left(rx, 5) = "$100=" Then
                         txt = "X steps/mm"
                         defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$101=" Then
+                    If Strings.Left(rx, 5) = "$101=" Then
                         txt = "Y steps/mm"
                         defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$102=" Then
+                    If Strings.Left(rx, 5) = "$102=" Then
                         txt = "Z steps/mm"
                         defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$110=" Then
+                    If Strings.Left(rx, 5) = "$110=" Then
                         txt = "X Max rate, mm/min"
                         defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$111=" Then
+                    If Strings.Left(rx, 5) = "$111=" Then
                         txt = "Y Max rate, mm/min"
                         defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$112=" Then
+                    If Strings.Left(rx, 5) = "$112=" Then
                         txt = "Z Max rate, mm/min"
                         defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$120=" Then
+                    If Strings.Left(rx, 5) = "$120=" Then
                         txt = "X Acceleration, mm/sec^2"
                         defaultValue = "(800.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$121=" Then
+                    If Strings.Left(rx, 5) = "$121=" Then
                         txt = "Y Acceleration, mm/sec^2"
                         defaultValue = "(800.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$122=" Then
+                    If Strings.Left(rx, 5) = "$122=" Then
                         txt = "Z Acceleration, mm/sec^2"
                         defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$130=" Then
+                    If Strings.Left(rx, 5) = "$130=" Then
                         txt = "X Max travel, mm"
                         defaultValue = "(400)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$131=" Then
+                    If Strings.Left(rx, 5) = "$131=" Then
                         txt = "Y Max travel, mm"
                         defaultValue = "(300)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$132=" Then
+                    If Strings.Left(rx, 5) = "$132=" Then
                         txt = "Z Max travel, mm"
                         defaultValue = "(200)"
                     End If
-                    MessageTB.AppendText(rx.ToString() + " " + txt + " " + defaultValue & vbCrLf)
+                    MessageTB.AppendText(rx + " " + txt + " " + defaultValue & vbCrLf)
                 End If
 
             ElseIf Strings.Left(rx, 5) = "['$H'" Then
