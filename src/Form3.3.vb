@@ -117,9 +117,9 @@ Partial Public Class Form3
                     End If
                 End If
                 grbl = True
-                ' Request the settings. While GetDir is True the $ replies only update menu checks
+                ' Request the settings. While ReadingSettings is True the $ replies only update menu checks
                 ' and are not printed. The $132= line ends this phase.
-                GetDir = True
+                ReadingSettings = True
                 AxisDir = -1
                 Call SendLine("$$")
 
@@ -132,7 +132,7 @@ Partial Public Class Form3
                 If DebugCB.Checked = True Then
                     MessageTB.AppendText(rx + vbCrLf)
                 End If
-            ElseIf Strings.Left(rx, 3) = "$1=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 3) = "$1=" AndAlso ReadingSettings = True Then
                 ' A step idle delay of 255 keeps the motors enabled, shown as Hold Position. Sleep
                 ' is offered only on Grbl 1.x with hold enabled.
                 If Val(Strings.Right(rx, Len(rx) - 3)) = 255 Then
@@ -145,7 +145,7 @@ Partial Public Class Form3
                 Else
                     SleepToolStripMenuItem.Enabled = False
                 End If
-            ElseIf Strings.Left(rx, 3) = "$3=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 3) = "$3=" AndAlso ReadingSettings = True Then
                 ' Only the first digit after "=" is read, which covers masks 0 to 7. Bit 1 is X, 2
                 ' is Y, 4 is Z. For example "$3=5" ticks the X and Z swaps.
                 AxisDir = CInt(Val(Mid(rx, 4, 1)))
@@ -165,7 +165,7 @@ Partial Public Class Form3
                     SwapZAxisDirectionToolStripMenuItem.Checked = False
                 End If
 
-            ElseIf Strings.Left(rx, 4) = "$22=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 4) = "$22=" AndAlso ReadingSettings = True Then
                 ' Any non-zero first digit counts as homing enabled.
                 If Not Val(Mid(rx, 5, 1)) = 0 Then
                     HomeSwitchesToolStripMenuItem.Checked = True
@@ -175,13 +175,13 @@ Partial Public Class Form3
                 If HomeSwitchesToolStripMenuItem.Checked = True AndAlso (machinepos = True Or machinehomed = False) Then
                     HomeButton.BackgroundImage = My.Resources.homer
                 End If
-            ElseIf Strings.Left(rx, 4) = "$32=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 4) = "$32=" AndAlso ReadingSettings = True Then
                 If Val(Mid(rx, 5, 1)) = 0 Then
                     LaserModeToolStripMenuItem.Checked = False
                 Else
                     LaserModeToolStripMenuItem.Checked = True
                 End If
-            ElseIf Strings.Left(rx, 5) = "$120=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 5) = "$120=" AndAlso ReadingSettings = True Then
                 ' Up to four characters are read, e.g. "$120=500.000" gives Val("500.") = 500, so
                 ' Reduced Acceleration is ticked; 600 or more clears it.
                 If Val(Mid(rx, 6, 4)) < 600 Then
@@ -189,12 +189,12 @@ Partial Public Class Form3
                 Else
                     ReducedAccelerationToolStripMenuItem.Checked = False
                 End If
-            ElseIf Strings.Left(rx, 5) = "$132=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 5) = "$132=" AndAlso ReadingSettings = True Then
                 ' $132 is the last line of the settings dump, so later $ replies are printed
                 ' instead of parsed.
-                GetDir = False
+                ReadingSettings = False
 
-            ElseIf Strings.Left(rx, 1) = "$" AndAlso GetDir = False Then    'display grbl parameters in readable form, except >= =132 as this is last line
+            ElseIf Strings.Left(rx, 1) = "$" AndAlso ReadingSettings = False Then    'display grbl parameters in readable form, except >= =132 as this is last line
                 If grblver = 0 Then
                     MessageTB.AppendText(rx + vbCrLf)     'no change for onefive
                 Else

@@ -185,7 +185,7 @@ Partial Class Form3
     Private TimeRemaining As String
     Private PFPower As Integer
     Private AxisDir As Integer
-    Private GetDir As Boolean
+    Private ReadingSettings As Boolean
     'Placeholder for frame size if form opens again
     Public framemaxx, framemaxy, frameminx, frameminy, framecenterx, framecentery As Single
     'Placeholder for recent files list

@@ -90,7 +90,7 @@ Public Class ControllerTests
                 ValleRio.My.Settings.lcautoconnect = True
                 item.PerformClick()
             End Sub)
-        WaitFor("connected", Function() F3.SendGCode.Enabled AndAlso F3.MessageTB.Text.Contains("Ready") AndAlso Not CBool(GetField(F3, "GetDir")) AndAlso F3.XPos.Text <> "X: -0.00")
+        WaitFor("connected", Function() F3.SendGCode.Enabled AndAlso F3.MessageTB.Text.Contains("Ready") AndAlso Not CBool(GetField(F3, "ReadingSettings")) AndAlso F3.XPos.Text <> "X: -0.00")
         Assert.Contains("$$", Sent)
     End Sub
 
@@ -247,7 +247,7 @@ Public Class ControllerTests
             Next
             Assert.Equal(settings, Sent)
             Press("EMOButton_MouseDown", F3.EMOButton) ' a reset: the banner asks for $$ again
-            WaitFor("parsed", Function() F3.HomeSwitchesToolStripMenuItem.Checked AndAlso Not CBool(GetField(F3, "GetDir")))
+            WaitFor("parsed", Function() F3.HomeSwitchesToolStripMenuItem.Checked AndAlso Not CBool(GetField(F3, "ReadingSettings")))
             Assert.Equal({True, True, False, True, False, True, True}, Run(Function() New Boolean() {F3.HoldPositionToolStripMenuItem.Checked, F3.SwapXAxisDirectionToolStripMenuItem.Checked,
                 F3.SwapYAxisDirectionToolStripMenuItem.Checked, F3.SwapZAxisDirectionToolStripMenuItem.Checked, F3.LaserModeToolStripMenuItem.Checked,
                 F3.ReducedAccelerationToolStripMenuItem.Checked, F3.SleepToolStripMenuItem.Enabled}))
