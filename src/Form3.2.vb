@@ -420,9 +420,9 @@ Partial Public Class Form3
             Exit Sub 'Port name must be a single argument
         End If
 
-        Dim DefaultDir, DefaultHEX As String
+        Dim DefaultDir As String
 
-        DefaultDir = Application.StartupPath.ToString
+        DefaultDir = Application.StartupPath
 
         Dim uresult As DialogResult
         uresult = MessageBox.Show("Upload Grbl firmware?" + vbCrLf + vbCrLf + "Your current firmware will be overwritten.", "Grbl Upload", MessageBoxButtons.YesNo, MessageBoxIcon.Question)

@@ -545,7 +545,7 @@ Partial Public Class Form3
                 Else
                     xlgcode = True
                     For i As Integer = 0 To 20
-                        GCodeStringBuilder.AppendLine(Form1.FileLines(CInt(i)))
+                        GCodeStringBuilder.AppendLine(Form1.FileLines(i))
                     Next
                     GCodeStringBuilder.AppendLine("-------------------------- truncated --------------------------")
                     GCodeTB.Text = GCodeStringBuilder.ToString
