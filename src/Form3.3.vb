@@ -585,8 +585,7 @@ Partial Public Class Form3
         ' Both UI-thread and other unhandled exceptions close the port first so the controller is
         ' released before the message box blocks.
         AddHandler Application.ThreadException, AddressOf Application_ThreadException
-        Dim currentAppDomain As AppDomain = AppDomain.CurrentDomain
-        AddHandler currentAppDomain.UnhandledException, AddressOf Application_UnhandledException
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Application_UnhandledException
     End Sub
 
 
