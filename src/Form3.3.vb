@@ -29,7 +29,7 @@ Partial Public Class Form3
 
     Private Sub ProcessRX(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim txt As String = ""
-        Dim desc As String = ""
+        Dim defaultValue As String = ""
 
         If rx.Length > 0 Then
             ' Replies starting with "<" are real-time status reports; they go to StatusMsg and
@@ -38,7 +38,7 @@ Partial Public Class Form3
                 ' Only the Indeterminate state echoes status reports. CheckBox.Checked is also
                 ' True when Indeterminate, so that state echoes the other raw replies as well.
                 If DebugCB.CheckState = CheckState.Indeterminate Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 End If
                 StatusMsg()
                 If rtStatus = False Then 'ignore any other status message
@@ -101,7 +101,7 @@ Partial Public Class Form3
                 Button8.Enabled = True
                 TxAdd = 1
                 If DebugCB.Checked = True Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 Else
                     If grbl = False Then
 
@@ -110,16 +110,16 @@ Partial Public Class Form3
                         Else
                             ' Mid takes the four characters after "Grbl ", e.g. "Grbl 1.1f ['$'
                             ' for help]" shows "Grbl 1.1f Ready".
-                            MessageTB.AppendText("Grbl " & Mid(rx.ToString(), 6, 4) & " Ready" & vbCrLf)
+                            MessageTB.AppendText("Grbl " & Mid(rx, 6, 4) & " Ready" & vbCrLf)
                         End If
                     Else
                         MessageTB.AppendText("Ready" & vbCrLf)
                     End If
                 End If
                 grbl = True
-                ' Request the settings. While GetDir is True the $ replies only update menu checks
+                ' Request the settings. While ReadingSettings is True the $ replies only update menu checks
                 ' and are not printed. The $132= line ends this phase.
-                GetDir = True
+                ReadingSettings = True
                 AxisDir = -1
                 Call SendLine("$$")
 
@@ -130,9 +130,9 @@ Partial Public Class Form3
 
             ElseIf Strings.Left(rx, 5) = "error" Then
                 If DebugCB.Checked = True Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)
+                    MessageTB.AppendText(rx + vbCrLf)
                 End If
-            ElseIf Strings.Left(rx, 3) = "$1=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 3) = "$1=" AndAlso ReadingSettings = True Then
                 ' A step idle delay of 255 keeps the motors enabled, shown as Hold Position. Sleep
                 ' is offered only on Grbl 1.x with hold enabled.
                 If Val(Strings.Right(rx, Len(rx) - 3)) = 255 Then
@@ -145,7 +145,7 @@ Partial Public Class Form3
                 Else
                     SleepToolStripMenuItem.Enabled = False
                 End If
-            ElseIf Strings.Left(rx, 3) = "$3=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 3) = "$3=" AndAlso ReadingSettings = True Then
                 ' Only the first digit after "=" is read, which covers masks 0 to 7. Bit 1 is X, 2
                 ' is Y, 4 is Z. For example "$3=5" ticks the X and Z swaps.
                 AxisDir = CInt(Val(Mid(rx, 4, 1)))
@@ -165,7 +165,7 @@ Partial Public Class Form3
                     SwapZAxisDirectionToolStripMenuItem.Checked = False
                 End If
 
-            ElseIf Strings.Left(rx, 4) = "$22=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 4) = "$22=" AndAlso ReadingSettings = True Then
                 ' Any non-zero first digit counts as homing enabled.
                 If Not Val(Mid(rx, 5, 1)) = 0 Then
                     HomeSwitchesToolStripMenuItem.Checked = True
@@ -175,13 +175,13 @@ Partial Public Class Form3
                 If HomeSwitchesToolStripMenuItem.Checked = True AndAlso (machinepos = True Or machinehomed = False) Then
                     HomeButton.BackgroundImage = My.Resources.homer
                 End If
-            ElseIf Strings.Left(rx, 4) = "$32=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 4) = "$32=" AndAlso ReadingSettings = True Then
                 If Val(Mid(rx, 5, 1)) = 0 Then
                     LaserModeToolStripMenuItem.Checked = False
                 Else
                     LaserModeToolStripMenuItem.Checked = True
                 End If
-            ElseIf Strings.Left(rx, 5) = "$120=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 5) = "$120=" AndAlso ReadingSettings = True Then
                 ' Up to four characters are read, e.g. "$120=500.000" gives Val("500.") = 500, so
                 ' Reduced Acceleration is ticked; 600 or more clears it.
                 If Val(Mid(rx, 6, 4)) < 600 Then
@@ -189,154 +189,154 @@ Partial Public Class Form3
                 Else
                     ReducedAccelerationToolStripMenuItem.Checked = False
                 End If
-            ElseIf Strings.Left(rx, 5) = "$132=" AndAlso GetDir = True Then
+            ElseIf Strings.Left(rx, 5) = "$132=" AndAlso ReadingSettings = True Then
                 ' $132 is the last line of the settings dump, so later $ replies are printed
                 ' instead of parsed.
-                GetDir = False
+                ReadingSettings = False
 
-            ElseIf Strings.Left(rx, 1) = "$" AndAlso GetDir = False Then    'display grbl parameters in readable form, except >= =132 as this is last line
+            ElseIf Strings.Left(rx, 1) = "$" AndAlso ReadingSettings = False Then    'display grbl parameters in readable form, except >= =132 as this is last line
                 If grblver = 0 Then
-                    MessageTB.AppendText(rx.ToString() + vbCrLf)     'no change for onefive
+                    MessageTB.AppendText(rx + vbCrLf)     'no change for onefive
                 Else
                     txt = ""
-                    desc = ""
-                    If Strings.Left(rx.ToString(), 3) = "$0=" Then
+                    defaultValue = ""
+                    If Strings.Left(rx, 3) = "$0=" Then
                         txt = "Step pulse, microseconds"
-                        desc = "(10)"
+                        defaultValue = "(10)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$1=" Then
+                    If Strings.Left(rx, 3) = "$1=" Then
                         txt = "Step idle delay, milliseconds"
-                        desc = "(25)"
+                        defaultValue = "(25)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$2=" Then
+                    If Strings.Left(rx, 3) = "$2=" Then
                         txt = "Step port invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$3=" Then
+                    If Strings.Left(rx, 3) = "$3=" Then
                         txt = "Direction port invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$4=" Then
+                    If Strings.Left(rx, 3) = "$4=" Then
                         txt = "Step enable invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$5=" Then
+                    If Strings.Left(rx, 3) = "$5=" Then
                         txt = "Limit pins invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 3) = "$6=" Then
+                    If Strings.Left(rx, 3) = "$6=" Then
                         txt = "Probe pin invert, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$10=" Then
+                    If Strings.Left(rx, 4) = "$10=" Then
                         txt = "Status report, mask"
-                        desc = "(1)"
+                        defaultValue = "(1)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$11=" Then
+                    If Strings.Left(rx, 4) = "$11=" Then
                         txt = "Junction deviation, mm"
-                        desc = "(0.020)"
+                        defaultValue = "(0.020)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$12=" Then
+                    If Strings.Left(rx, 4) = "$12=" Then
                         txt = "Arc tolerance, mm"
-                        desc = "(0.020)"
+                        defaultValue = "(0.020)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$13=" Then
+                    If Strings.Left(rx, 4) = "$13=" Then
                         txt = "Report inches, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$20=" Then
+                    If Strings.Left(rx, 4) = "$20=" Then
                         txt = "Soft limits, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$21=" Then
+                    If Strings.Left(rx, 4) = "$21=" Then
                         txt = "Hard limits, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$22=" Then
+                    If Strings.Left(rx, 4) = "$22=" Then
                         txt = "Homing cycle, boolean"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$23=" Then
+                    If Strings.Left(rx, 4) = "$23=" Then
                         txt = "Homing dir invert, mask"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$24=" Then
+                    If Strings.Left(rx, 4) = "$24=" Then
                         txt = "Homing feed, mm/min"
-                        desc = "(100.000)"
+                        defaultValue = "(100.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$25=" Then
+                    If Strings.Left(rx, 4) = "$25=" Then
                         txt = "Homing seek, mm/min"
-                        desc = "(1000.000)"
+                        defaultValue = "(1000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$26=" Then
+                    If Strings.Left(rx, 4) = "$26=" Then
                         txt = "Homing debounce, milliseconds"
-                        desc = "(250)"
+                        defaultValue = "(250)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$27=" Then
+                    If Strings.Left(rx, 4) = "$27=" Then
                         txt = "Homing pull-off, mm"
-                        desc = "(1.000)"
+                        defaultValue = "(1.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$30=" Then
+                    If Strings.Left(rx, 4) = "$30=" Then
                         txt = "Max spindle speed, RPM"
-                        desc = "(255)"
+                        defaultValue = "(255)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$31=" Then
+                    If Strings.Left(rx, 4) = "$31=" Then
                         txt = "Min spindle speed, RPM"
-                        desc = "(0)"
+                        defaultValue = "(0)"
                     End If
-                    If Strings.Left(rx.ToString(), 4) = "$32=" Then
+                    If Strings.Left(rx, 4) = "$32=" Then
                         txt = "Laser mode, boolean"
-                        desc = "(1)"
+                        defaultValue = "(1)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$100=" Then
+                    If Strings.Left(rx, 5) = "$100=" Then
                         txt = "X steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$101=" Then
+                    If Strings.Left(rx, 5) = "$101=" Then
                         txt = "Y steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$102=" Then
+                    If Strings.Left(rx, 5) = "$102=" Then
                         txt = "Z steps/mm"
-                        desc = "(80.000)"
+                        defaultValue = "(80.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$110=" Then
+                    If Strings.Left(rx, 5) = "$110=" Then
                         txt = "X Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$111=" Then
+                    If Strings.Left(rx, 5) = "$111=" Then
                         txt = "Y Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$112=" Then
+                    If Strings.Left(rx, 5) = "$112=" Then
                         txt = "Z Max rate, mm/min"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$120=" Then
+                    If Strings.Left(rx, 5) = "$120=" Then
                         txt = "X Acceleration, mm/sec^2"
-                        desc = "(800.000)"
+                        defaultValue = "(800.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$121=" Then
+                    If Strings.Left(rx, 5) = "$121=" Then
                         txt = "Y Acceleration, mm/sec^2"
-                        desc = "(800.000)"
+                        defaultValue = "(800.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$122=" Then
+                    If Strings.Left(rx, 5) = "$122=" Then
                         txt = "Z Acceleration, mm/sec^2"
-                        desc = "(5000.000)"
+                        defaultValue = "(5000.000)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$130=" Then
+                    If Strings.Left(rx, 5) = "$130=" Then
                         txt = "X Max travel, mm"
-                        desc = "(400)"
+                        defaultValue = "(400)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$131=" Then
+                    If Strings.Left(rx, 5) = "$131=" Then
                         txt = "Y Max travel, mm"
-                        desc = "(300)"
+                        defaultValue = "(300)"
                     End If
-                    If Strings.Left(rx.ToString(), 5) = "$132=" Then
+                    If Strings.Left(rx, 5) = "$132=" Then
                         txt = "Z Max travel, mm"
-                        desc = "(200)"
+                        defaultValue = "(200)"
                     End If
-                    MessageTB.AppendText(rx.ToString() + " " + txt + " " + desc & vbCrLf)
+                    MessageTB.AppendText(rx + " " + txt + " " + defaultValue & vbCrLf)
                 End If
 
             ElseIf Strings.Left(rx, 5) = "['$H'" Then
@@ -545,7 +545,7 @@ Partial Public Class Form3
                 Else
                     xlgcode = True
                     For i As Integer = 0 To 20
-                        GCodeStringBuilder.AppendLine(Form1.FileLines(CInt(i)))
+                        GCodeStringBuilder.AppendLine(Form1.FileLines(i))
                     Next
                     GCodeStringBuilder.AppendLine("-------------------------- truncated --------------------------")
                     GCodeTB.Text = GCodeStringBuilder.ToString
@@ -585,8 +585,7 @@ Partial Public Class Form3
         ' Both UI-thread and other unhandled exceptions close the port first so the controller is
         ' released before the message box blocks.
         AddHandler Application.ThreadException, AddressOf Application_ThreadException
-        Dim currentAppDomain As AppDomain = AppDomain.CurrentDomain
-        AddHandler currentAppDomain.UnhandledException, AddressOf Application_UnhandledException
+        AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf Application_UnhandledException
     End Sub
 
 
