@@ -317,10 +317,10 @@ Partial Public Class Form3
                 ' The remaining time scales the whole estimate by the share of lines not yet sent.
                 ' Example: EstimatedTime 300 s with 120 of 400 lines sent gives 300 - 90 = 210 s,
                 ' shown as "3m 30s". LinesTotal must be above zero whenever this branch runs.
-                Dim tempEstimatedTime As Integer = CInt(EstimatedTime - (EstimatedTime * (LinesSent / LinesTotal)))
-                minutes = CInt(Math.Floor(tempEstimatedTime / 60))
-                seconds = tempEstimatedTime - (minutes * 60)
-                If tempEstimatedTime >= 60 Then
+                Dim secondsLeft As Integer = CInt(EstimatedTime - (EstimatedTime * (LinesSent / LinesTotal)))
+                minutes = CInt(Math.Floor(secondsLeft / 60))
+                seconds = secondsLeft - (minutes * 60)
+                If secondsLeft >= 60 Then
                     If minutes > 1 And seconds > 1 Then
                         TimeRemaining = minutes.ToString & "m " & seconds.ToString & "s"
                     ElseIf minutes > 1 Then
@@ -331,7 +331,7 @@ Partial Public Class Form3
                         TimeRemaining = minutes.ToString & "m"
                     End If
                 Else
-                    seconds = tempEstimatedTime
+                    seconds = secondsLeft
                     If seconds > 1 Then
                         TimeRemaining = seconds.ToString & "s"
                     Else
@@ -559,8 +559,8 @@ Partial Public Class Form3
         If SendLines Is Nothing Then Exit Sub
 
         Dim dist As Single
-        Dim idx As Integer
-        Dim fpos As Single
+        Dim floc As Integer
+        Dim feed As Single
         Dim gpos As Integer
         Dim gcode As Single
         Dim px As Single = 0S
@@ -574,21 +574,21 @@ Partial Public Class Form3
 
         py = 0S
         py2 = 0S
-        fpos = My.Forms.Form1.FeedRate
-        If fpos < 1 Then fpos = 100
+        feed = My.Forms.Form1.FeedRate
+        If feed < 1 Then feed = 100
         TotalDistance = 0S
         RapidDistance = 0S
         CutDistance = 0S
         For Each sTemp As String In SendLines
             xloc = sTemp.IndexOf("X")
             yloc = sTemp.IndexOf("Y")
-            idx = sTemp.IndexOf("F")
+            floc = sTemp.IndexOf("F")
             gpos = sTemp.IndexOf("G")
             ' An axis missing from a line keeps its previous value, so "G01Y5" after X10 is
             ' measured from X10.
             If xloc > -1 Then px = getvalue(sTemp, xloc + 1) Else px = px2
             If yloc > -1 Then py = getvalue(sTemp, yloc + 1) Else py = py2
-            If idx > -1 Then fpos = getvalue(sTemp, idx + 1)
+            If floc > -1 Then feed = getvalue(sTemp, floc + 1)
             ' A line without G keeps the previous gcode value, so the move type carries over.
             If gpos > -1 Then gcode = getvalue(sTemp, gpos + 1)
             dx = Math.Abs(px - px2)
@@ -601,7 +601,7 @@ Partial Public Class Form3
                 TotalDistance = TotalDistance + dist
                 ' A move counts as rapid when it is G0, or when its feed equals FeedRate2 and it
                 ' is not G1. Everything else is cutting.
-                If (fpos = My.Forms.Form1.FeedRate2 And gcode <> 1) Or gcode = 0 Then
+                If (feed = My.Forms.Form1.FeedRate2 And gcode <> 1) Or gcode = 0 Then
                     RapidDistance = RapidDistance + dist
                 Else
                     CutDistance = CutDistance + dist
@@ -619,23 +619,23 @@ Partial Public Class Form3
 
         Dim seconds As Integer
         Dim minutes As Integer
-        Dim tempEstimatedTime As Single
+        Dim estimatedMinutes As Single
 
         If FeedOverride Then
             ' Distance divided by a per-minute feed gives minutes. Example: 1500 mm at 500 is 3
             ' minutes, so EstimatedTime is 180 s. The feed used is mFeedRate under override, then
             ' loadedfrate if not 0, then Form1.FeedRate.
-            tempEstimatedTime = TotalDistance / mFeedRate
+            estimatedMinutes = TotalDistance / mFeedRate
         ElseIf loadedfrate = 0 Then
-            tempEstimatedTime = TotalDistance / My.Forms.Form1.FeedRate
+            estimatedMinutes = TotalDistance / My.Forms.Form1.FeedRate
         Else
-            tempEstimatedTime = TotalDistance / loadedfrate
+            estimatedMinutes = TotalDistance / loadedfrate
         End If
 
-        EstimatedTime = tempEstimatedTime * 60
+        EstimatedTime = estimatedMinutes * 60
 
         ' Minutes are floored and seconds are the remainder, so 3.5 minutes gives 3 and 30.
-        minutes = CInt(Math.Floor(tempEstimatedTime))
+        minutes = CInt(Math.Floor(estimatedMinutes))
         seconds = CInt(EstimatedTime - (minutes * 60))
 
         If EstimatedTime >= 60 Then
