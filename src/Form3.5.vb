@@ -437,8 +437,8 @@ Partial Public Class Form3
     End Sub
 
     Private Sub ModifySData()
-        Dim Modvalue As Integer
-        Dim Modvalue2 As Integer
+        Dim oldValue As Integer
+        Dim newValue As Integer
         Dim sLine As String
         Dim sTemp As String
         ' Returns before anything is reset, so LinesTotal and both lists keep their earlier
@@ -471,21 +471,21 @@ Partial Public Class Form3
                 If LaserOverride = True Then
                     sloc = sTemp.IndexOf("S")
                     If sloc > -1 Then
-                        Modvalue = CInt(getvalue(sTemp, CInt(sloc + 1)))
+                        oldValue = CInt(getvalue(sTemp, CInt(sloc + 1)))
                         ' Rescales an S value from the 0–255 range to 0–NumericUpDown1. Example:
                         ' S128 with a maximum of 1000 gives 128 / 255 * 1000 = 501.96, rounded to
                         ' 502.
-                        Modvalue2 = CInt(Modvalue / 255 * Convert.ToDouble(NumericUpDown1.Value))
+                        newValue = CInt(oldValue / 255 * Convert.ToDouble(NumericUpDown1.Value))
                         ' 0 and 255 are pinned to exactly 0 and the set maximum, so the ends of
                         ' the range never shift by rounding.
-                        If Modvalue = 0 Then
-                            Modvalue2 = 0
+                        If oldValue = 0 Then
+                            newValue = 0
                         End If
-                        If Modvalue = 255 Then
-                            Modvalue2 = Convert.ToInt32(NumericUpDown1.Value)
+                        If oldValue = 255 Then
+                            newValue = Convert.ToInt32(NumericUpDown1.Value)
                         End If
                         ' Only text matching "S" followed by the parsed whole number is replaced.
-                        sTemp = sTemp.Replace("S" & Modvalue.ToString, "S" & Modvalue2.ToString)
+                        sTemp = sTemp.Replace("S" & oldValue.ToString, "S" & newValue.ToString)
                     End If
                 End If
 
@@ -494,9 +494,9 @@ Partial Public Class Form3
                     If sloc > -1 Then
                         ' Only an F value written exactly as Form1.FeedRate becomes mFeedRate. Any
                         ' other feed in the line stays as it is.
-                        Modvalue = My.Forms.Form1.FeedRate
-                        Modvalue2 = mFeedRate
-                        If getvalue(sTemp, CInt(sloc + 1)) = Modvalue Then sTemp = sTemp.Replace("F" & Modvalue.ToString, "F" & Modvalue2.ToString)
+                        oldValue = My.Forms.Form1.FeedRate
+                        newValue = mFeedRate
+                        If getvalue(sTemp, CInt(sloc + 1)) = oldValue Then sTemp = sTemp.Replace("F" & oldValue.ToString, "F" & newValue.ToString)
                     End If
                 End If
                 If String.IsNullOrEmpty(sTemp) Then
@@ -533,25 +533,25 @@ Partial Public Class Form3
     ''' past the end of the string.
     ''' </summary>
     Private Function getvalue(stmp As String, startpos As Integer) As Single
-        Dim ch As Integer
-        Dim gl As Integer
+        Dim count As Integer
+        Dim i As Integer
 
-        ch = 0
+        count = 0
         getvalue = 0
-        For gl = startpos To Len(stmp) - 1
-            ' GetChar is 1-based, so GetChar(stmp, gl + 1) is the character at index gl. A leading
+        For i = startpos To Len(stmp) - 1
+            ' GetChar is 1-based, so GetChar(stmp, i + 1) is the character at index i. A leading
             ' minus sign, digits and decimal points are counted until any other character. For
             ' "G01X12.5Y3" with startpos 4, the run is "12.5" and the result is 12.5.
-            If Char.IsDigit(stmp, gl) Or GetChar(stmp, gl + 1) = "." Or (gl = startpos And GetChar(stmp, gl + 1) = "-") Then
-                ch = ch + 1
+            If Char.IsDigit(stmp, i) Or GetChar(stmp, i + 1) = "." Or (i = startpos And GetChar(stmp, i + 1) = "-") Then
+                count = count + 1
             Else
                 ' Mid is also 1-based, so startpos + 1 starts the substring at index startpos.
-                getvalue = CSng(Val(Mid(stmp, startpos + 1, ch)))
+                getvalue = CSng(Val(Mid(stmp, startpos + 1, count)))
                 Exit Function
             End If
         Next
-        If ch > 0 Then
-            getvalue = CSng(Val(Mid(stmp, startpos + 1, ch)))
+        If count > 0 Then
+            getvalue = CSng(Val(Mid(stmp, startpos + 1, count)))
             Exit Function
         End If
     End Function
