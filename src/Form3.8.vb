@@ -377,9 +377,9 @@ Partial Public Class Form3
     ''' </summary>
     Private Sub GCodeExtents()
 
-        Dim xpos
+        Dim xloc
         Dim posX As Single = -1
-        Dim ypos
+        Dim yloc
         Dim posY As Single = -1
 
         framemaxx = -99999
@@ -394,17 +394,17 @@ Partial Public Class Form3
             ' G92 and G00 lines are skipped, so offsets and rapid moves do not widen the frame.
             If Strings.Left(LineChars, 3) <> "G92" And Strings.Left(LineChars, 3) <> "G00" Then
 
-                xpos = LineChars.IndexOf("X")
-                ypos = LineChars.IndexOf("Y")
-                If xpos > -1 Then posX = getvalue(LineChars, xpos + 1)
-                If ypos > -1 Then posY = getvalue(LineChars, ypos + 1)
+                xloc = LineChars.IndexOf("X")
+                yloc = LineChars.IndexOf("Y")
+                If xloc > -1 Then posX = getvalue(LineChars, xloc + 1)
+                If yloc > -1 Then posY = getvalue(LineChars, yloc + 1)
 
-                If xpos > -1 Then
+                If xloc > -1 Then
                     If posX > framemaxx Then framemaxx = posX
                     If posX < frameminx Then frameminx = posX
                 End If
 
-                If ypos > -1 Then
+                If yloc > -1 Then
                     If posY > framemaxy Then framemaxy = posY
                     If posY < frameminy Then frameminy = posY
                 End If
