@@ -43,14 +43,14 @@ Partial Public Class Form3
     ''' route here, so the whole mask is resent each time.
     ''' </summary>
     Private Sub ChangeAxisDir()
-        Dim D As Integer = 0
-        If SwapXAxisDirectionToolStripMenuItem.Checked = True Then D += 1
-        If SwapYAxisDirectionToolStripMenuItem.Checked = True Then D = D + 2
-        If SwapZAxisDirectionToolStripMenuItem.Checked = True Then D = D + 4
+        Dim mask As Integer = 0
+        If SwapXAxisDirectionToolStripMenuItem.Checked = True Then mask += 1
+        If SwapYAxisDirectionToolStripMenuItem.Checked = True Then mask = mask + 2
+        If SwapZAxisDirectionToolStripMenuItem.Checked = True Then mask = mask + 4
 
-        SendLine("$3=" + D.ToString)
+        SendLine("$3=" + mask.ToString)
 
-        AxisDir = D
+        AxisDir = mask
 
     End Sub
 
