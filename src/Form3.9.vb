@@ -246,17 +246,16 @@ Partial Public Class Form3
     ''' the file is missing.
     ''' </summary>
     Private Sub LoadDefaultsFile()
-        Dim strExeFilePath As String
-        Dim AC As String = Application.StartupPath.ToString
-        strExeFilePath = AC + "\ValleRioDefaults.txt"
+        Dim defaultsPath As String
+        defaultsPath = Application.StartupPath + "\ValleRioDefaults.txt"
 
-        If IO.File.Exists(strExeFilePath) Then
+        If IO.File.Exists(defaultsPath) Then
             Dim fileEncoding As System.Text.Encoding
 
             Try
 
                 fileEncoding = Encoding.GetEncoding(1252)
-                Dim data As String() = IO.File.ReadAllLines(strExeFilePath, fileEncoding)
+                Dim data As String() = IO.File.ReadAllLines(defaultsPath, fileEncoding)
 
                 For Each line In data
                     If Not String.IsNullOrEmpty(line) Then
@@ -274,7 +273,7 @@ Partial Public Class Form3
 
     Private Sub SetDefault(p As Integer)
         Dim temps As String
-        Dim strExeFilePath As String
+        Dim defaultsPath As String
         Try
             temps = InputBox("Enter name to save current axis positions.", "Save Default", defaultlist(p).Split("\")(0))
             ' An empty entry, including Cancel, leaves both the list and the file unchanged.
@@ -295,15 +294,14 @@ Partial Public Class Form3
         End Try
 
         ' Save Defaults to Output File
-        Dim AC As String = Application.StartupPath.ToString
-        strExeFilePath = AC + "\ValleRioDefaults.txt"
+        defaultsPath = Application.StartupPath + "\ValleRioDefaults.txt"
 
 
         Try
             Dim fileEncoding As Encoding = Encoding.GetEncoding(1252)
             ' The whole list is rewritten in Windows-1252, the same encoding LoadDefaultsFile
             ' reads, and the menu is then relabelled.
-            File.WriteAllLines(strExeFilePath, defaultlist, fileEncoding)
+            File.WriteAllLines(defaultsPath, defaultlist, fileEncoding)
             UseDefaults()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Save Default", MessageBoxButtons.OK, MessageBoxIcon.Error)
