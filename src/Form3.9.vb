@@ -272,21 +272,21 @@ Partial Public Class Form3
     End Sub
 
     Private Sub SetDefault(p As Integer)
-        Dim temps As String
+        Dim positionName As String
         Dim defaultsPath As String
         Try
-            temps = InputBox("Enter name to save current axis positions.", "Save Default", defaultlist(p).Split("\")(0))
+            positionName = InputBox("Enter name to save current axis positions.", "Save Default", defaultlist(p).Split("\")(0))
             ' An empty entry, including Cancel, leaves both the list and the file unchanged.
-            If temps = "" Then
+            If positionName = "" Then
                 Exit Sub
 
             Else
                 ' Backslashes in the name are turned into spaces so the field positions stay
                 ' fixed.
-                temps = Replace(temps, "\", " ")
+                positionName = Replace(positionName, "\", " ")
                 ' Each saved position is one line of seven backslash-separated fields: name,
                 ' machine X, Y, Z, then work X, Y, Z. For example: "Corner\0\0\0\-10\5\0".
-                defaultlist(p) = temps + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
+                defaultlist(p) = positionName + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
 
             End If
         Catch ex As Exception
