@@ -530,36 +530,36 @@ Partial Public Class Form3
     ''' </summary>
     Private Sub MachineSizeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MachineSizeToolStripMenuItem.Click
         Dim response As DialogResult
-        Dim tempsx As Integer = 400
-        Dim tempsy As Integer = 300
+        Dim sizeX As Integer = 400
+        Dim sizeY As Integer = 300
         If My.Settings.sketchs = 1 Then
-            tempsx = 150
-            tempsy = 150
+            sizeX = 150
+            sizeY = 150
         End If
         If My.Settings.sketchs = 2 Then
-            tempsx = 170
-            tempsy = 220
+            sizeX = 170
+            sizeY = 220
         End If
         If My.Settings.sketchs = 3 Then
-            tempsx = 400
-            tempsy = 300
+            sizeX = 400
+            sizeY = 300
         End If
         If My.Settings.sketchs = 4 Then
-            tempsx = 1200
-            tempsy = 850
+            sizeX = 1200
+            sizeY = 850
         End If
         If My.Settings.sketchs = 5 Then
-            tempsx = My.Settings.sketchx
-            tempsy = My.Settings.sketchy
+            sizeX = My.Settings.sketchx
+            sizeY = My.Settings.sketchy
         End If
 
-        response = MessageBox.Show("This will change your Grbl machine size to match the settings used in Sketch (" + tempsx.ToString + "x" + tempsy.ToString + "), do you want to continue upload?", "Set Grbl Machine Size Parameters", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        response = MessageBox.Show("This will change your Grbl machine size to match the settings used in Sketch (" + sizeX.ToString + "x" + sizeY.ToString + "), do you want to continue upload?", "Set Grbl Machine Size Parameters", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If response = Windows.Forms.DialogResult.Yes Then
             If SerialPort.IsOpen Then
                 WasOK = 0
                 ' $130 and $131 are Grbl's maximum X and Y travel.
-                SendLine("$130=" + tempsx.ToString)
+                SendLine("$130=" + sizeX.ToString)
                 ' Blocks here, pumping UI messages through Application.DoEvents, until WasOK
                 ' reaches 1, so $131 is sent only after that change. WasOK is zeroed just above so
                 ' the wait needs a fresh change. If the port is closed nothing is sent and no
@@ -567,7 +567,7 @@ Partial Public Class Form3
                 Do While WasOK < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
-                SendLine("$131=" + tempsy.ToString)
+                SendLine("$131=" + sizeY.ToString)
             End If
 
         End If
