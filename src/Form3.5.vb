@@ -317,10 +317,10 @@ Partial Public Class Form3
                 ' The remaining time scales the whole estimate by the share of lines not yet sent.
                 ' Example: EstimatedTime 300 s with 120 of 400 lines sent gives 300 - 90 = 210 s,
                 ' shown as "3m 30s". LinesTotal must be above zero whenever this branch runs.
-                Dim tempEstimatedTime As Integer = CInt(EstimatedTime - (EstimatedTime * (LinesSent / LinesTotal)))
-                minutes = CInt(Math.Floor(tempEstimatedTime / 60))
-                seconds = tempEstimatedTime - (minutes * 60)
-                If tempEstimatedTime >= 60 Then
+                Dim secondsLeft As Integer = CInt(EstimatedTime - (EstimatedTime * (LinesSent / LinesTotal)))
+                minutes = CInt(Math.Floor(secondsLeft / 60))
+                seconds = secondsLeft - (minutes * 60)
+                If secondsLeft >= 60 Then
                     If minutes > 1 And seconds > 1 Then
                         TimeRemaining = minutes.ToString & "m " & seconds.ToString & "s"
                     ElseIf minutes > 1 Then
@@ -331,7 +331,7 @@ Partial Public Class Form3
                         TimeRemaining = minutes.ToString & "m"
                     End If
                 Else
-                    seconds = tempEstimatedTime
+                    seconds = secondsLeft
                     If seconds > 1 Then
                         TimeRemaining = seconds.ToString & "s"
                     Else
@@ -437,8 +437,8 @@ Partial Public Class Form3
     End Sub
 
     Private Sub ModifySData()
-        Dim Modvalue As Integer
-        Dim Modvalue2 As Integer
+        Dim oldValue As Integer
+        Dim newValue As Integer
         Dim sLine As String
         Dim sTemp As String
         ' Returns before anything is reset, so LinesTotal and both lists keep their earlier
@@ -471,21 +471,21 @@ Partial Public Class Form3
                 If LaserOverride = True Then
                     sloc = sTemp.IndexOf("S")
                     If sloc > -1 Then
-                        Modvalue = CInt(getvalue(sTemp, CInt(sloc + 1)))
+                        oldValue = CInt(getvalue(sTemp, CInt(sloc + 1)))
                         ' Rescales an S value from the 0–255 range to 0–NumericUpDown1. Example:
                         ' S128 with a maximum of 1000 gives 128 / 255 * 1000 = 501.96, rounded to
                         ' 502.
-                        Modvalue2 = CInt(Modvalue / 255 * Convert.ToDouble(NumericUpDown1.Value))
+                        newValue = CInt(oldValue / 255 * Convert.ToDouble(NumericUpDown1.Value))
                         ' 0 and 255 are pinned to exactly 0 and the set maximum, so the ends of
                         ' the range never shift by rounding.
-                        If Modvalue = 0 Then
-                            Modvalue2 = 0
+                        If oldValue = 0 Then
+                            newValue = 0
                         End If
-                        If Modvalue = 255 Then
-                            Modvalue2 = Convert.ToInt32(NumericUpDown1.Value)
+                        If oldValue = 255 Then
+                            newValue = Convert.ToInt32(NumericUpDown1.Value)
                         End If
                         ' Only text matching "S" followed by the parsed whole number is replaced.
-                        sTemp = sTemp.Replace("S" & Modvalue.ToString, "S" & Modvalue2.ToString)
+                        sTemp = sTemp.Replace("S" & oldValue.ToString, "S" & newValue.ToString)
                     End If
                 End If
 
@@ -494,9 +494,9 @@ Partial Public Class Form3
                     If sloc > -1 Then
                         ' Only an F value written exactly as Form1.FeedRate becomes mFeedRate. Any
                         ' other feed in the line stays as it is.
-                        Modvalue = My.Forms.Form1.FeedRate
-                        Modvalue2 = mFeedRate
-                        If getvalue(sTemp, CInt(sloc + 1)) = Modvalue Then sTemp = sTemp.Replace("F" & Modvalue.ToString, "F" & Modvalue2.ToString)
+                        oldValue = My.Forms.Form1.FeedRate
+                        newValue = mFeedRate
+                        If getvalue(sTemp, CInt(sloc + 1)) = oldValue Then sTemp = sTemp.Replace("F" & oldValue.ToString, "F" & newValue.ToString)
                     End If
                 End If
                 If String.IsNullOrEmpty(sTemp) Then
@@ -533,25 +533,25 @@ Partial Public Class Form3
     ''' past the end of the string.
     ''' </summary>
     Private Function getvalue(stmp As String, startpos As Integer) As Single
-        Dim ch As Integer
-        Dim gl As Integer
+        Dim count As Integer
+        Dim i As Integer
 
-        ch = 0
+        count = 0
         getvalue = 0
-        For gl = startpos To Len(stmp) - 1
-            ' GetChar is 1-based, so GetChar(stmp, gl + 1) is the character at index gl. A leading
+        For i = startpos To Len(stmp) - 1
+            ' GetChar is 1-based, so GetChar(stmp, i + 1) is the character at index i. A leading
             ' minus sign, digits and decimal points are counted until any other character. For
             ' "G01X12.5Y3" with startpos 4, the run is "12.5" and the result is 12.5.
-            If Char.IsDigit(stmp, gl) Or GetChar(stmp, gl + 1) = "." Or (gl = startpos And GetChar(stmp, gl + 1) = "-") Then
-                ch = ch + 1
+            If Char.IsDigit(stmp, i) Or GetChar(stmp, i + 1) = "." Or (i = startpos And GetChar(stmp, i + 1) = "-") Then
+                count = count + 1
             Else
                 ' Mid is also 1-based, so startpos + 1 starts the substring at index startpos.
-                getvalue = CSng(Val(Mid(stmp, startpos + 1, ch)))
+                getvalue = CSng(Val(Mid(stmp, startpos + 1, count)))
                 Exit Function
             End If
         Next
-        If ch > 0 Then
-            getvalue = CSng(Val(Mid(stmp, startpos + 1, ch)))
+        If count > 0 Then
+            getvalue = CSng(Val(Mid(stmp, startpos + 1, count)))
             Exit Function
         End If
     End Function
@@ -559,8 +559,8 @@ Partial Public Class Form3
         If SendLines Is Nothing Then Exit Sub
 
         Dim dist As Single
-        Dim idx As Integer
-        Dim fpos As Single
+        Dim floc As Integer
+        Dim feed As Single
         Dim gpos As Integer
         Dim gcode As Single
         Dim px As Single = 0S
@@ -574,21 +574,21 @@ Partial Public Class Form3
 
         py = 0S
         py2 = 0S
-        fpos = My.Forms.Form1.FeedRate
-        If fpos < 1 Then fpos = 100
+        feed = My.Forms.Form1.FeedRate
+        If feed < 1 Then feed = 100
         TotalDistance = 0S
         RapidDistance = 0S
         CutDistance = 0S
         For Each sTemp As String In SendLines
             xloc = sTemp.IndexOf("X")
             yloc = sTemp.IndexOf("Y")
-            idx = sTemp.IndexOf("F")
+            floc = sTemp.IndexOf("F")
             gpos = sTemp.IndexOf("G")
             ' An axis missing from a line keeps its previous value, so "G01Y5" after X10 is
             ' measured from X10.
             If xloc > -1 Then px = getvalue(sTemp, xloc + 1) Else px = px2
             If yloc > -1 Then py = getvalue(sTemp, yloc + 1) Else py = py2
-            If idx > -1 Then fpos = getvalue(sTemp, idx + 1)
+            If floc > -1 Then feed = getvalue(sTemp, floc + 1)
             ' A line without G keeps the previous gcode value, so the move type carries over.
             If gpos > -1 Then gcode = getvalue(sTemp, gpos + 1)
             dx = Math.Abs(px - px2)
@@ -601,7 +601,7 @@ Partial Public Class Form3
                 TotalDistance = TotalDistance + dist
                 ' A move counts as rapid when it is G0, or when its feed equals FeedRate2 and it
                 ' is not G1. Everything else is cutting.
-                If (fpos = My.Forms.Form1.FeedRate2 And gcode <> 1) Or gcode = 0 Then
+                If (feed = My.Forms.Form1.FeedRate2 And gcode <> 1) Or gcode = 0 Then
                     RapidDistance = RapidDistance + dist
                 Else
                     CutDistance = CutDistance + dist
@@ -619,23 +619,23 @@ Partial Public Class Form3
 
         Dim seconds As Integer
         Dim minutes As Integer
-        Dim tempEstimatedTime As Single
+        Dim estimatedMinutes As Single
 
         If FeedOverride Then
             ' Distance divided by a per-minute feed gives minutes. Example: 1500 mm at 500 is 3
             ' minutes, so EstimatedTime is 180 s. The feed used is mFeedRate under override, then
             ' loadedfrate if not 0, then Form1.FeedRate.
-            tempEstimatedTime = TotalDistance / mFeedRate
+            estimatedMinutes = TotalDistance / mFeedRate
         ElseIf loadedfrate = 0 Then
-            tempEstimatedTime = TotalDistance / My.Forms.Form1.FeedRate
+            estimatedMinutes = TotalDistance / My.Forms.Form1.FeedRate
         Else
-            tempEstimatedTime = TotalDistance / loadedfrate
+            estimatedMinutes = TotalDistance / loadedfrate
         End If
 
-        EstimatedTime = tempEstimatedTime * 60
+        EstimatedTime = estimatedMinutes * 60
 
         ' Minutes are floored and seconds are the remainder, so 3.5 minutes gives 3 and 30.
-        minutes = CInt(Math.Floor(tempEstimatedTime))
+        minutes = CInt(Math.Floor(estimatedMinutes))
         seconds = CInt(EstimatedTime - (minutes * 60))
 
         If EstimatedTime >= 60 Then

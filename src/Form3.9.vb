@@ -43,14 +43,14 @@ Partial Public Class Form3
     ''' route here, so the whole mask is resent each time.
     ''' </summary>
     Private Sub ChangeAxisDir()
-        Dim D As Integer = 0
-        If SwapXAxisDirectionToolStripMenuItem.Checked = True Then D += 1
-        If SwapYAxisDirectionToolStripMenuItem.Checked = True Then D = D + 2
-        If SwapZAxisDirectionToolStripMenuItem.Checked = True Then D = D + 4
+        Dim mask As Integer = 0
+        If SwapXAxisDirectionToolStripMenuItem.Checked = True Then mask += 1
+        If SwapYAxisDirectionToolStripMenuItem.Checked = True Then mask = mask + 2
+        If SwapZAxisDirectionToolStripMenuItem.Checked = True Then mask = mask + 4
 
-        SendLine("$3=" + D.ToString)
+        SendLine("$3=" + mask.ToString)
 
-        AxisDir = D
+        AxisDir = mask
 
     End Sub
 
@@ -246,17 +246,16 @@ Partial Public Class Form3
     ''' the file is missing.
     ''' </summary>
     Private Sub LoadDefaultsFile()
-        Dim strExeFilePath As String
-        Dim AC As String = Application.StartupPath.ToString
-        strExeFilePath = AC + "\ValleRioDefaults.txt"
+        Dim defaultsPath As String
+        defaultsPath = Application.StartupPath + "\ValleRioDefaults.txt"
 
-        If IO.File.Exists(strExeFilePath) Then
+        If IO.File.Exists(defaultsPath) Then
             Dim fileEncoding As System.Text.Encoding
 
             Try
 
                 fileEncoding = Encoding.GetEncoding(1252)
-                Dim data As String() = IO.File.ReadAllLines(strExeFilePath, fileEncoding)
+                Dim data As String() = IO.File.ReadAllLines(defaultsPath, fileEncoding)
 
                 For Each line In data
                     If Not String.IsNullOrEmpty(line) Then
@@ -273,21 +272,21 @@ Partial Public Class Form3
     End Sub
 
     Private Sub SetDefault(p As Integer)
-        Dim temps As String
-        Dim strExeFilePath As String
+        Dim positionName As String
+        Dim defaultsPath As String
         Try
-            temps = InputBox("Enter name to save current axis positions.", "Save Default", defaultlist(p).Split("\")(0))
+            positionName = InputBox("Enter name to save current axis positions.", "Save Default", defaultlist(p).Split("\")(0))
             ' An empty entry, including Cancel, leaves both the list and the file unchanged.
-            If temps = "" Then
+            If positionName = "" Then
                 Exit Sub
 
             Else
                 ' Backslashes in the name are turned into spaces so the field positions stay
                 ' fixed.
-                temps = Replace(temps, "\", " ")
+                positionName = Replace(positionName, "\", " ")
                 ' Each saved position is one line of seven backslash-separated fields: name,
                 ' machine X, Y, Z, then work X, Y, Z. For example: "Corner\0\0\0\-10\5\0".
-                defaultlist(p) = temps + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
+                defaultlist(p) = positionName + "\" + CStr(mposx) + "\" + CStr(mposy) + "\" + CStr(mposz) + "\" + CStr(wposx) + "\" + CStr(wposy) + "\" + CStr(wposz)
 
             End If
         Catch ex As Exception
@@ -295,15 +294,14 @@ Partial Public Class Form3
         End Try
 
         ' Save Defaults to Output File
-        Dim AC As String = Application.StartupPath.ToString
-        strExeFilePath = AC + "\ValleRioDefaults.txt"
+        defaultsPath = Application.StartupPath + "\ValleRioDefaults.txt"
 
 
         Try
             Dim fileEncoding As Encoding = Encoding.GetEncoding(1252)
             ' The whole list is rewritten in Windows-1252, the same encoding LoadDefaultsFile
             ' reads, and the menu is then relabelled.
-            File.WriteAllLines(strExeFilePath, defaultlist, fileEncoding)
+            File.WriteAllLines(defaultsPath, defaultlist, fileEncoding)
             UseDefaults()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Save Default", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -532,36 +530,36 @@ Partial Public Class Form3
     ''' </summary>
     Private Sub MachineSizeToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MachineSizeToolStripMenuItem.Click
         Dim response As DialogResult
-        Dim tempsx As Integer = 400
-        Dim tempsy As Integer = 300
+        Dim sizeX As Integer = 400
+        Dim sizeY As Integer = 300
         If My.Settings.sketchs = 1 Then
-            tempsx = 150
-            tempsy = 150
+            sizeX = 150
+            sizeY = 150
         End If
         If My.Settings.sketchs = 2 Then
-            tempsx = 170
-            tempsy = 220
+            sizeX = 170
+            sizeY = 220
         End If
         If My.Settings.sketchs = 3 Then
-            tempsx = 400
-            tempsy = 300
+            sizeX = 400
+            sizeY = 300
         End If
         If My.Settings.sketchs = 4 Then
-            tempsx = 1200
-            tempsy = 850
+            sizeX = 1200
+            sizeY = 850
         End If
         If My.Settings.sketchs = 5 Then
-            tempsx = My.Settings.sketchx
-            tempsy = My.Settings.sketchy
+            sizeX = My.Settings.sketchx
+            sizeY = My.Settings.sketchy
         End If
 
-        response = MessageBox.Show("This will change your Grbl machine size to match the settings used in Sketch (" + tempsx.ToString + "x" + tempsy.ToString + "), do you want to continue upload?", "Set Grbl Machine Size Parameters", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+        response = MessageBox.Show("This will change your Grbl machine size to match the settings used in Sketch (" + sizeX.ToString + "x" + sizeY.ToString + "), do you want to continue upload?", "Set Grbl Machine Size Parameters", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
         If response = Windows.Forms.DialogResult.Yes Then
             If SerialPort.IsOpen Then
                 WasOK = 0
                 ' $130 and $131 are Grbl's maximum X and Y travel.
-                SendLine("$130=" + tempsx.ToString)
+                SendLine("$130=" + sizeX.ToString)
                 ' Blocks here, pumping UI messages through Application.DoEvents, until WasOK
                 ' reaches 1, so $131 is sent only after that change. WasOK is zeroed just above so
                 ' the wait needs a fresh change. If the port is closed nothing is sent and no
@@ -569,7 +567,7 @@ Partial Public Class Form3
                 Do While WasOK < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
-                SendLine("$131=" + tempsy.ToString)
+                SendLine("$131=" + sizeY.ToString)
             End If
 
         End If
