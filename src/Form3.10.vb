@@ -169,7 +169,7 @@ Partial Public Class Form3
         LaserBotExperimentalToolStripMenuItem.Checked = False
         My.Settings.laserbotmode = False
         benbox = False
-        eorxchr = vbCrLf
+        rxLineEnd = vbCrLf
         If LaserD12ToolStripMenuItem.Checked = True Then
             My.Settings.laserd12 = True
         Else
@@ -241,7 +241,7 @@ Partial Public Class Form3
         My.Settings.laserd12 = False
         benbox = False
         ' LaserBot is the only board type that uses a bare line feed.
-        eorxchr = vbLf
+        rxLineEnd = vbLf
         If LaserBotExperimentalToolStripMenuItem.Checked Then
             My.Settings.laserbotmode = True
         Else
@@ -288,7 +288,7 @@ Partial Public Class Form3
         My.Settings.laserbotmode = False
         My.Settings.laserd12 = False
         benbox = False
-        eorxchr = vbCrLf
+        rxLineEnd = vbCrLf
         ' Clicking the default entry can uncheck it, so this check puts it straight back. Grbl
         ' default cannot be turned off by clicking it.
         If GrbldefaultToolStripMenuItem.Checked = False And BenboxToolStripMenuItem.Checked = False And LaserD12ToolStripMenuItem.Checked = False And LaserBotExperimentalToolStripMenuItem.Checked = False Then
@@ -304,7 +304,7 @@ Partial Public Class Form3
         My.Settings.laserbotmode = False
         My.Settings.laserd12 = False
         benbox = True
-        eorxchr = vbCrLf
+        rxLineEnd = vbCrLf
         If GrbldefaultToolStripMenuItem.Checked = False And BenboxToolStripMenuItem.Checked = False And LaserD12ToolStripMenuItem.Checked = False And LaserBotExperimentalToolStripMenuItem.Checked = False Then
             GrbldefaultToolStripMenuItem.Checked = True
         End If
@@ -329,28 +329,28 @@ Partial Public Class Form3
     Private Sub ReducedAccelerationToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ReducedAccelerationToolStripMenuItem.Click
         If ReducedAccelerationToolStripMenuItem.Checked = False Then
             If SerialPort.IsOpen Then
-                WasOK = 0
+                OKCount = 0
                 ' 200 is the reduced value and 800 the normal one.
                 SendLine("$120=200")
                 ' Pumps UI events until the ok for $120 is counted, so $121 is sent only after
                 ' $120 is acknowledged. The wait ends when the port closes, and an error reply
-                ' (WasOK 999) leaves $121 and the check mark as they were.
-                Do While WasOK < 1 AndAlso SerialPort.IsOpen
+                ' (OKCount 999) leaves $121 and the check mark as they were.
+                Do While OKCount < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
-                If WasOK < 1 OrElse WasOK >= 999 Then Exit Sub
+                If OKCount < 1 OrElse OKCount >= 999 Then Exit Sub
                 SendLine("$121=200")
                 ' The check mark changes only when the port is open.
                 ReducedAccelerationToolStripMenuItem.Checked = True
             End If
         Else
             If SerialPort.IsOpen Then
-                WasOK = 0
+                OKCount = 0
                 SendLine("$120=800")
-                Do While WasOK < 1 AndAlso SerialPort.IsOpen
+                Do While OKCount < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
-                If WasOK < 1 OrElse WasOK >= 999 Then Exit Sub
+                If OKCount < 1 OrElse OKCount >= 999 Then Exit Sub
                 SendLine("$121=800")
                 ReducedAccelerationToolStripMenuItem.Checked = False
             End If

@@ -180,9 +180,9 @@ Partial Public Class Form3
         ' LaserBot mode ends received lines with LF alone, all other modes with CRLF. This drives
         ' ReadTo in SerialPort_DataReceived.
         If LaserBotExperimentalToolStripMenuItem.Checked Then
-            eorxchr = vbLf
+            rxLineEnd = vbLf
         Else
-            eorxchr = vbCrLf
+            rxLineEnd = vbCrLf
         End If
 
 
@@ -579,10 +579,10 @@ Partial Public Class Form3
             rx = String.Empty 'clear string
 
             Try
-                ' ReadTo blocks until the whole eorxchr sequence arrives and returns the text
+                ' ReadTo blocks until the whole rxLineEnd sequence arrives and returns the text
                 ' before it, without the terminator. With CRLF selected, a line ended by LF alone
                 ' never completes.
-                rx = SerialPort.ReadTo(eorxchr) 'read all characters into a string until the end of line
+                rx = SerialPort.ReadTo(rxLineEnd) 'read all characters into a string until the end of line
                 ' Set before posting ProcessRX, because the wait below only ends once RXworking is
                 ' False or the port closes. rx is a shared field, so it must not be overwritten
                 ' until the UI thread has handled the current line.

@@ -22,7 +22,7 @@ Partial Public Class Form3
     Dim xmask = 1, ymask = 2, zmask = 4, xmaskinv = 254, ymaskinv = 253, zmaskinv = 251
 
     Public defaultlist As New List(Of String)
-    Dim eorxchr As String = vbCrLf
+    Dim rxLineEnd As String = vbCrLf
     Public f6outputline1 As String = ""
     Public f6outputline2 As String = ""
     Public f6ok As Boolean = False
@@ -47,14 +47,14 @@ Partial Public Class Form3
             End If
         End If
 
-        ' Outside a send, WasOK counts "ok" replies, and an "error:" reply forces it to 999 so any
+        ' Outside a send, OKCount counts "ok" replies, and an "error:" reply forces it to 999 so any
         ' count check sees the failure.
         If Not SendGrbl Then
             If Strings.Left(rx, 2) = "ok" Then
-                WasOK += 1
+                OKCount += 1
             End If
             If Strings.Left(rx, 6) = "error:" Then
-                WasOK = 999
+                OKCount = 999
             End If
 
             If Strings.Left(rx, 6) = "benbox" Then
@@ -422,10 +422,10 @@ Partial Public Class Form3
         ' On the first call the lists may be Nothing, so Clear throws and fresh lists are created.
         Try
             SendLines.Clear()
-            SendLines2.Clear()
+            PreviewLines.Clear()
         Catch ex As Exception
             SendLines = New List(Of String)
-            SendLines2 = New List(Of String)
+            PreviewLines = New List(Of String)
         End Try
 
         Dim newline As String
@@ -496,9 +496,9 @@ Partial Public Class Form3
                     If newline.Chars(0) = "(" Then
                     Else
                         SendLines.Add(newline)
-                        ' A truncated display leaves SendLines2 empty, while SendLines still holds
+                        ' A truncated display leaves PreviewLines empty, while SendLines still holds
                         ' every line for sending.
-                        If xlgcode = False Then SendLines2.Add(newline)
+                        If xlgcode = False Then PreviewLines.Add(newline)
                         LinesTotal += 1
                     End If
                 End If

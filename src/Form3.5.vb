@@ -448,7 +448,7 @@ Partial Public Class Form3
         ' If a list can't be cleared, the method returns with LinesTotal already 0 and no message.
         Try
             SendLines.Clear()
-            SendLines2.Clear()
+            PreviewLines.Clear()
         Catch ex As Exception
             Exit Sub
         End Try
@@ -504,7 +504,7 @@ Partial Public Class Form3
                     ' Lines starting with "(" never reach the send lists or LinesTotal.
                     If Not sTemp(0) = "("c Then
                         SendLines.Add(sTemp)
-                        SendLines2.Add(sTemp)
+                        PreviewLines.Add(sTemp)
                         LinesTotal = LinesTotal + 1
                     End If
                 End If

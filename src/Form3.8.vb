@@ -30,7 +30,7 @@ Partial Public Class Form3
 
     ''' <summary>
     ''' Pushes a fixed list of settings one line at a time. Status timers are stopped and mode is 2
-    ''' so that only replies to these lines advance WasOK. Each wait loop blocks until WasOK reaches
+    ''' so that only replies to these lines advance OKCount. Each wait loop blocks until OKCount reaches
     ''' the number of lines sent so far, or the port closes, pumping messages so serial events can
     ''' run. Inserting or removing a line means renumbering every later threshold.
     ''' </summary>
@@ -39,186 +39,186 @@ Partial Public Class Form3
         StatusTimer.Enabled = False
         mode = 2
         LinesOK = 0
-        WasOK = 0
+        OKCount = 0
 
         MessageTB.AppendText("Upload in progress, please wait..." & vbCrLf)
 
         SendLine("$0=10")
-        Do Until WasOK >= 1 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 1 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$1=25")
-        Do Until WasOK >= 2 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 2 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$2=0")
-        Do Until WasOK >= 3 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 3 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$3=0")
-        Do Until WasOK >= 4 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 4 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$4=0")
-        Do Until WasOK >= 5 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 5 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$5=0")
-        Do Until WasOK >= 6 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 6 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$6=0")
-        Do Until WasOK >= 7 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 7 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$10=3")
-        Do Until WasOK >= 8 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 8 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$11=0.02")
-        Do Until WasOK >= 9 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 9 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$12=0.02")
-        Do Until WasOK >= 10 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 10 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$13=0")
-        Do Until WasOK >= 11 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 11 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$20=0")
-        Do Until WasOK >= 12 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 12 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$21=0")
-        Do Until WasOK >= 13 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 13 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$22=0")
-        Do Until WasOK >= 14 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 14 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$23=0")
-        Do Until WasOK >= 15 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 15 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$24=100.000")
-        Do Until WasOK >= 16 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 16 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$25=1000.000")
-        Do Until WasOK >= 17 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 17 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$26=250")
-        Do Until WasOK >= 18 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 18 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$27=1.000")
-        Do Until WasOK >= 19 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 19 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$100=80.000")
-        Do Until WasOK >= 20 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 20 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$101=80.000")
-        Do Until WasOK >= 21 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 21 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$102=80.000")
-        Do Until WasOK >= 22 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 22 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$110=5000.000")
-        Do Until WasOK >= 23 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 23 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$111=5000.000")
-        Do Until WasOK >= 24 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 24 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$112=5000.000")
-        Do Until WasOK >= 25 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 25 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$120=800.000")
-        Do Until WasOK >= 26 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 26 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$121=800.000")
-        Do Until WasOK >= 27 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 27 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$122=5000.000")
-        Do Until WasOK >= 28 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 28 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$130=400.000")
-        Do Until WasOK >= 29 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 29 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$131=300.000")
-        Do Until WasOK >= 30 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 30 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         SendLine("$132=200.000")
-        Do Until WasOK >= 31 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 31 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
         ' The extra settings and the unchecked menu items apply only when grblver is 1.
         If grblver = 1 Then
             SendLine("$30=255")
-            Do Until WasOK >= 32 OrElse Not SerialPort.IsOpen
+            Do Until OKCount >= 32 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             SendLine("$31=0")
-            Do Until WasOK >= 33 OrElse Not SerialPort.IsOpen
+            Do Until OKCount >= 33 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             SendLine("$32=1")
-            Do Until WasOK >= 34 OrElse Not SerialPort.IsOpen
+            Do Until OKCount >= 34 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
             ' $23 was already sent as 0 above. This second value replaces it, but only when
             ' grblver is 1.
             SendLine("$23=3")
-            Do Until WasOK >= 35 OrElse Not SerialPort.IsOpen
+            Do Until OKCount >= 35 OrElse Not SerialPort.IsOpen
                 Application.DoEvents()
             Loop
 
@@ -232,14 +232,14 @@ Partial Public Class Form3
         mode = 1
         StatusTimer.Enabled = True
 
-        ' A WasOK of 50 or more at this point is reported as a failed store, and the user is asked
+        ' An OKCount of 50 or more at this point is reported as a failed store, and the user is asked
         ' to repeat the upload.
-        If WasOK < 50 Then
+        If OKCount < 50 Then
             MessageTB.AppendText("Grbl Parameters Changed" & vbCrLf)
         Else
             MessageTB.AppendText("Please repeat parameter upload - some values were not stored." & vbCrLf)
         End If
-        WasOK = 0
+        OKCount = 0
 
     End Sub
 
@@ -372,7 +372,7 @@ Partial Public Class Form3
     End Sub
 
     ''' <summary>
-    ''' Scans SendLines2 for the smallest and largest X and Y. The sentinels are replaced by the
+    ''' Scans PreviewLines for the smallest and largest X and Y. The sentinels are replaced by the
     ''' first coordinate found. If no line has an X or Y, min stays 99999 and max stays -99999.
     ''' </summary>
     Private Sub GCodeExtents()
@@ -389,7 +389,7 @@ Partial Public Class Form3
 
         Dim LineChars As String
 
-        For Each LineChars In SendLines2
+        For Each LineChars In PreviewLines
 
             ' G92 and G00 lines are skipped, so offsets and rapid moves do not widen the frame.
             If Strings.Left(LineChars, 3) <> "G92" And Strings.Left(LineChars, 3) <> "G00" Then
@@ -431,7 +431,7 @@ Partial Public Class Form3
         RunStatusTimer.Enabled = False
         mode = 2
         LinesOK = 0
-        WasOK = 0
+        OKCount = 0
 
         ' With PFPower 0 every S word is S0, so the head traces the outline without firing.
         If PFPower = 1 Then
@@ -445,7 +445,7 @@ Partial Public Class Form3
         SendLine("G21")
         SendLine("M05")
         SendLine("G90")
-        Do Until WasOK >= 3 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 3 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
         SendLine("G00 X0Y0 F" & Form1.FeedRate2.ToString)
@@ -454,7 +454,7 @@ Partial Public Class Form3
         ' below are then reached relative to the current origin.
         SendLine("G92 X" & framecenterx.ToString & "Y" & framecentery.ToString)
         SendLine("G90")
-        Do Until WasOK >= 6 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 6 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
@@ -462,7 +462,7 @@ Partial Public Class Form3
         SendLine(Laser & " S" & Power.ToString)
         SendLine("G01 X" & frameminx.ToString & "Y" & framemaxy.ToString & Laser & " S" & Power.ToString)
 
-        Do Until WasOK >= 9 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 9 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
@@ -470,7 +470,7 @@ Partial Public Class Form3
         SendLine("G01 X" & framemaxx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
         SendLine("G01 X" & frameminx.ToString & "Y" & frameminy.ToString & Laser & " S" & Power.ToString)
 
-        Do Until WasOK >= 12 OrElse Not SerialPort.IsOpen
+        Do Until OKCount >= 12 OrElse Not SerialPort.IsOpen
             Application.DoEvents()
         Loop
 
@@ -484,7 +484,7 @@ Partial Public Class Form3
 
         mode = 1
         LinesOK = 0
-        WasOK = 0
+        OKCount = 0
         StatusTimer.Enabled = True
 
     End Sub
@@ -549,11 +549,11 @@ Partial Public Class Form3
             If Form1.LinesGenerated = True Then
                 Form1.FileLines.Clear()
                 SendLines.Clear()
-                SendLines2.Clear()
+                PreviewLines.Clear()
             Else
                 Form1.FileLines = New List(Of String)
                 SendLines = New List(Of String)
-                SendLines2 = New List(Of String)
+                PreviewLines = New List(Of String)
             End If
             For Each line As String In GCodeTB.Lines
                 If Not String.IsNullOrEmpty(line) Then
@@ -561,12 +561,12 @@ Partial Public Class Form3
                 End If
             Next
             ' LinesGenerated stays true while DisplayGCode runs. Afterwards it is set again from
-            ' whether SendLines2 ended up holding any lines.
+            ' whether PreviewLines ended up holding any lines.
             Form1.LinesGenerated = True
             Form1.GCodeOpened = True
             DisplayGCode()
             GCodeChanged = False
-            If SendLines2.Count > 0 Then
+            If PreviewLines.Count > 0 Then
                 Form1.LinesGenerated = True
             Else
                 Form1.LinesGenerated = False

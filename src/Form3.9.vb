@@ -163,7 +163,7 @@ Partial Public Class Form3
         If Form1.LinesGenerated = False Then
             Form1.FileLines = New List(Of String)
             SendLines = New List(Of String)
-            SendLines2 = New List(Of String)
+            PreviewLines = New List(Of String)
             Form1.LinesGenerated = True
 
         End If
@@ -178,7 +178,7 @@ Partial Public Class Form3
 
                     Form1.FileLines.Clear()
                     SendLines.Clear()
-                    SendLines2.Clear()
+                    PreviewLines.Clear()
                     Dim read = File.ReadAllLines(OpenGCodeDialog.FileName)
 
                     ' The line count is taken before blank lines are dropped, so a 1001-line file
@@ -557,14 +557,14 @@ Partial Public Class Form3
 
         If response = Windows.Forms.DialogResult.Yes Then
             If SerialPort.IsOpen Then
-                WasOK = 0
+                OKCount = 0
                 ' $130 and $131 are Grbl's maximum X and Y travel.
                 SendLine("$130=" + sizeX.ToString)
-                ' Blocks here, pumping UI messages through Application.DoEvents, until WasOK
-                ' reaches 1, so $131 is sent only after that change. WasOK is zeroed just above so
+                ' Blocks here, pumping UI messages through Application.DoEvents, until OKCount
+                ' reaches 1, so $131 is sent only after that change. OKCount is zeroed just above so
                 ' the wait needs a fresh change. If the port is closed nothing is sent and no
                 ' message is shown; the wait also ends when it closes meanwhile.
-                Do While WasOK < 1 AndAlso SerialPort.IsOpen
+                Do While OKCount < 1 AndAlso SerialPort.IsOpen
                     Application.DoEvents()
                 Loop
                 SendLine("$131=" + sizeY.ToString)

@@ -165,13 +165,13 @@ Partial Class Form3
     Private Homing As Boolean
     Private rx As String
     Private SendLines As List(Of String)
-    Public SendLines2 As List(Of String)
+    Public PreviewLines As List(Of String)
     Private mode As Integer
     Private machinepos As Boolean
     Private LinesSent As Integer
     Private LinesTotal As Integer
     Private LinesOK As Integer
-    Private WasOK As Integer
+    Private OKCount As Integer
     Private BufferOK As Boolean
     Private bbconverted As Boolean
     Private LaserOverride As Boolean

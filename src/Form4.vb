@@ -183,7 +183,7 @@ Public Class Form4
 
         g92 = 0
 
-        If Form3.SendLines2.Count < 1 Then Exit Sub
+        If Form3.PreviewLines.Count < 1 Then Exit Sub
         If gcodedisplayed = False Then Exit Sub
 
         If GCodeDisplay.BackgroundImage IsNot Nothing Then GCodeDisplay.BackgroundImage.Dispose()
@@ -212,7 +212,7 @@ Public Class Form4
         pmval = 5
         psval = 0
 
-        For Each gcodeline In Form3.SendLines2
+        For Each gcodeline In Form3.PreviewLines
             xloc = gcodeline.IndexOf("X")
             yloc = gcodeline.IndexOf("Y")
             mloc = gcodeline.IndexOf("M")
@@ -428,7 +428,7 @@ skipstep:
         pyval = 0
         psval = 0
 
-        For Each gcodeline In Form3.SendLines2
+        For Each gcodeline In Form3.PreviewLines
             xloc = gcodeline.IndexOf("X")
             yloc = gcodeline.IndexOf("Y")
             sloc = gcodeline.IndexOf("S")

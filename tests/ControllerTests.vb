@@ -371,14 +371,14 @@ Public Class ControllerTests
             Assert.Contains("Total Lines: 6", msg)
             Assert.Contains("GCode Lines: 5", msg)
             Assert.Contains("G01 X10 Y5 S200", Run(Function() F3.GCodeTB.Text))
-            Assert.Equal({"G21", "G90", "F1500", "G01X10Y5S200", "M05"}, Run(Function() F3.SendLines2.ToArray))
+            Assert.Equal({"G21", "G90", "F1500", "G01X10Y5S200", "M05"}, Run(Function() F3.PreviewLines.ToArray))
             ' Override Feed Rate replaces only a feed equal to the job's feed rate, not one that starts with it.
             Dim fr = Run(Function() F1.FeedRate)
             Try
                 Run(Sub() F1.FeedRate = 150)
                 Answer("300")
                 Run(Sub() F3.OverrideFeedRateToolStripMenuItem.PerformClick())
-                Assert.Equal("F1500", Run(Function() F3.SendLines2(2)))
+                Assert.Equal("F1500", Run(Function() F3.PreviewLines(2)))
                 Answer("Cancel")
                 Run(Sub() F3.OverrideFeedRateToolStripMenuItem.PerformClick())
             Finally
