@@ -1,4 +1,0 @@
-Partial Class Form3
-    Inherits System.Windows.Forms.Form
-
-End Class
