@@ -110,25 +110,25 @@ Partial Public Class Form1
                     End Using
 
                 End If
-                ' vRY is the number of hatch lines. The Single result is rounded to Integer on
+                ' hatchLineCount is the number of hatch lines. The Single result is rounded to Integer on
                 ' assignment; 0 means the loop below does not run.
-                Dim vRY As Integer = 0
+                Dim hatchLineCount As Integer = 0
                 If VerticalLinesToolStripMenuItem.Checked = False AndAlso CrossHatchToolStripMenuItem.Checked = False AndAlso DiagonalLinesToolStripMenuItem.Checked = False Then
                     ' Horizontal is the default when none of the three styles is checked. Example:
                     ' height 50 with spacing 0.1 gives 500 lines.
-                    vRY = pathBounds.Height / spcInch
+                    hatchLineCount = pathBounds.Height / spcInch
                 ElseIf VerticalLinesToolStripMenuItem.Checked = True Then
-                    vRY = pathBounds.Width / spcInch
+                    hatchLineCount = pathBounds.Width / spcInch
                 ElseIf DiagonalLinesToolStripMenuItem.Checked = True Then
                     ' Diagonal lines step through an intercept range of height + width, two
                     ' spacings per line. Example: H 100, W 60, spacing 0.5 gives 160 lines.
-                    vRY = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
+                    hatchLineCount = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
                 ElseIf CrossHatchToolStripMenuItem.Text = "Cross Hatch (X)" Then
                     ' This branch is reached only with cross hatch checked, so the menu text
                     ' chooses X (diagonal pair) or + (horizontal then vertical).
-                    vRY = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
+                    hatchLineCount = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
                 Else
-                    vRY = pathBounds.Height / spcInch
+                    hatchLineCount = pathBounds.Height / spcInch
                 End If
 
                 ' Run state shared by every scan. tstRay is True while inside a run, tVX1 holds
@@ -144,15 +144,15 @@ Partial Public Class Form1
 
                 ' Lines start one step in from the top or left edge (tr = 1) and the last one lies
                 ' on the far edge.
-                For tr = 1 To vRY
+                For tr = 1 To hatchLineCount
                     index += 1
                     ' Plain horizontal lines, and also the horizontal half of "Cross Hatch (+)";
                     ' the vertical half runs in the second pass.
                     If ((VerticalLinesToolStripMenuItem.Checked = False) AndAlso (DiagonalLinesToolStripMenuItem.Checked = False) AndAlso (CrossHatchToolStripMenuItem.Checked = False)) Or (CrossHatchToolStripMenuItem.Checked = True AndAlso CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)") Then
-                        ' Offset from the top edge. Example: height 50 with vRY 500 puts lines at
+                        ' Offset from the top edge. Example: height 50 with hatchLineCount 500 puts lines at
                         ' 0.1, 0.2, … 50.
-                        tpDYs = pathBounds.Height / (vRY) * tr
-                        tpDY = pathBounds.Height / (vRY) * tr
+                        tpDYs = pathBounds.Height / (hatchLineCount) * tr
+                        tpDY = pathBounds.Height / (hatchLineCount) * tr
                         trX = left
 
                         tpDX = right
@@ -225,8 +225,8 @@ Partial Public Class Form1
                     ElseIf VerticalLinesToolStripMenuItem.Checked = True Then
                         ' Vertical lines. trX and tpDX are offsets from left, and in this branch
                         ' tVX1 and highBorder hold Y values, not X.
-                        trX = pathBounds.Width / (vRY) * tr
-                        tpDX = pathBounds.Width / (vRY) * tr
+                        trX = pathBounds.Width / (hatchLineCount) * tr
+                        tpDX = pathBounds.Width / (hatchLineCount) * tr
                         tpDYs = ymax
                         tpDY = ymin
 
@@ -283,10 +283,10 @@ Partial Public Class Form1
 
 
                     Else
-                        ' tpDYs is the line's intercept, stepping by (H + W) / vRY, which is two
-                        ' spacings. Example: H 100, W 60, vRY 160 gives a step of 1, about 0.71
+                        ' tpDYs is the line's intercept, stepping by (H + W) / hatchLineCount, which is two
+                        ' spacings. Example: H 100, W 60, hatchLineCount 160 gives a step of 1, about 0.71
                         ' measured across the 45° lines.
-                        tpDYs = ((pathBounds.Height + pathBounds.Width) / (vRY) * tr)
+                        tpDYs = ((pathBounds.Height + pathBounds.Width) / (hatchLineCount) * tr)
                         tpDY = tpDYs - pathBounds.Width
                         trX = left
 
@@ -442,7 +442,7 @@ Partial Public Class Form1
                     If CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)" Then
                         ' The "+" mode recounts its lines from the width. The X mode keeps the
                         ' diagonal count from the first pass.
-                        vRY = pathBounds.Width / spcInch
+                        hatchLineCount = pathBounds.Width / spcInch
 
                     End If
 
@@ -454,11 +454,11 @@ Partial Public Class Form1
                     index = 0
 
 
-                    For tr As Integer = 1 To vRY
+                    For tr As Integer = 1 To hatchLineCount
                         index += 1
                         If CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)" Then
-                            trX = pathBounds.Width / (vRY) * tr
-                            tpDX = pathBounds.Width / (vRY) * tr
+                            trX = pathBounds.Width / (hatchLineCount) * tr
+                            tpDX = pathBounds.Width / (hatchLineCount) * tr
                             tpDYs = ymax
                             tpDY = ymin
 
@@ -512,7 +512,7 @@ Partial Public Class Form1
                                 PolygonS.Add(PolyOut)
                             End If
                         Else
-                            tpDYs = ((pathBounds.Height + pathBounds.Width) / (vRY) * tr)
+                            tpDYs = ((pathBounds.Height + pathBounds.Width) / (hatchLineCount) * tr)
                             tpDY = tpDYs - pathBounds.Width
                             trX = left
                             tpDX = right
