@@ -193,11 +193,10 @@ Partial Public Class Form1
                                         ' The start point keeps its fraction until the "0" format
                                         ' rounds it in the string.
                                         Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
-                                        Dim pzL As PointF = ps2
                                         ' Same four-point string format as the outlines. The two
                                         ' trailing 0,0 points are padding; only the first two
                                         ' points are read back when the hatch is drawn below.
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
                                     tstRay = False
@@ -209,16 +208,14 @@ Partial Public Class Form1
                             If tstRay And highBorder >= 0 Then
                                 Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
                                 Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
                         Else
                             Dim ps1 As PointF = New PointF(trX, (ymax + tpDYs))
                             Dim ps2 As PointF = New Point(tpDX, (ymax + tpDY))
-                            Dim pzL As PointF = ps2
-                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                             PolygonS.Add(PolyOut)
                         End If
 
@@ -257,8 +254,7 @@ Partial Public Class Form1
                                     If (tstRay And highBorder >= 0) Then
                                         Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                         Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
                                     tstRay = False
@@ -268,16 +264,14 @@ Partial Public Class Form1
                             If tstRay And highBorder >= 0 Then
                                 Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                 Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
                         Else
                             Dim ps1 As PointF = New PointF(left + trX, tpDYs)
                             Dim ps2 As PointF = New Point((left + tpDX), tpDY)
-                            Dim pzL As PointF = ps2
-                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                             PolygonS.Add(PolyOut)
                         End If
 
@@ -384,15 +378,13 @@ Partial Public Class Form1
                                             Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         Else
                                             Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         End If
                                     End If
@@ -405,14 +397,12 @@ Partial Public Class Form1
                                 If genHatchD = False Then
                                     Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
                                     Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 Else
                                     Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
                                     Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 
@@ -421,14 +411,12 @@ Partial Public Class Form1
                             If genHatchD = False Then
                                 Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                 Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             Else
                                 Dim ps1 As PointF = New PointF(trX, ymin - left - (tpDYs - trX))
                                 Dim ps2 As PointF = New Point(tpDX, ymin - left - (tpDYs - tpDX))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
@@ -488,8 +476,7 @@ Partial Public Class Form1
                                         If (tstRay And highBorder >= 0) Then
                                             Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                             Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         End If
                                         tstRay = False
@@ -499,16 +486,14 @@ Partial Public Class Form1
                                 If tstRay And highBorder >= 0 Then
                                     Dim ps1 As PointF = New PointF(left + trX, tVX1)
                                     Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 
                             Else
                                 Dim ps1 As PointF = New PointF(left + trX, tpDYs)
                                 Dim ps2 As PointF = New Point((left + tpDX), tpDY)
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
                         Else
@@ -602,15 +587,13 @@ Partial Public Class Form1
                                                 Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                                Dim pzL As PointF = ps2
-                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                                 PolygonS.Add(PolyOut)
                                             Else
                                                 Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                                Dim pzL As PointF = ps2
-                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                                 PolygonS.Add(PolyOut)
                                             End If
                                         End If
@@ -623,14 +606,12 @@ Partial Public Class Form1
                                     If genHatchD = True Then
                                         Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
                                         Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     Else
                                         Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
                                         Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
 
@@ -639,14 +620,12 @@ Partial Public Class Form1
                                 If genHatchD = True Then
                                     Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                     Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 Else
                                     Dim ps1 As PointF = New PointF(trX, ymin - left - (tpDYs - trX))
                                     Dim ps2 As PointF = New Point(tpDX, ymin - left - (tpDYs - tpDX))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 
