@@ -326,34 +326,34 @@ Partial Public Class Form1
                                         Continue For
                                     End If
                                 End If
-                                Dim blng1 As Boolean = False
-                                Dim blng2 As Boolean = False
-                                Dim blng2a As Boolean = False
+                                Dim sampleInside As Boolean = False
+                                Dim nextInside As Boolean = False
+                                Dim prevInside As Boolean = False
 
                                 Dim blnVisible As Boolean = False
                                 If genHatchD = False Then
                                     ' A diagonal sample counts as inside when it or either
                                     ' neighbour along the line is inside. This widens each run by
                                     ' one step at both ends and bridges gaps of up to two samples.
-                                    blng1 = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
-                                    blng2 = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
-                                    blng2a = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
+                                    sampleInside = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
+                                    nextInside = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
+                                    prevInside = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
 
 
                                     ' In Visual Basic a True Boolean is -1 in arithmetic, so the
                                     ' sum is 0 only when all three tests are False.
-                                    If (blng1 + blng2 + blng2a = 0) Then
+                                    If (sampleInside + nextInside + prevInside = 0) Then
                                         blnVisible = False
                                     Else
                                         blnVisible = True
                                     End If
                                 Else
-                                    blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                    blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
-                                    blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
+                                    sampleInside = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
+                                    nextInside = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                    prevInside = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
-                                    If (blng1 + blng2 + blng2a = 0) Then
+                                    If (sampleInside + nextInside + prevInside = 0) Then
                                         blnVisible = False
                                     Else
                                         blnVisible = True
@@ -542,29 +542,29 @@ Partial Public Class Form1
                                             Continue For
                                         End If
                                     End If
-                                    Dim blng1 As Boolean = False
-                                    Dim blng2 As Boolean = False
-                                    Dim blng2a As Boolean = False
+                                    Dim sampleInside As Boolean = False
+                                    Dim nextInside As Boolean = False
+                                    Dim prevInside As Boolean = False
 
                                     Dim blnVisible As Boolean = False
                                     If genHatchD = True Then
-                                        blng1 = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
-                                        blng2 = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
-                                        blng2a = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
+                                        sampleInside = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
+                                        nextInside = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
+                                        prevInside = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
 
 
-                                        If (blng1 + blng2 + blng2a = 0) Then
+                                        If (sampleInside + nextInside + prevInside = 0) Then
                                             blnVisible = False
                                         Else
                                             blnVisible = True
                                         End If
                                     Else
-                                        blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                        blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
-                                        blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
+                                        sampleInside = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
+                                        nextInside = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                        prevInside = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
-                                        If (blng1 + blng2 + blng2a = 0) Then
+                                        If (sampleInside + nextInside + prevInside = 0) Then
                                             blnVisible = False
                                         Else
                                             blnVisible = True
