@@ -137,7 +137,7 @@ Partial Public Class Form1
                 Dim trX As Single
                 Dim tVX1 As Single = trX
                 Dim highBorder As Single = -999999
-                Dim tVY1 As Single = 1.0
+                Dim scanStep As Single = 1.0
                 Dim index As Decimal = 0
 
                 Dim tpDX, tpDYs, tpDY As Single
@@ -166,16 +166,16 @@ Partial Public Class Form1
                             If index Mod 2 <> 0 Then
                                 trX = left
                                 tpDX = right
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 trX = right
                                 tpDX = left
-                                tVY1 = -1
+                                scanStep = -1
                             End If
 
                             ' Samples are one unit apart. A Single loop variable with Step -1
                             ' counts down when trX > tpDX.
-                            For scanX As Single = trX To tpDX Step tVY1
+                            For scanX As Single = trX To tpDX Step scanStep
                                 If traceg.IsVisible(scanX, (ymax + tpDYs)) Then
                                     If Not tstRay Then
                                         tVX1 = scanX
@@ -235,14 +235,14 @@ Partial Public Class Form1
                             If index Mod 2 <> 0 Then
                                 tpDYs = ymax
                                 tpDY = ymin
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 tpDYs = ymin
                                 tpDY = ymax
-                                tVY1 = -1
+                                scanStep = -1
                             End If
 
-                            For scanY As Single = tpDYs To tpDY Step tVY1
+                            For scanY As Single = tpDYs To tpDY Step scanStep
                                 If traceg.IsVisible((left + trX), scanY) Then
                                     If Not tstRay Then
                                         tVX1 = scanY
@@ -292,15 +292,15 @@ Partial Public Class Form1
                             If index Mod 2 <> 0 Then
                                 trX = left
                                 tpDX = right
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 trX = right
                                 tpDX = left
-                                tVY1 = -1
+                                scanStep = -1
 
                             End If
                             Dim scanOffset As Single = 0
-                            For scanX As Single = trX To tpDX Step tVY1
+                            For scanX As Single = trX To tpDX Step scanStep
 
                                 scanOffset = scanX - trX
                                 ' With genHatchD False the line is y = ymin + left - tpDY - x
@@ -457,14 +457,14 @@ Partial Public Class Form1
                                 If index Mod 2 <> 0 Then
                                     tpDYs = ymax
                                     tpDY = ymin
-                                    tVY1 = 1
+                                    scanStep = 1
                                 Else
                                     tpDYs = ymin
                                     tpDY = ymax
-                                    tVY1 = -1
+                                    scanStep = -1
                                 End If
 
-                                For scanY As Single = tpDYs To tpDY Step tVY1
+                                For scanY As Single = tpDYs To tpDY Step scanStep
                                     If traceg.IsVisible((left + trX), scanY) Then
                                         If Not tstRay Then
                                             tVX1 = scanY
@@ -509,15 +509,15 @@ Partial Public Class Form1
                                 If index Mod 2 <> 0 Then
                                     trX = left
                                     tpDX = right
-                                    tVY1 = 1
+                                    scanStep = 1
                                 Else
                                     trX = right
                                     tpDX = left
-                                    tVY1 = -1
+                                    scanStep = -1
 
                                 End If
                                 Dim scanOffset As Single = 0
-                                For scanX As Single = trX To tpDX Step tVY1
+                                For scanX As Single = trX To tpDX Step scanStep
 
                                     scanOffset = scanX - trX
                                     ' The genHatchD tests are swapped from the first pass, so this
