@@ -131,11 +131,11 @@ Partial Public Class Form1
                     hatchLineCount = pathBounds.Height / spcInch
                 End If
 
-                ' Run state shared by every scan. tstRay is True while inside a run, tVX1 holds
+                ' Run state shared by every scan. tstRay is True while inside a run, runStart holds
                 ' the run's first sample and highBorder its latest one. -999999 means "not set".
                 Dim tstRay As Boolean = True
                 Dim trX As Single
-                Dim tVX1 As Single = trX
+                Dim runStart As Single = trX
                 Dim highBorder As Single = -999999
                 Dim scanStep As Single = 1.0
                 Dim index As Decimal = 0
@@ -158,7 +158,7 @@ Partial Public Class Form1
                         tpDX = right
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             ' Odd lines scan left to right and even lines right to left, so the
                             ' segments come out in back-and-forth order. On reversed lines the run
@@ -178,7 +178,7 @@ Partial Public Class Form1
                             For scanX As Single = trX To tpDX Step scanStep
                                 If traceg.IsVisible(scanX, (ymax + tpDYs)) Then
                                     If Not tstRay Then
-                                        tVX1 = scanX
+                                        runStart = scanX
                                         tstRay = True
                                     Else
                                         highBorder = scanX
@@ -188,7 +188,7 @@ Partial Public Class Form1
                                     ' single-sample runs are dropped. Runs ending at a negative
                                     ' coordinate are dropped as well.
                                     If (tstRay And highBorder >= 0) Then
-                                        Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
+                                        Dim ps1 As PointF = New PointF(runStart, (ymax + tpDYs))
                                         ' Converting a Single to Point rounds it to whole pixels.
                                         ' The start point keeps its fraction until the "0" format
                                         ' rounds it in the string.
@@ -206,7 +206,7 @@ Partial Public Class Form1
                             ' Closes a run that is still inside the shape when the scan reaches
                             ' its end; a single-sample run is dropped here too, as it has no end.
                             If tstRay And highBorder >= 0 Then
-                                Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
+                                Dim ps1 As PointF = New PointF(runStart, (ymax + tpDYs))
                                 Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
                                 PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
@@ -221,7 +221,7 @@ Partial Public Class Form1
 
                     ElseIf VerticalLinesToolStripMenuItem.Checked = True Then
                         ' Vertical lines. trX and tpDX are offsets from left, and in this branch
-                        ' tVX1 and highBorder hold Y values, not X.
+                        ' runStart and highBorder hold Y values, not X.
                         trX = pathBounds.Width / (hatchLineCount) * tr
                         tpDX = pathBounds.Width / (hatchLineCount) * tr
                         tpDYs = ymax
@@ -229,7 +229,7 @@ Partial Public Class Form1
 
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             ' Odd lines scan top to bottom and even lines bottom to top.
                             If index Mod 2 <> 0 Then
@@ -245,14 +245,14 @@ Partial Public Class Form1
                             For scanY As Single = tpDYs To tpDY Step scanStep
                                 If traceg.IsVisible((left + trX), scanY) Then
                                     If Not tstRay Then
-                                        tVX1 = scanY
+                                        runStart = scanY
                                         tstRay = True
                                     Else
                                         highBorder = scanY
                                     End If
                                 Else
                                     If (tstRay And highBorder >= 0) Then
-                                        Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                        Dim ps1 As PointF = New PointF(left + trX, runStart)
                                         Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                         PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
@@ -262,7 +262,7 @@ Partial Public Class Form1
                                 End If
                             Next
                             If tstRay And highBorder >= 0 Then
-                                Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                Dim ps1 As PointF = New PointF(left + trX, runStart)
                                 Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                 PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
@@ -287,7 +287,7 @@ Partial Public Class Form1
                         tpDX = right
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             If index Mod 2 <> 0 Then
                                 trX = left
@@ -364,7 +364,7 @@ Partial Public Class Form1
                                 If blnVisible Then
 
                                     If Not tstRay Then
-                                        tVX1 = scanX
+                                        runStart = scanX
                                         tstRay = True
                                     Else
                                         highBorder = scanX
@@ -375,13 +375,13 @@ Partial Public Class Form1
                                         ' Run ends are stored as X, and the Y is recomputed from
                                         ' the same line equation that was used for sampling.
                                         If genHatchD = False Then
-                                            Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                            Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                             PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         Else
-                                            Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                            Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
                                             PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
@@ -395,12 +395,12 @@ Partial Public Class Form1
                             If tstRay And highBorder >= 0 Then
 
                                 If genHatchD = False Then
-                                    Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                    Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                     Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                     PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 Else
-                                    Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                    Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
                                     Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
                                     PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
@@ -436,7 +436,7 @@ Partial Public Class Form1
 
                     tstRay = True
 
-                    tVX1 = trX
+                    runStart = trX
                     highBorder = -999999
                     ' Resetting index restarts the back-and-forth order for this pass.
                     index = 0
@@ -452,7 +452,7 @@ Partial Public Class Form1
 
                             If genHatch Then
                                 tstRay = False
-                                tVX1 = -999999
+                                runStart = -999999
                                 highBorder = -999999
                                 If index Mod 2 <> 0 Then
                                     tpDYs = ymax
@@ -467,14 +467,14 @@ Partial Public Class Form1
                                 For scanY As Single = tpDYs To tpDY Step scanStep
                                     If traceg.IsVisible((left + trX), scanY) Then
                                         If Not tstRay Then
-                                            tVX1 = scanY
+                                            runStart = scanY
                                             tstRay = True
                                         Else
                                             highBorder = scanY
                                         End If
                                     Else
                                         If (tstRay And highBorder >= 0) Then
-                                            Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                            Dim ps1 As PointF = New PointF(left + trX, runStart)
                                             Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                             PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
@@ -484,7 +484,7 @@ Partial Public Class Form1
                                     End If
                                 Next
                                 If tstRay And highBorder >= 0 Then
-                                    Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                    Dim ps1 As PointF = New PointF(left + trX, runStart)
                                     Dim ps2 As PointF = New Point((left + tpDX), highBorder)
                                     PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
@@ -504,7 +504,7 @@ Partial Public Class Form1
 
                             If genHatch Then
                                 tstRay = False
-                                tVX1 = -999999
+                                runStart = -999999
                                 highBorder = -999999
                                 If index Mod 2 <> 0 Then
                                     trX = left
@@ -575,7 +575,7 @@ Partial Public Class Form1
                                     If blnVisible Then
 
                                         If Not tstRay Then
-                                            tVX1 = scanX
+                                            runStart = scanX
                                             tstRay = True
                                         Else
                                             highBorder = scanX
@@ -584,13 +584,13 @@ Partial Public Class Form1
                                         If (tstRay And highBorder >= 0) Then
 
                                             If genHatchD = True Then
-                                                Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                                Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                                 PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                                 PolygonS.Add(PolyOut)
                                             Else
-                                                Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                                Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
                                                 PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
@@ -604,12 +604,12 @@ Partial Public Class Form1
                                 If tstRay And highBorder >= 0 Then
 
                                     If genHatchD = True Then
-                                        Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                        Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                         Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                         PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     Else
-                                        Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                        Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
                                         Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
                                         PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
