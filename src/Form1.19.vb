@@ -155,7 +155,7 @@ Partial Public Class Form1
         ArcTextNumeric.Value = line(6)
         ' The index comes from FontCB, not FontCB2, so both lists must hold the same fonts in the
         ' same order.
-        FontCB2.SelectedIndex = FontCB.FindString(line(3).ToString)
+        FontCB2.SelectedIndex = FontCB.FindString(line(3))
         ' Sizes are stored from 1 and the list counts from 0, so a stored size of 12 selects index
         ' 11.
         FontSize2.SelectedIndex = line(4) - 1
@@ -373,7 +373,7 @@ Partial Public Class Form1
     Private Sub MmSquareToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MmSquareToolStripMenuItem.Click
         ' Sample files are read from the resources folder beside the executable and must exist
         ' there.
-        VectorFileName = Application.StartupPath.ToString & "\resources\10x10Square.dxf"
+        VectorFileName = Application.StartupPath & "\resources\10x10Square.dxf"
         ImportDXF()
     End Sub
 
@@ -383,22 +383,22 @@ Partial Public Class Form1
     End Sub
 
     Private Sub MmSquareToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles MmSquareToolStripMenuItem1.Click
-        VectorFileName = Application.StartupPath.ToString & "\resources\50x50Square.dxf"
+        VectorFileName = Application.StartupPath & "\resources\50x50Square.dxf"
         ImportDXF()
     End Sub
 
     Private Sub MmDiameterCircleToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MmDiameterCircleToolStripMenuItem.Click
-        VectorFileName = Application.StartupPath.ToString & "\resources\D50Circle.dxf"
+        VectorFileName = Application.StartupPath & "\resources\D50Circle.dxf"
         ImportDXF()
     End Sub
 
     Private Sub PowerLineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PowerLineToolStripMenuItem.Click
-        VectorFileName = Application.StartupPath.ToString & "\resources\DXFPowerLine.dxf"
+        VectorFileName = Application.StartupPath & "\resources\DXFPowerLine.dxf"
         ImportDXF()
     End Sub
 
     Private Sub SerpentinePatternToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SerpentinePatternToolStripMenuItem.Click
-        VectorFileName = Application.StartupPath.ToString & "\resources\Serpentine.dxf"
+        VectorFileName = Application.StartupPath & "\resources\Serpentine.dxf"
         ImportDXF()
     End Sub
 
