@@ -586,7 +586,7 @@ Partial Public Class Form1
 
         Dim point0 As PointF
         Dim currPoint As PointF
-        Dim closestPoint As Single
+        Dim closestDistance As Single
         Dim closestPointNumber As Integer
 
         Dim c As Integer
@@ -635,7 +635,7 @@ Partial Public Class Form1
 
             ' Each pass starts from 999999, so the first segment closer than that becomes the
             ' candidate.
-            closestPoint = 999999.0
+            closestDistance = 999999.0
             htLaserLayers = False
 
             For x = 0 To DXFPoints.Count - 1
@@ -668,20 +668,20 @@ Partial Public Class Form1
 
                 currPoint = New PointF(sP1(0), sP1(1))
                 dist = Sqrt((Abs(currPoint.X - point0.X) ^ 2) + (Abs(currPoint.Y - point0.Y) ^ 2))
-                If dist < closestPoint Then
+                If dist < closestDistance Then
                     closestPointNumber = x
                     reverse = False
-                    closestPoint = dist
+                    closestDistance = dist
                     ' A distance of zero cannot be beaten, so the scan stops early.
                     If dist = 0 Then Exit For
                 End If
                 If AllowReverseToolStripMenuItem.Checked Then
                     currPoint = New PointF(sP1(2), sP1(3))
                     dist = Sqrt((Abs(currPoint.X - point0.X) ^ 2) + (Abs(currPoint.Y - point0.Y) ^ 2))
-                    If dist < closestPoint Then
+                    If dist < closestDistance Then
                         closestPointNumber = x
                         reverse = True
-                        closestPoint = dist
+                        closestDistance = dist
                         If dist = 0 Then Exit For
                     End If
                 End If
