@@ -579,7 +579,7 @@ Partial Public Class Form1
         Dim sP1() As String
         Dim currlayer As Integer = 5
         Dim currentLayerNumber As Integer = 0
-        Dim htLaserLayers As Boolean = False
+        Dim layerHasSegment As Boolean = False
         Dim x As Integer
         Dim dist As Single
         Dim reverse As Boolean
@@ -636,7 +636,7 @@ Partial Public Class Form1
             ' Each pass starts from 999999, so the first segment closer than that becomes the
             ' candidate.
             closestDistance = 999999.0
-            htLaserLayers = False
+            layerHasSegment = False
 
             For x = 0 To DXFPoints.Count - 1
                 sP1 = DXFPoints(x).Split(",")
@@ -663,7 +663,7 @@ Partial Public Class Form1
                         Continue For
                     End If
 
-                    htLaserLayers = True
+                    layerHasSegment = True
                 End If
 
                 currPoint = New PointF(sP1(0), sP1(1))
@@ -690,7 +690,7 @@ Partial Public Class Form1
 
             ' When no segment on the current layer remains, this pass removes nothing and only
             ' steps to the next lower layer.
-            If UseLayersToolStripMenuItem.Checked = True AndAlso htLaserLayers = False Then
+            If UseLayersToolStripMenuItem.Checked = True AndAlso layerHasSegment = False Then
                 If currlayer > 0 Then
                     currlayer -= 1
                 End If
