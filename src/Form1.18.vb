@@ -15,7 +15,7 @@ Partial Public Class Form1
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
-            Dim rapidmove As Boolean
+            Dim g01Seen As Boolean
             Dim feedrateW As Integer
             Dim sline As String = ""
             spos = 0
@@ -23,10 +23,10 @@ Partial Public Class Form1
             feedrateW = 0
             For i As Integer = 0 To FileLines.Count - 1
                 sline = FileLines(i)
-                ' rapidmove is never reset. Once any line starting with G01 is seen, every later
+                ' g01Seen is never reset. Once any line starting with G01 is seen, every later
                 ' line containing an S is rewritten, whatever its command.
-                If Strings.Left(sline, 3) = "G01" Then rapidmove = True
-                If rapidmove = True Then
+                If Strings.Left(sline, 3) = "G01" Then g01Seen = True
+                If g01Seen = True Then
                     spos = sline.IndexOf("S")
                     If spos > -1 Then
                         slaserpwr = CInt(getvalue(sline, spos + 1))
@@ -62,14 +62,14 @@ Partial Public Class Form1
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
-            Dim rapidmove As Boolean
+            Dim g01Seen As Boolean
             Dim sline As String = ""
             spos = 0
             scommand = ""
             For i As Integer = 0 To FileLines.Count - 1
                 sline = FileLines(i)
-                If Strings.Left(sline, 3) = "G01" Then rapidmove = True
-                If rapidmove = True Then
+                If Strings.Left(sline, 3) = "G01" Then g01Seen = True
+                If g01Seen = True Then
                     spos = sline.IndexOf("S")
                     If spos > -1 Then
                         slaserpwr = CInt(getvalue(sline, spos + 1))
