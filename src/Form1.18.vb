@@ -387,7 +387,7 @@ Partial Public Class Form1
 
     Private Sub AutoTraceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AutoTraceToolStripMenuItem.Click
         Dim TempBitmap As Bitmap
-        Dim lastpoint As PointF
+        Dim pathStart As PointF
         Dim PSS As String
         If AdjustedImage Is Nothing = True Then Exit Sub
         TraceMode = False
@@ -413,14 +413,14 @@ Partial Public Class Form1
         ' switched off.
         If ListOfPaths.Count < 1 Then Exit Sub
         PolygonS = New List(Of String)
-        lastpoint = New PointF
+        pathStart = New PointF
         For c = 0 To ListOfPaths.Count - 1
             Dim p As List(Of CsPotrace.Curve) = ListOfPaths.Item(c)
             PSS = ""
             For j = 0 To p.Count - 1
                 Dim cc1 As CsPotrace.Curve = p.Item(j)
 
-                If j = 0 Then lastpoint = New PointF(CSng(cc1.A.x), CSng(cc1.A.y))
+                If j = 0 Then pathStart = New PointF(CSng(cc1.A.x), CSng(cc1.A.y))
                 ' Only Line segments are written and any other kind is skipped. Each segment
                 ' writes both ends rounded to whole pixels, so shared points appear twice.
                 If cc1.Kind = CurveKind.Line Then
@@ -428,7 +428,7 @@ Partial Public Class Form1
                 End If
                 ' The path is closed by repeating the start point of its first segment.
                 If j = p.Count - 1 Then
-                    PSS &= lastpoint.X.ToString("0") & "," & lastpoint.Y.ToString("0") & ";"
+                    PSS &= pathStart.X.ToString("0") & "," & pathStart.Y.ToString("0") & ";"
                 End If
 
             Next
