@@ -72,7 +72,7 @@ Partial Public Class Form1
         gRedraw()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As Object, e As EventArgs) Handles TraceImageToolStripMenuItem.Click
+    Private Sub TraceImageToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TraceImageToolStripMenuItem.Click
         Raster2Vector()
     End Sub
     Private Sub TraceImageToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TraceImageToolStripMenuItem1.Click
