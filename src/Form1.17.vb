@@ -193,7 +193,7 @@ Partial Public Class Form1
     ''' <param name="start_pp">start path flattend point from where to draw</param>
     ''' <remarks></remarks>
     Private Sub DrawTextOnPath(ByVal gr As Graphics, ByVal brush As Brush, ByVal font As Font, ByVal txt As String, ByVal path As GraphicsPath, ByVal text_above_path As Boolean, ByVal start_pp As Integer, ByVal cw As Boolean, ByVal filled As Boolean)
-        Dim F1 As Single
+        Dim textWidth As Single
         Dim cnt As Integer
         ' Spaces become underscores before the text is measured and drawn.
         txt = Replace(txt, " ", "_")
@@ -209,7 +209,7 @@ Partial Public Class Form1
         ' The flatten tolerance grows with gMagX, e.g. 0.001 at magnification 2.
         path.Flatten(m, 0.0005 * gMagX)
         cnt = 0
-        F1 = gr.MeasureString(txt, font).Width
+        textWidth = gr.MeasureString(txt, font).Width
 
         ' -1 picks the start automatically: a quarter of the way through the flattened points,
         ' moved back by the text width divided by gMagX. Other values count in steps of five
