@@ -572,9 +572,7 @@ Partial Public Class Form1
             split(2) = X2
             split(3) = Y2
 
-            parts = String.Join(",", split)
-
-            DXFPoints(i) = parts
+            DXFPoints(i) = String.Join(",", split)
         Next
         ' maxx and maxy are reduced before minx and miny are zeroed, because they read the old
         ' minimums.
