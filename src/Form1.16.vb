@@ -110,55 +110,55 @@ Partial Public Class Form1
                     End Using
 
                 End If
-                ' vRY is the number of hatch lines. The Single result is rounded to Integer on
+                ' hatchLineCount is the number of hatch lines. The Single result is rounded to Integer on
                 ' assignment; 0 means the loop below does not run.
-                Dim vRY As Integer = 0
+                Dim hatchLineCount As Integer = 0
                 If VerticalLinesToolStripMenuItem.Checked = False AndAlso CrossHatchToolStripMenuItem.Checked = False AndAlso DiagonalLinesToolStripMenuItem.Checked = False Then
                     ' Horizontal is the default when none of the three styles is checked. Example:
                     ' height 50 with spacing 0.1 gives 500 lines.
-                    vRY = pathBounds.Height / spcInch
+                    hatchLineCount = pathBounds.Height / spcInch
                 ElseIf VerticalLinesToolStripMenuItem.Checked = True Then
-                    vRY = pathBounds.Width / spcInch
+                    hatchLineCount = pathBounds.Width / spcInch
                 ElseIf DiagonalLinesToolStripMenuItem.Checked = True Then
                     ' Diagonal lines step through an intercept range of height + width, two
                     ' spacings per line. Example: H 100, W 60, spacing 0.5 gives 160 lines.
-                    vRY = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
+                    hatchLineCount = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
                 ElseIf CrossHatchToolStripMenuItem.Text = "Cross Hatch (X)" Then
                     ' This branch is reached only with cross hatch checked, so the menu text
                     ' chooses X (diagonal pair) or + (horizontal then vertical).
-                    vRY = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
+                    hatchLineCount = (pathBounds.Height + pathBounds.Width) / (spcInch * 2)
                 Else
-                    vRY = pathBounds.Height / spcInch
+                    hatchLineCount = pathBounds.Height / spcInch
                 End If
 
-                ' Run state shared by every scan. tstRay is True while inside a run, tVX1 holds
+                ' Run state shared by every scan. tstRay is True while inside a run, runStart holds
                 ' the run's first sample and highBorder its latest one. -999999 means "not set".
                 Dim tstRay As Boolean = True
                 Dim trX As Single
-                Dim tVX1 As Single = trX
+                Dim runStart As Single = trX
                 Dim highBorder As Single = -999999
-                Dim tVY1 As Single = 1.0
+                Dim scanStep As Single = 1.0
                 Dim index As Decimal = 0
 
                 Dim tpDX, tpDYs, tpDY As Single
 
                 ' Lines start one step in from the top or left edge (tr = 1) and the last one lies
                 ' on the far edge.
-                For tr = 1 To vRY
+                For tr = 1 To hatchLineCount
                     index += 1
                     ' Plain horizontal lines, and also the horizontal half of "Cross Hatch (+)";
                     ' the vertical half runs in the second pass.
                     If ((VerticalLinesToolStripMenuItem.Checked = False) AndAlso (DiagonalLinesToolStripMenuItem.Checked = False) AndAlso (CrossHatchToolStripMenuItem.Checked = False)) Or (CrossHatchToolStripMenuItem.Checked = True AndAlso CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)") Then
-                        ' Offset from the top edge. Example: height 50 with vRY 500 puts lines at
+                        ' Offset from the top edge. Example: height 50 with hatchLineCount 500 puts lines at
                         ' 0.1, 0.2, … 50.
-                        tpDYs = pathBounds.Height / (vRY) * tr
-                        tpDY = pathBounds.Height / (vRY) * tr
+                        tpDYs = pathBounds.Height / (hatchLineCount) * tr
+                        tpDY = pathBounds.Height / (hatchLineCount) * tr
                         trX = left
 
                         tpDX = right
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             ' Odd lines scan left to right and even lines right to left, so the
                             ' segments come out in back-and-forth order. On reversed lines the run
@@ -166,19 +166,19 @@ Partial Public Class Form1
                             If index Mod 2 <> 0 Then
                                 trX = left
                                 tpDX = right
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 trX = right
                                 tpDX = left
-                                tVY1 = -1
+                                scanStep = -1
                             End If
 
                             ' Samples are one unit apart. A Single loop variable with Step -1
                             ' counts down when trX > tpDX.
-                            For scanX As Single = trX To tpDX Step tVY1
+                            For scanX As Single = trX To tpDX Step scanStep
                                 If traceg.IsVisible(scanX, (ymax + tpDYs)) Then
                                     If Not tstRay Then
-                                        tVX1 = scanX
+                                        runStart = scanX
                                         tstRay = True
                                     Else
                                         highBorder = scanX
@@ -188,16 +188,15 @@ Partial Public Class Form1
                                     ' single-sample runs are dropped. Runs ending at a negative
                                     ' coordinate are dropped as well.
                                     If (tstRay And highBorder >= 0) Then
-                                        Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
+                                        Dim ps1 As PointF = New PointF(runStart, (ymax + tpDYs))
                                         ' Converting a Single to Point rounds it to whole pixels.
                                         ' The start point keeps its fraction until the "0" format
                                         ' rounds it in the string.
                                         Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
-                                        Dim pzL As PointF = ps2
                                         ' Same four-point string format as the outlines. The two
                                         ' trailing 0,0 points are padding; only the first two
                                         ' points are read back when the hatch is drawn below.
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
                                     tstRay = False
@@ -207,58 +206,55 @@ Partial Public Class Form1
                             ' Closes a run that is still inside the shape when the scan reaches
                             ' its end; a single-sample run is dropped here too, as it has no end.
                             If tstRay And highBorder >= 0 Then
-                                Dim ps1 As PointF = New PointF(tVX1, (ymax + tpDYs))
+                                Dim ps1 As PointF = New PointF(runStart, (ymax + tpDYs))
                                 Dim ps2 As PointF = New Point(highBorder, (ymax + tpDY))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
                         Else
                             Dim ps1 As PointF = New PointF(trX, (ymax + tpDYs))
                             Dim ps2 As PointF = New Point(tpDX, (ymax + tpDY))
-                            Dim pzL As PointF = ps2
-                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                             PolygonS.Add(PolyOut)
                         End If
 
                     ElseIf VerticalLinesToolStripMenuItem.Checked = True Then
                         ' Vertical lines. trX and tpDX are offsets from left, and in this branch
-                        ' tVX1 and highBorder hold Y values, not X.
-                        trX = pathBounds.Width / (vRY) * tr
-                        tpDX = pathBounds.Width / (vRY) * tr
+                        ' runStart and highBorder hold Y values, not X.
+                        trX = pathBounds.Width / (hatchLineCount) * tr
+                        tpDX = pathBounds.Width / (hatchLineCount) * tr
                         tpDYs = ymax
                         tpDY = ymin
 
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             ' Odd lines scan top to bottom and even lines bottom to top.
                             If index Mod 2 <> 0 Then
                                 tpDYs = ymax
                                 tpDY = ymin
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 tpDYs = ymin
                                 tpDY = ymax
-                                tVY1 = -1
+                                scanStep = -1
                             End If
 
-                            For scanY As Single = tpDYs To tpDY Step tVY1
+                            For scanY As Single = tpDYs To tpDY Step scanStep
                                 If traceg.IsVisible((left + trX), scanY) Then
                                     If Not tstRay Then
-                                        tVX1 = scanY
+                                        runStart = scanY
                                         tstRay = True
                                     Else
                                         highBorder = scanY
                                     End If
                                 Else
                                     If (tstRay And highBorder >= 0) Then
-                                        Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                        Dim ps1 As PointF = New PointF(left + trX, runStart)
                                         Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
                                     tstRay = False
@@ -266,47 +262,45 @@ Partial Public Class Form1
                                 End If
                             Next
                             If tstRay And highBorder >= 0 Then
-                                Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                Dim ps1 As PointF = New PointF(left + trX, runStart)
                                 Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
                         Else
                             Dim ps1 As PointF = New PointF(left + trX, tpDYs)
                             Dim ps2 As PointF = New Point((left + tpDX), tpDY)
-                            Dim pzL As PointF = ps2
-                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                             PolygonS.Add(PolyOut)
                         End If
 
 
                     Else
-                        ' tpDYs is the line's intercept, stepping by (H + W) / vRY, which is two
-                        ' spacings. Example: H 100, W 60, vRY 160 gives a step of 1, about 0.71
+                        ' tpDYs is the line's intercept, stepping by (H + W) / hatchLineCount, which is two
+                        ' spacings. Example: H 100, W 60, hatchLineCount 160 gives a step of 1, about 0.71
                         ' measured across the 45° lines.
-                        tpDYs = ((pathBounds.Height + pathBounds.Width) / (vRY) * tr)
+                        tpDYs = ((pathBounds.Height + pathBounds.Width) / (hatchLineCount) * tr)
                         tpDY = tpDYs - pathBounds.Width
                         trX = left
 
                         tpDX = right
                         If genHatch Then
                             tstRay = False
-                            tVX1 = -999999
+                            runStart = -999999
                             highBorder = -999999
                             If index Mod 2 <> 0 Then
                                 trX = left
                                 tpDX = right
-                                tVY1 = 1
+                                scanStep = 1
                             Else
                                 trX = right
                                 tpDX = left
-                                tVY1 = -1
+                                scanStep = -1
 
                             End If
                             Dim scanOffset As Single = 0
-                            For scanX As Single = trX To tpDX Step tVY1
+                            For scanX As Single = trX To tpDX Step scanStep
 
                                 scanOffset = scanX - trX
                                 ' With genHatchD False the line is y = ymin + left - tpDY - x
@@ -332,34 +326,34 @@ Partial Public Class Form1
                                         Continue For
                                     End If
                                 End If
-                                Dim blng1 As Boolean = False
-                                Dim blng2 As Boolean = False
-                                Dim blng2a As Boolean = False
+                                Dim sampleInside As Boolean = False
+                                Dim nextInside As Boolean = False
+                                Dim prevInside As Boolean = False
 
                                 Dim blnVisible As Boolean = False
                                 If genHatchD = False Then
                                     ' A diagonal sample counts as inside when it or either
                                     ' neighbour along the line is inside. This widens each run by
                                     ' one step at both ends and bridges gaps of up to two samples.
-                                    blng1 = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
-                                    blng2 = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
-                                    blng2a = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
+                                    sampleInside = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
+                                    nextInside = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
+                                    prevInside = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
 
 
                                     ' In Visual Basic a True Boolean is -1 in arithmetic, so the
                                     ' sum is 0 only when all three tests are False.
-                                    If (blng1 + blng2 + blng2a = 0) Then
+                                    If (sampleInside + nextInside + prevInside = 0) Then
                                         blnVisible = False
                                     Else
                                         blnVisible = True
                                     End If
                                 Else
-                                    blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                    blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
-                                    blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
+                                    sampleInside = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
+                                    nextInside = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                    prevInside = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
-                                    If (blng1 + blng2 + blng2a = 0) Then
+                                    If (sampleInside + nextInside + prevInside = 0) Then
                                         blnVisible = False
                                     Else
                                         blnVisible = True
@@ -370,7 +364,7 @@ Partial Public Class Form1
                                 If blnVisible Then
 
                                     If Not tstRay Then
-                                        tVX1 = scanX
+                                        runStart = scanX
                                         tstRay = True
                                     Else
                                         highBorder = scanX
@@ -381,18 +375,16 @@ Partial Public Class Form1
                                         ' Run ends are stored as X, and the Y is recomputed from
                                         ' the same line equation that was used for sampling.
                                         If genHatchD = False Then
-                                            Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                            Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         Else
-                                            Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                            Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         End If
                                     End If
@@ -403,16 +395,14 @@ Partial Public Class Form1
                             If tstRay And highBorder >= 0 Then
 
                                 If genHatchD = False Then
-                                    Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                    Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                     Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 Else
-                                    Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                    Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
                                     Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 
@@ -421,14 +411,12 @@ Partial Public Class Form1
                             If genHatchD = False Then
                                 Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                 Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             Else
                                 Dim ps1 As PointF = New PointF(trX, ymin - left - (tpDYs - trX))
                                 Dim ps2 As PointF = New Point(tpDX, ymin - left - (tpDYs - tpDX))
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
 
@@ -442,54 +430,53 @@ Partial Public Class Form1
                     If CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)" Then
                         ' The "+" mode recounts its lines from the width. The X mode keeps the
                         ' diagonal count from the first pass.
-                        vRY = pathBounds.Width / spcInch
+                        hatchLineCount = pathBounds.Width / spcInch
 
                     End If
 
                     tstRay = True
 
-                    tVX1 = trX
+                    runStart = trX
                     highBorder = -999999
                     ' Resetting index restarts the back-and-forth order for this pass.
                     index = 0
 
 
-                    For tr As Integer = 1 To vRY
+                    For tr As Integer = 1 To hatchLineCount
                         index += 1
                         If CrossHatchToolStripMenuItem.Text = "Cross Hatch (+)" Then
-                            trX = pathBounds.Width / (vRY) * tr
-                            tpDX = pathBounds.Width / (vRY) * tr
+                            trX = pathBounds.Width / (hatchLineCount) * tr
+                            tpDX = pathBounds.Width / (hatchLineCount) * tr
                             tpDYs = ymax
                             tpDY = ymin
 
                             If genHatch Then
                                 tstRay = False
-                                tVX1 = -999999
+                                runStart = -999999
                                 highBorder = -999999
                                 If index Mod 2 <> 0 Then
                                     tpDYs = ymax
                                     tpDY = ymin
-                                    tVY1 = 1
+                                    scanStep = 1
                                 Else
                                     tpDYs = ymin
                                     tpDY = ymax
-                                    tVY1 = -1
+                                    scanStep = -1
                                 End If
 
-                                For scanY As Single = tpDYs To tpDY Step tVY1
+                                For scanY As Single = tpDYs To tpDY Step scanStep
                                     If traceg.IsVisible((left + trX), scanY) Then
                                         If Not tstRay Then
-                                            tVX1 = scanY
+                                            runStart = scanY
                                             tstRay = True
                                         Else
                                             highBorder = scanY
                                         End If
                                     Else
                                         If (tstRay And highBorder >= 0) Then
-                                            Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                            Dim ps1 As PointF = New PointF(left + trX, runStart)
                                             Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                            Dim pzL As PointF = ps2
-                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                            PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                             PolygonS.Add(PolyOut)
                                         End If
                                         tstRay = False
@@ -497,42 +484,40 @@ Partial Public Class Form1
                                     End If
                                 Next
                                 If tstRay And highBorder >= 0 Then
-                                    Dim ps1 As PointF = New PointF(left + trX, tVX1)
+                                    Dim ps1 As PointF = New PointF(left + trX, runStart)
                                     Dim ps2 As PointF = New Point((left + tpDX), highBorder)
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 
                             Else
                                 Dim ps1 As PointF = New PointF(left + trX, tpDYs)
                                 Dim ps2 As PointF = New Point((left + tpDX), tpDY)
-                                Dim pzL As PointF = ps2
-                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                 PolygonS.Add(PolyOut)
                             End If
                         Else
-                            tpDYs = ((pathBounds.Height + pathBounds.Width) / (vRY) * tr)
+                            tpDYs = ((pathBounds.Height + pathBounds.Width) / (hatchLineCount) * tr)
                             tpDY = tpDYs - pathBounds.Width
                             trX = left
                             tpDX = right
 
                             If genHatch Then
                                 tstRay = False
-                                tVX1 = -999999
+                                runStart = -999999
                                 highBorder = -999999
                                 If index Mod 2 <> 0 Then
                                     trX = left
                                     tpDX = right
-                                    tVY1 = 1
+                                    scanStep = 1
                                 Else
                                     trX = right
                                     tpDX = left
-                                    tVY1 = -1
+                                    scanStep = -1
 
                                 End If
                                 Dim scanOffset As Single = 0
-                                For scanX As Single = trX To tpDX Step tVY1
+                                For scanX As Single = trX To tpDX Step scanStep
 
                                     scanOffset = scanX - trX
                                     ' The genHatchD tests are swapped from the first pass, so this
@@ -557,29 +542,29 @@ Partial Public Class Form1
                                             Continue For
                                         End If
                                     End If
-                                    Dim blng1 As Boolean = False
-                                    Dim blng2 As Boolean = False
-                                    Dim blng2a As Boolean = False
+                                    Dim sampleInside As Boolean = False
+                                    Dim nextInside As Boolean = False
+                                    Dim prevInside As Boolean = False
 
                                     Dim blnVisible As Boolean = False
                                     If genHatchD = True Then
-                                        blng1 = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
-                                        blng2 = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
-                                        blng2a = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
+                                        sampleInside = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
+                                        nextInside = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
+                                        prevInside = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
 
 
-                                        If (blng1 + blng2 + blng2a = 0) Then
+                                        If (sampleInside + nextInside + prevInside = 0) Then
                                             blnVisible = False
                                         Else
                                             blnVisible = True
                                         End If
                                     Else
-                                        blng1 = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
-                                        blng2 = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
-                                        blng2a = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
+                                        sampleInside = traceg.IsVisible(scanX, ymin - left - (tpDYs - scanX))
+                                        nextInside = traceg.IsVisible(scanX + 1, ymin - left - (tpDYs - scanX - 1))
+                                        prevInside = traceg.IsVisible(scanX - 1, ymin - left - (tpDYs - scanX + 1))
 
 
-                                        If (blng1 + blng2 + blng2a = 0) Then
+                                        If (sampleInside + nextInside + prevInside = 0) Then
                                             blnVisible = False
                                         Else
                                             blnVisible = True
@@ -590,7 +575,7 @@ Partial Public Class Form1
                                     If blnVisible Then
 
                                         If Not tstRay Then
-                                            tVX1 = scanX
+                                            runStart = scanX
                                             tstRay = True
                                         Else
                                             highBorder = scanX
@@ -599,18 +584,16 @@ Partial Public Class Form1
                                         If (tstRay And highBorder >= 0) Then
 
                                             If genHatchD = True Then
-                                                Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                                Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                                Dim pzL As PointF = ps2
-                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                                 PolygonS.Add(PolyOut)
                                             Else
-                                                Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                                Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                                Dim pzL As PointF = ps2
-                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                                PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                                 PolygonS.Add(PolyOut)
                                             End If
                                         End If
@@ -621,16 +604,14 @@ Partial Public Class Form1
                                 If tstRay And highBorder >= 0 Then
 
                                     If genHatchD = True Then
-                                        Dim ps1 As PointF = New PointF(tVX1, ymin + left - (tpDY + tVX1))
+                                        Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                         Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     Else
-                                        Dim ps1 As PointF = New PointF(tVX1, ymin - left - (tpDYs - tVX1))
+                                        Dim ps1 As PointF = New PointF(runStart, ymin - left - (tpDYs - runStart))
                                         Dim ps2 As PointF = New Point(highBorder, ymin - left - (tpDYs - highBorder))
-                                        Dim pzL As PointF = ps2
-                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                        PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                         PolygonS.Add(PolyOut)
                                     End If
 
@@ -639,14 +620,12 @@ Partial Public Class Form1
                                 If genHatchD = True Then
                                     Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                     Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 Else
                                     Dim ps1 As PointF = New PointF(trX, ymin - left - (tpDYs - trX))
                                     Dim ps2 As PointF = New Point(tpDX, ymin - left - (tpDYs - tpDX))
-                                    Dim pzL As PointF = ps2
-                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + pzL.X.ToString("0") + "," + pzL.Y.ToString("0") + ";0,0;0,0;"
+                                    PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
                                     PolygonS.Add(PolyOut)
                                 End If
 

@@ -193,7 +193,7 @@ Partial Public Class Form1
     ''' <param name="start_pp">start path flattend point from where to draw</param>
     ''' <remarks></remarks>
     Private Sub DrawTextOnPath(ByVal gr As Graphics, ByVal brush As Brush, ByVal font As Font, ByVal txt As String, ByVal path As GraphicsPath, ByVal text_above_path As Boolean, ByVal start_pp As Integer, ByVal cw As Boolean, ByVal filled As Boolean)
-        Dim F1 As Single
+        Dim textWidth As Single
         Dim cnt As Integer
         ' Spaces become underscores before the text is measured and drawn.
         txt = Replace(txt, " ", "_")
@@ -209,7 +209,7 @@ Partial Public Class Form1
         ' The flatten tolerance grows with gMagX, e.g. 0.001 at magnification 2.
         path.Flatten(m, 0.0005 * gMagX)
         cnt = 0
-        F1 = gr.MeasureString(txt, font).Width
+        textWidth = gr.MeasureString(txt, font).Width
 
         ' -1 picks the start automatically: a quarter of the way through the flattened points,
         ' moved back by the text width divided by gMagX. Other values count in steps of five
@@ -579,14 +579,14 @@ Partial Public Class Form1
         Dim sP1() As String
         Dim currlayer As Integer = 5
         Dim currentLayerNumber As Integer = 0
-        Dim htLaserLayers As Boolean = False
+        Dim layerHasSegment As Boolean = False
         Dim x As Integer
         Dim dist As Single
         Dim reverse As Boolean
 
         Dim point0 As PointF
         Dim currPoint As PointF
-        Dim closestPoint As Single
+        Dim closestDistance As Single
         Dim closestPointNumber As Integer
 
         Dim c As Integer
@@ -635,8 +635,8 @@ Partial Public Class Form1
 
             ' Each pass starts from 999999, so the first segment closer than that becomes the
             ' candidate.
-            closestPoint = 999999.0
-            htLaserLayers = False
+            closestDistance = 999999.0
+            layerHasSegment = False
 
             For x = 0 To DXFPoints.Count - 1
                 sP1 = DXFPoints(x).Split(",")
@@ -663,25 +663,25 @@ Partial Public Class Form1
                         Continue For
                     End If
 
-                    htLaserLayers = True
+                    layerHasSegment = True
                 End If
 
                 currPoint = New PointF(sP1(0), sP1(1))
                 dist = Sqrt((Abs(currPoint.X - point0.X) ^ 2) + (Abs(currPoint.Y - point0.Y) ^ 2))
-                If dist < closestPoint Then
+                If dist < closestDistance Then
                     closestPointNumber = x
                     reverse = False
-                    closestPoint = dist
+                    closestDistance = dist
                     ' A distance of zero cannot be beaten, so the scan stops early.
                     If dist = 0 Then Exit For
                 End If
                 If AllowReverseToolStripMenuItem.Checked Then
                     currPoint = New PointF(sP1(2), sP1(3))
                     dist = Sqrt((Abs(currPoint.X - point0.X) ^ 2) + (Abs(currPoint.Y - point0.Y) ^ 2))
-                    If dist < closestPoint Then
+                    If dist < closestDistance Then
                         closestPointNumber = x
                         reverse = True
-                        closestPoint = dist
+                        closestDistance = dist
                         If dist = 0 Then Exit For
                     End If
                 End If
@@ -690,7 +690,7 @@ Partial Public Class Form1
 
             ' When no segment on the current layer remains, this pass removes nothing and only
             ' steps to the next lower layer.
-            If UseLayersToolStripMenuItem.Checked = True AndAlso htLaserLayers = False Then
+            If UseLayersToolStripMenuItem.Checked = True AndAlso layerHasSegment = False Then
                 If currlayer > 0 Then
                     currlayer -= 1
                 End If

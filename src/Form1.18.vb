@@ -15,7 +15,7 @@ Partial Public Class Form1
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
-            Dim rapidmove As Boolean
+            Dim g01Seen As Boolean
             Dim feedrateW As Integer
             Dim sline As String = ""
             spos = 0
@@ -23,10 +23,10 @@ Partial Public Class Form1
             feedrateW = 0
             For i As Integer = 0 To FileLines.Count - 1
                 sline = FileLines(i)
-                ' rapidmove is never reset. Once any line starting with G01 is seen, every later
+                ' g01Seen is never reset. Once any line starting with G01 is seen, every later
                 ' line containing an S is rewritten, whatever its command.
-                If Strings.Left(sline, 3) = "G01" Then rapidmove = True
-                If rapidmove = True Then
+                If Strings.Left(sline, 3) = "G01" Then g01Seen = True
+                If g01Seen = True Then
                     spos = sline.IndexOf("S")
                     If spos > -1 Then
                         slaserpwr = CInt(getvalue(sline, spos + 1))
@@ -62,14 +62,14 @@ Partial Public Class Form1
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
-            Dim rapidmove As Boolean
+            Dim g01Seen As Boolean
             Dim sline As String = ""
             spos = 0
             scommand = ""
             For i As Integer = 0 To FileLines.Count - 1
                 sline = FileLines(i)
-                If Strings.Left(sline, 3) = "G01" Then rapidmove = True
-                If rapidmove = True Then
+                If Strings.Left(sline, 3) = "G01" Then g01Seen = True
+                If g01Seen = True Then
                     spos = sline.IndexOf("S")
                     If spos > -1 Then
                         slaserpwr = CInt(getvalue(sline, spos + 1))
@@ -387,7 +387,7 @@ Partial Public Class Form1
 
     Private Sub AutoTraceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AutoTraceToolStripMenuItem.Click
         Dim TempBitmap As Bitmap
-        Dim lastpoint As PointF
+        Dim pathStart As PointF
         Dim PSS As String
         If AdjustedImage Is Nothing = True Then Exit Sub
         TraceMode = False
@@ -413,14 +413,14 @@ Partial Public Class Form1
         ' switched off.
         If ListOfPaths.Count < 1 Then Exit Sub
         PolygonS = New List(Of String)
-        lastpoint = New PointF
+        pathStart = New PointF
         For c = 0 To ListOfPaths.Count - 1
             Dim p As List(Of CsPotrace.Curve) = ListOfPaths.Item(c)
             PSS = ""
             For j = 0 To p.Count - 1
                 Dim cc1 As CsPotrace.Curve = p.Item(j)
 
-                If j = 0 Then lastpoint = New PointF(CSng(cc1.A.x), CSng(cc1.A.y))
+                If j = 0 Then pathStart = New PointF(CSng(cc1.A.x), CSng(cc1.A.y))
                 ' Only Line segments are written and any other kind is skipped. Each segment
                 ' writes both ends rounded to whole pixels, so shared points appear twice.
                 If cc1.Kind = CurveKind.Line Then
@@ -428,7 +428,7 @@ Partial Public Class Form1
                 End If
                 ' The path is closed by repeating the start point of its first segment.
                 If j = p.Count - 1 Then
-                    PSS &= lastpoint.X.ToString("0") & "," & lastpoint.Y.ToString("0") & ";"
+                    PSS &= pathStart.X.ToString("0") & "," & pathStart.Y.ToString("0") & ";"
                 End If
 
             Next
