@@ -52,10 +52,10 @@ Partial Public Class Form1
             Dim inentities As Boolean = False
             Dim ViewPortMode% = 0
 
-            Dim vti% = -1
+            Dim styleindex% = -1
             ' Style table: up to 21 style names and font faces, matched by index.
-            Dim vpi(20) As String
-            Dim vpn(20) As String
+            Dim stylefonts(20) As String
+            Dim stylenames(20) As String
             ' -999999 marks an unset coordinate or angle throughout, so a real value of exactly
             ' -999999 reads as unset.
             Dim currentviewportx! = -999999
@@ -97,12 +97,12 @@ Partial Public Class Form1
                 Dim j% = strline(i).ToString
                 Dim value$ = strline(i + 1)
                 If j = 0 And UCase(value) = "STYLE" Then
-                    vti = vti + 1
-                    If vti > 20 Then Exit For
+                    styleindex = styleindex + 1
+                    If styleindex > 20 Then Exit For
                 End If
-                If j = 2 AndAlso vti >= 0 Then vpn(vti) = value
-                If j = 1000 AndAlso vti >= 0 Then vpi(vti) = value
-                If j = 0 AndAlso vti >= 0 AndAlso UCase(value) = "ENDTAB" Then Exit For
+                If j = 2 AndAlso styleindex >= 0 Then stylenames(styleindex) = value
+                If j = 1000 AndAlso styleindex >= 0 Then stylefonts(styleindex) = value
+                If j = 0 AndAlso styleindex >= 0 AndAlso UCase(value) = "ENDTAB" Then Exit For
             Next
             For i = dxfstartline To strline.Count - 1 Step 2
                 Dim j% = strline(i).ToString
@@ -289,14 +289,14 @@ Partial Public Class Form1
                                 drawfont.Dispose()
                                 Try
                                     ' An inline "\f" font name wins over the style table;
-                                    ' otherwise the code 7 style name is looked up in vpn. A
+                                    ' otherwise the code 7 style name is looked up in stylenames. A
                                     ' missing style gives index −1 and, like any bad font name,
                                     ' falls back to Arial.
                                     If Strings.Left(fontstyle, 2) = "\f" Then
                                         drawfont = New FontFamily(Strings.Right(fontstyle, Len(fontstyle) - 2))
                                         fontstyle = ""
                                     Else
-                                        drawfont = New FontFamily(vpi(Array.IndexOf(vpn, fontface)))
+                                        drawfont = New FontFamily(stylefonts(Array.IndexOf(stylenames, fontface)))
                                     End If
                                 Catch ex As Exception
                                     drawfont = New FontFamily("Arial")
