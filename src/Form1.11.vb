@@ -50,7 +50,7 @@ Partial Public Class Form1
             Dim handler$ = ""
             Dim inheader As Boolean = False
             Dim inentities As Boolean = False
-            Dim ViewPortMode% = 0
+            Dim EntityMode% = 0
 
             Dim styleindex% = -1
             ' Style table: up to 21 style names and font faces, matched by index.
@@ -146,7 +146,7 @@ Partial Public Class Form1
                     ' chaining until the next non-VERTEX code 0 flushes the entity. For the same
                     ' reason the bulge is not reset between vertices. From the first VERTEX on,
                     ' code 70 is a vertex flag, not the polyline's closed flag.
-                    If value = "VERTEX" AndAlso ViewPortMode = 7 Then
+                    If value = "VERTEX" AndAlso EntityMode = 7 Then
                         j = 100
                         invertex = True
                     End If
@@ -154,7 +154,7 @@ Partial Public Class Form1
                     ' polyline closure for modes 2 and 7, path flattening for modes 3 to 6. Only
                     ' then is the new mode chosen.
                     If j = 0 Then
-                        If ViewPortMode = 2 Or ViewPortMode = 7 Then
+                        If EntityMode = 2 Or EntityMode = 7 Then
                             ' Flush of a closed polyline: one closing segment runs from the last
                             ' vertex back to the first. The bulge still held here belongs to the
                             ' last vertex, so it shapes this closing segment.
@@ -250,13 +250,13 @@ Partial Public Class Form1
                                 End If
                             End If
                         End If
-                        If ViewPortMode = 3 Or ViewPortMode = 4 Or ViewPortMode = 5 Or ViewPortMode = 6 Then
+                        If EntityMode = 3 Or EntityMode = 4 Or EntityMode = 5 Or EntityMode = 6 Then
                             Dim path As GraphicsPath = New GraphicsPath
                             Dim mat As Matrix = New Matrix
                             mat.Translate(0, 0)
                             Dim drawangle!
                             'Add arcs,circles and ellipses
-                            If ViewPortMode = 3 Or ViewPortMode = 4 Then
+                            If EntityMode = 3 Or EntityMode = 4 Then
                                 ' CIRCLE has no start angle, so it stays at -999999 and a full
                                 ' ellipse is drawn. An ARC spanning 0 to 360 is also drawn whole.
                                 If viewportstartangle = -999999 Or (viewportstartangle = 0 And viewportrotation = 360) Then
@@ -282,10 +282,10 @@ Partial Public Class Form1
                                 End If
                                 ' Axis-aligned ellipses already have their radii laid out along X
                                 ' and Y, so only other angles need rotating about the centre.
-                                If ViewPortMode = 4 AndAlso viewportdrawxrot <> 0 And viewportdrawxrot Mod 90 <> 0 Then
+                                If EntityMode = 4 AndAlso viewportdrawxrot <> 0 And viewportdrawxrot Mod 90 <> 0 Then
                                     mat.RotateAt(viewportdrawxrot, New PointF(currentviewportx, currentviewporty))
                                 End If
-                            ElseIf ViewPortMode = 6 Then
+                            ElseIf EntityMode = 6 Then
                                 drawfont.Dispose()
                                 Try
                                     ' An inline "\f" font name wins over the style table;
@@ -390,7 +390,7 @@ Partial Public Class Form1
                             viewportstartangle = -999999
                             viewportrotation = -999999
                             viewportdrawxrot = 0
-                            ViewPortMode = 0
+                            EntityMode = 0
                             linetypegen = 0
                             mat.Dispose()
                             path.Dispose()
@@ -408,7 +408,7 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 1
+                            EntityMode = 1
                         ElseIf UCase(value) = "LWPOLYLINE" Then
                             polylineclosure = False
                             storedviewportx = -999999
@@ -418,25 +418,25 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 2
+                            EntityMode = 2
                         ElseIf (UCase(value) = "CIRCLE" Or UCase(value) = "ARC") Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 3
+                            EntityMode = 3
                         ElseIf (UCase(value) = "ELLIPSE") Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 4
+                            EntityMode = 4
                         ElseIf UCase(value) = "SPLINE" Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 5
+                            EntityMode = 5
                             vertexlist.Clear()
                         ElseIf (UCase(value) = "TEXT" Or UCase(value) = "MTEXT") Then
                             textelementsincluded = True
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 6
+                            EntityMode = 6
                             fontface = "STANDARD"
                         ElseIf UCase(value) = "POLYLINE" Then
                             complexentitiesincluded = True
@@ -448,9 +448,9 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 7
+                            EntityMode = 7
                         Else
-                            ViewPortMode = 0
+                            EntityMode = 0
                             polylineclosure = False
                             linetypegen = 0
                         End If
@@ -463,7 +463,7 @@ Partial Public Class Form1
                         possibleclosureY = -999999
                     End If
 
-                    If ViewPortMode = 1 Then
+                    If EntityMode = 1 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
@@ -496,7 +496,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 2 Then
+                    ElseIf EntityMode = 2 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 42 AndAlso Not IgnoreBulgesToolStripMenuItem.Checked Then
                             bulgeexists = True
@@ -607,7 +607,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 7 Then
+                    ElseIf EntityMode = 7 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 42 AndAlso Not IgnoreBulgesToolStripMenuItem.Checked Then
                             bulgeexists = True
@@ -661,7 +661,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 3 Then
+                    ElseIf EntityMode = 3 Then
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
                         End If
@@ -680,7 +680,7 @@ Partial Public Class Form1
                             viewportrotation = value
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 4 Then
+                    ElseIf EntityMode = 4 Then
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
                         End If
@@ -733,7 +733,7 @@ Partial Public Class Form1
                             viewportrotation = value * (180 / Math.PI)
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 5 Then
+                    ElseIf EntityMode = 5 Then
                         If j = 10 Then
                             lastX = CDbl(value) * DXFScaleFactor
                         End If
@@ -747,7 +747,7 @@ Partial Public Class Form1
                             splinefit = True
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 6 Then
+                    ElseIf EntityMode = 6 Then
                         If j = 1 Then
                             textcontentgen = value
                         End If
