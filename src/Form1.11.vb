@@ -36,9 +36,9 @@ Partial Public Class Form1
             Dim bulgeincludedangle!, bulgelinelength!, bulgeradius!, bulgestartdegree!, bulgestopdegree!
             Dim bulgeclockwise, drawcurve, bulgeexists, splinefit, polylineclosed, polylineclosure, invertex As Boolean
             Dim lastX!, lastY!, last3dX!, last3dY!, pathstartx!, pathstarty!
-            Dim viewportdrawx!, viewportdrawy!, viewportdrawxrot!, viewportdrawxoffset!, textingmirror!
+            Dim viewportdrawx!, viewportdrawy!, viewportdrawxrot!, ellipseratio!, textingmirror!
             Dim textelementsincluded, complexentitiesincluded As Boolean
-            Dim fontisb%
+            Dim textfontstyle%
 
             Dim strline() As String = IO.File.ReadAllLines(OpenFileDialog1.FileName)
             ' Extents start inverted so the first point sets every bound.
@@ -63,7 +63,7 @@ Partial Public Class Form1
             Dim storedviewportx! = -999999
             Dim storedviewporty! = -999999
             Dim viewportstartangle! = -999999
-            Dim viewportrotation! = -999999
+            Dim viewportendangle! = -999999
             Dim textcontentgen$ = ""
             Dim fontface$ = "Arial"
             Dim fontstyle$ = ""
@@ -259,24 +259,24 @@ Partial Public Class Form1
                             If EntityMode = 3 Or EntityMode = 4 Then
                                 ' CIRCLE has no start angle, so it stays at -999999 and a full
                                 ' ellipse is drawn. An ARC spanning 0 to 360 is also drawn whole.
-                                If viewportstartangle = -999999 Or (viewportstartangle = 0 And viewportrotation = 360) Then
+                                If viewportstartangle = -999999 Or (viewportstartangle = 0 And viewportendangle = 360) Then
                                     path.AddEllipse(currentviewportx - viewportdrawx, currentviewporty - viewportdrawy, viewportdrawx * 2, viewportdrawy * 2)
                                 Else
                                     ' Angles are shifted by $ANGBASE and, when $ANGDIR is 1,
                                     ' mirrored as 360 − a.
                                     viewportstartangle -= angbase
-                                    viewportrotation -= angbase
+                                    viewportendangle -= angbase
                                     If angdir = 1 Then
                                         viewportstartangle = 360 - viewportstartangle
-                                        viewportrotation = 360 - viewportrotation
+                                        viewportendangle = 360 - viewportendangle
                                     End If
                                     ' The sweep must be positive, so when the end angle is not
                                     ' past the start the sweep wraps through 0. A start of 270 and
                                     ' an end of 90 give 90 + 360 − 270 = 180.
-                                    If viewportrotation > viewportstartangle Then
-                                        drawangle = viewportrotation - viewportstartangle
+                                    If viewportendangle > viewportstartangle Then
+                                        drawangle = viewportendangle - viewportstartangle
                                     Else
-                                        drawangle = (viewportrotation + 360) - viewportstartangle
+                                        drawangle = (viewportendangle + 360) - viewportstartangle
                                     End If
                                     path.AddArc(currentviewportx - viewportdrawx, currentviewporty - viewportdrawy, viewportdrawx * 2, viewportdrawy * 2, viewportstartangle, drawangle)
                                 End If
@@ -306,7 +306,7 @@ Partial Public Class Form1
                                     ' If the call throws, it is retried with style 2 (Italic). The
                                     ' origin is converted to an integer Point, so text positions
                                     ' are rounded to whole units.
-                                    path.AddString(textcontentgen, drawfont, fontisb, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
+                                    path.AddString(textcontentgen, drawfont, textfontstyle, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 Catch ex As Exception
                                     path.AddString(textcontentgen, drawfont, 2, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 End Try
@@ -388,7 +388,7 @@ Partial Public Class Form1
                             last3dX = -999999
                             last3dY = -999999
                             viewportstartangle = -999999
-                            viewportrotation = -999999
+                            viewportendangle = -999999
                             viewportdrawxrot = 0
                             EntityMode = 0
                             linetypegen = 0
@@ -677,7 +677,7 @@ Partial Public Class Form1
                             viewportstartangle = value
                         End If
                         If j = 51 Then
-                            viewportrotation = value
+                            viewportendangle = value
                         End If
                         If j = 62 Then linetypegen = Val(value)
                     ElseIf EntityMode = 4 Then
@@ -700,29 +700,29 @@ Partial Public Class Form1
                         ' (3, 4) gives a major radius of 5, a minor radius of 2.5 and a rotation
                         ' of about 53.13.
                         If j = 40 Then
-                            viewportdrawxoffset = CSng(value)
+                            ellipseratio = CSng(value)
                             viewportdrawxrot = System.Math.Atan2(viewportdrawy, viewportdrawx) * (180 / Math.PI)
                             viewportdrawxrot = Math.Round(viewportdrawxrot, 4, MidpointRounding.AwayFromZero)
                             viewportdrawx = System.Math.Abs(Math.Round(viewportdrawx, 4, MidpointRounding.AwayFromZero))
                             viewportdrawy = System.Math.Abs(Math.Round(viewportdrawy, 4, MidpointRounding.AwayFromZero))
-                            viewportdrawxoffset = System.Math.Abs(Math.Round(viewportdrawxoffset, 4, MidpointRounding.AwayFromZero))
+                            ellipseratio = System.Math.Abs(Math.Round(ellipseratio, 4, MidpointRounding.AwayFromZero))
                             ' For axis-aligned ellipses the ratio scales whichever radius does not
                             ' lie along the major axis.
                             If viewportdrawxrot = 0 Or viewportdrawxrot Mod 90 = 0 Then
                                 If viewportdrawx = 0 Then
-                                    viewportdrawx = viewportdrawy * viewportdrawxoffset
+                                    viewportdrawx = viewportdrawy * ellipseratio
                                 Else
                                     If viewportdrawy = 0 Then
-                                        viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                        viewportdrawy = viewportdrawx * ellipseratio
                                     Else
-                                        viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                        viewportdrawy = viewportdrawx * ellipseratio
                                     End If
                                 End If
                             Else
                                 ' For any other angle the major radius is the endpoint's length,
                                 ' and the rotation is applied later through mat.
                                 viewportdrawx = System.Math.Sqrt((viewportdrawx ^ 2) + (viewportdrawy ^ 2))
-                                viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                viewportdrawy = viewportdrawx * ellipseratio
                             End If
                         End If
                         If j = 41 Then
@@ -730,7 +730,7 @@ Partial Public Class Form1
                             viewportstartangle = value * (180 / Math.PI)
                         End If
                         If j = 42 Then
-                            viewportrotation = value * (180 / Math.PI)
+                            viewportendangle = value * (180 / Math.PI)
                         End If
                         If j = 62 Then linetypegen = Val(value)
                     ElseIf EntityMode = 5 Then
@@ -759,9 +759,9 @@ Partial Public Class Form1
                         If Strings.Left(textcontentgen, 2) = "\f" Then 'Includes specific font information
                             Try
                                 fontstyle = (textcontentgen.Split("|"c))(0)
-                                Dim fontisbdefinition$ = (textcontentgen.Split(";"c))(1)
-                                fontisbdefinition = Strings.Right(fontisbdefinition, Len(fontisbdefinition) - 2)
-                                storedviewporty = Val(fontisbdefinition) * DXFScaleFactor
+                                Dim textheightcode$ = (textcontentgen.Split(";"c))(1)
+                                textheightcode = Strings.Right(textheightcode, Len(textheightcode) - 2)
+                                storedviewporty = Val(textheightcode) * DXFScaleFactor
                                 textcontentgen = (textcontentgen.Split(";"c))(2)
                                 currentviewporty -= storedviewporty
                             Catch ex As Exception
