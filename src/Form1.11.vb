@@ -308,7 +308,7 @@ Partial Public Class Form1
                                     ' are rounded to whole units.
                                     path.AddString(textcontentgen, drawfont, textfontstyle, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 Catch ex As Exception
-                                    path.AddString(textcontentgen, drawfont, 2, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
+                                    path.AddString(textcontentgen, drawfont, System.Drawing.FontStyle.Italic, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 End Try
 
                                 ' Flips the text vertically about y = currentviewporty + height/2,
@@ -353,7 +353,7 @@ Partial Public Class Form1
                                     ' PathPointType 0 starts a new figure. Its point only seeds
                                     ' pathstart and must not join the previous figure, so lastX is
                                     ' cleared before the segment test.
-                                    If pt(pt1) = 0 Then
+                                    If pt(pt1) = PathPointType.Start Then
                                         pathstartx = last3dX
                                         pathstarty = last3dY
                                         lastX = -999999
