@@ -138,7 +138,7 @@ Partial Public Class Form1
 
         Dim lpow As Integer
 
-        Dim hp As Single
+        Dim jointolerance As Single
 
         Dim crop As String
 
@@ -146,23 +146,23 @@ Partial Public Class Form1
         Dim z As Single
         Dim linepoints As String
 
-        hp = System.Convert.ToSingle(Resolution)   'scan resolution in inches
+        jointolerance = System.Convert.ToSingle(Resolution)   'scan resolution in inches
 
         If ToolStripMenuItem1.Checked = True Then
-            ' Taken from the raw resolution before the auto-join step below scales hp, so the
+            ' Taken from the raw resolution before the auto-join step below scales jointolerance, so the
             ' shift does not grow with the join tolerance. It is stored as an Integer: resolution
             ' 0.1 gives a shift of 5 on every coordinate.
-            xyshift = hp * 50
+            xyshift = jointolerance * 50
         Else
             xyshift = 0
         End If
 
         If (DXFOptimizerToolStripMenuItem.Checked = True) Then
             If (AdvancedAutoJoinToolStripMenuItem.Checked = True) Then
-                ' hp becomes the tolerance for "head already in position": resolution 0.08 gives
+                ' jointolerance becomes the tolerance for "head already in position": resolution 0.08 gives
                 ' 0.4, while 0.2 would give 1.0 and is capped at 0.5.
-                hp *= 5
-                If hp > 0.5 Then hp = 0.5
+                jointolerance *= 5
+                If jointolerance > 0.5 Then jointolerance = 0.5
             End If
         End If
 
@@ -419,14 +419,14 @@ Partial Public Class Form1
 
                 'is the head already in position?
                 Dim startx, starty As Boolean
-                ' A segment that starts within hp of the last end continues the current path
+                ' A segment that starts within jointolerance of the last end continues the current path
                 ' without a travel move. Otherwise it counts as a new shape.
-                If (lx1 >= npx - hp And lx1 <= npx + hp) Then
+                If (lx1 >= npx - jointolerance And lx1 <= npx + jointolerance) Then
                     startx = True
                 Else
                     startx = False
                 End If
-                If (ly1 >= npy - hp) And (ly1 <= npy + hp) Then
+                If (ly1 >= npy - jointolerance) And (ly1 <= npy + jointolerance) Then
                     starty = True
                 Else
                     starty = False
@@ -483,8 +483,8 @@ Partial Public Class Form1
                     Else
                         ' Depth scales with power: ZDepth -2, LaserMax 1000 and lpow 600 give Z
                         ' -1.2, so colours that lower power cut shallower.
-                        Dim DepthFeed As Single = ((ZDepth / LaserMax) * lpow)
-                        line = "G01 Z" & DepthFeed.ToString("0.###")
+                        Dim CutDepth As Single = ((ZDepth / LaserMax) * lpow)
+                        line = "G01 Z" & CutDepth.ToString("0.###")
                         FileLines.Add(line)
                         line = "G01 X" & lx2.ToString("0.###") & " Y" & ly2.ToString("0.###") & " F" & vfr.ToString
                     End If
@@ -505,8 +505,8 @@ Partial Public Class Form1
                     If (CNCModeZToolStripMenuItem.Checked = False) Then
                         line = "X" & lx2.ToString("0.###") & " Y" & ly2.ToString("0.###") & " M03 " & szChar.ToString & lpow.ToString & " F" & vfr.ToString
                     Else
-                        Dim DepthFeed As Single = ((ZDepth / LaserMax) * lpow)
-                        line = "G01 Z" & DepthFeed.ToString("0.###")
+                        Dim CutDepth As Single = ((ZDepth / LaserMax) * lpow)
+                        line = "G01 Z" & CutDepth.ToString("0.###")
                         FileLines.Add(line)
                         line = "G01 X" & lx2.ToString("0.###") & " Y" & ly2.ToString("0.###") & " F" & vfr.ToString
                     End If
