@@ -20,8 +20,6 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        Dim linepoints As String
-
         Dim W1, H1 As Integer
         Dim Bitmap1 As Bitmap
         Dim g1 As Graphics
@@ -29,7 +27,6 @@ Partial Public Class Form1
         Dim wd As Integer
         Dim ht As Integer
         Dim lx1, ly1, lx2, ly2 As Single
-        Dim crop As String
         ' wd/10 is just Ceiling(maxx): maxx 120.3 gives 121. The scale fits these rounded-up
         ' extents inside the panel less 2 pixels.
         wd = Ceiling(maxx) * 10
@@ -68,13 +65,9 @@ Partial Public Class Form1
             g1.ScaleTransform(gMagX, gMagY, MatrixOrder.Append)
         End If
 
-        crop = ""
-
         ' Each entry is "x1,y1,x2,y2,colour".
         For Each point In DXFPoints
-            linepoints = point
-            crop = linepoints
-            Dim str() = crop.Split(New Char() {","c})
+            Dim str() = point.Split(New Char() {","c})
             lx1 = str(0)
             ly1 = str(1)
             lx2 = str(2)
@@ -140,11 +133,8 @@ Partial Public Class Form1
 
         Dim jointolerance As Single
 
-        Dim crop As String
-
         Dim ba As Single                        'beam angle
         Dim z As Single
-        Dim linepoints As String
 
         jointolerance = System.Convert.ToSingle(Resolution)   'scan resolution in inches
 
@@ -288,8 +278,7 @@ Partial Public Class Form1
         End If
 
         ' The first segment's start is kept in parse0 so that every pass can begin there.
-        linepoints = DXFPoints(0)
-        parse0 = linepoints.Split(",")
+        parse0 = DXFPoints(0).Split(",")
         lx1 = parse0(0) + xyshift
         ly1 = parse0(1) + xyshift
 
@@ -315,10 +304,7 @@ Partial Public Class Form1
         For k = 0 To repeats
 
             For Each point In DXFPoints
-                linepoints = point
-
-                crop = linepoints
-                parse1 = crop.Split(",")    'break into array of points
+                parse1 = point.Split(",")    'break into array of points
                 lx1 = parse1(0) + xyshift
                 ly1 = parse1(1) + xyshift
                 lx2 = parse1(2) + xyshift
