@@ -25,7 +25,7 @@ Partial Public Class Form1
         Dim yoffset As Single
         Dim speed As Integer
         Dim imported As Boolean
-        Dim singlepoint As String
+        Dim plotcommand As String
 
 
         Try
@@ -95,7 +95,7 @@ Partial Public Class Form1
                         ' Each line is treated as one command: two letters, then arguments with an
                         ' optional trailing ";". A line with fewer than two characters after the
                         ' command, such as "PU;", is skipped.
-                        singlepoint = Strings.Left(fileReader(index), 2)
+                        plotcommand = Strings.Left(fileReader(index), 2)
                         If Len(fileReader(index)) - 2 > 1 Then
                             Dim fileReaderValue As String
                             fileReaderValue = Strings.Right(fileReader(index), Len(fileReader(index)) - 2)
@@ -103,7 +103,7 @@ Partial Public Class Form1
                                 fileReaderValue = Strings.Left(fileReaderValue, Len(fileReaderValue) - 1)
                             End If
 
-                            If (singlepoint = "PU") Or (singlepoint = "PD") Then
+                            If (plotcommand = "PU") Or (plotcommand = "PD") Then
                                 Try
                                     ' Coordinates may be separated by a space or a comma. With
                                     ' commas, the space split has no element 1, so the comma split
@@ -205,7 +205,7 @@ Partial Public Class Form1
 
             For index = dxfstartline To fileReader.Count - 1
                 Try
-                    singlepoint = Strings.Left(fileReader(index), 2)
+                    plotcommand = Strings.Left(fileReader(index), 2)
 
                     If Len(fileReader(index)) - 2 > 1 Then
                         Dim fileReaderValue As String
@@ -217,7 +217,7 @@ Partial Public Class Form1
                         ' The pen number sets the value stored with every following segment. Pens
                         ' 1 and 8 and unknown pens all give 7. Before any SP command the value is
                         ' 0.
-                        If singlepoint = "SP" Then
+                        If plotcommand = "SP" Then
                             If Val(fileReaderValue) = 1 Then
                                 value = 7
                             ElseIf Val(fileReaderValue) = 2 Then
@@ -238,7 +238,7 @@ Partial Public Class Form1
                                 value = 7
                             End If
 
-                        ElseIf singlepoint = "PU" Then
+                        ElseIf plotcommand = "PU" Then
                             Try
                                 startpointx = CType(fileReaderValue.Split(" ")(0), Single)
                                 startpointy = CType(fileReaderValue.Split(" ")(1), Single)
@@ -254,7 +254,7 @@ Partial Public Class Form1
 
 
 
-                        ElseIf singlepoint = "PD" Then
+                        ElseIf plotcommand = "PD" Then
                             Try
                                 startpointx = CType(fileReaderValue.Split(" ")(0), Single)
                                 startpointy = CType(fileReaderValue.Split(" ")(1), Single)
@@ -268,11 +268,9 @@ Partial Public Class Form1
                             endpointx = (startpointx + xoffset) / 40
                             endpointy = (startpointy + yoffset) / 40
 
-                            Dim singleline As String
                             ' Coordinates are rounded to two decimals here. That equals 0.4
                             ' plotter units, and any finer detail is lost.
-                            singleline = prevendpointx.ToString("0.00") & "," & prevendpointy.ToString("0.00") & "," & endpointx.ToString("0.00") & "," & endpointy.ToString("0.00") & "," & value.ToString
-                            DXFPoints.Add(singleline)
+                            DXFPoints.Add(prevendpointx.ToString("0.00") & "," & prevendpointy.ToString("0.00") & "," & endpointx.ToString("0.00") & "," & endpointy.ToString("0.00") & "," & value.ToString)
 
                             'preparo per il prossimo comando
                             prevendpointx = endpointx
