@@ -13,7 +13,7 @@ Partial Public Class Form1
     Private Sub ImportGBR()
 
         Dim apermode As Integer = 0
-        Dim metric As Boolean = False
+        Dim extendedformat As Boolean = False
         Dim rectmode As Integer = 1
         Dim aperx As Single = 1
         Dim apery As Single = 1
@@ -91,13 +91,13 @@ Partial Public Class Form1
             If GerberLines.Length < 1 Then Exit Sub
             For linecount As Integer = 0 To GerberLines.Length - 1
                 If Strings.Left(GerberLines(linecount), 1) = "%" Then
-                    If Not metric Then
+                    If Not extendedformat Then
                         GBRMetricUnitsToolStripMenuItem.Checked = False
                     End If
-                    ' metric only records that a % line was seen, meaning the apertures come
+                    ' extendedformat only records that a % line was seen, meaning the apertures come
                     ' from the file itself. Units come from %MOMM alone. The first % line
                     ' unchecks the metric menu, so inch is the default.
-                    metric = True
+                    extendedformat = True
                     ' Passes two and three start after the leading run of % lines and skip
                     ' the % lines placed between drawing commands.
                     If cmdstart = linecount Then cmdstart = linecount + 1
@@ -160,7 +160,7 @@ Partial Public Class Form1
                 End If
             Next
 
-            If metric = False Then
+            If extendedformat = False Then
                 ' The notice is shown only while gbrwarning is still False, and this sets it
                 ' True.
                 If gbrwarning = False Then
@@ -228,20 +228,19 @@ Partial Public Class Form1
                                 apernum = getvalue(ApertureFile(lines), 1)
                                 If apermode >= 10 Then 'find aperture size
                                     If apernum = apermode Then
-                                        Dim Temp1 = ApertureFile(lines)
-                                        Dim Temp2() As String = Temp1.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                                        If Temp2.Length > 2 Then
+                                        Dim aperturefields() As String = ApertureFile(lines).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                                        If aperturefields.Length > 2 Then
                                             ' Sizes of 1 or more in an inch file are read as
                                             ' thousandths, so 10 becomes 0.01.
-                                            If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then aperx = Val(Temp2(2)) Else aperx = Val(Temp2(2)) / 1000
+                                            If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then aperx = Val(aperturefields(2)) Else aperx = Val(aperturefields(2)) / 1000
                                         End If
-                                        If Temp2.Length > 3 Then
+                                        If aperturefields.Length > 3 Then
                                             ' With five or more fields and a 0 in field 3, the y
                                             ' size sits in field 4.
-                                            If Temp2.Length > 4 AndAlso Val(Temp2(3)) = 0 Then 'RECTANGULAR APERTURE
-                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then apery = Val(Temp2(4)) Else apery = Val(Temp2(4)) / 1000
+                                            If aperturefields.Length > 4 AndAlso Val(aperturefields(3)) = 0 Then 'RECTANGULAR APERTURE
+                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then apery = Val(aperturefields(4)) Else apery = Val(aperturefields(4)) / 1000
                                             Else
-                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then apery = Val(Temp2(3)) Else apery = Val(Temp2(3)) / 1000
+                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then apery = Val(aperturefields(3)) Else apery = Val(aperturefields(3)) / 1000
                                             End If
                                         Else
                                             apery = aperx
@@ -416,48 +415,47 @@ Partial Public Class Form1
                         apernum = getvalue(ApertureFile(lines), 1)
                         If apermode >= 10 Then 'find aperture size
                             If apernum = apermode Then
-                                Dim Temp1 = ApertureFile(lines)
-                                Dim Temp2() As String = Temp1.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                                If UCase(Strings.Left(Temp2(1), 4)) = "RECT" Or UCase(Strings.Left(Temp2(1), 4)) = "SQUA" Or UCase(Strings.Left(Temp2(1), 4)) = "DRAW" Or UCase(Strings.Left(Temp2(1), 4)) = "LINE" Then
+                                Dim aperturefields() As String = ApertureFile(lines).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                                If UCase(Strings.Left(aperturefields(1), 4)) = "RECT" Or UCase(Strings.Left(aperturefields(1), 4)) = "SQUA" Or UCase(Strings.Left(aperturefields(1), 4)) = "DRAW" Or UCase(Strings.Left(aperturefields(1), 4)) = "LINE" Then
                                     rectmode = 1
                                 Else
                                     rectmode = 0
                                 End If
-                                If Temp2.Length > 2 Then
+                                If aperturefields.Length > 2 Then
                                     ' Here sizes become pixels directly. Below 1 they are
                                     ' inches, or millimetres in metric; otherwise they are
                                     ' thousandths of an inch. Example: 0.010 inch at 0.1 mm
                                     ' per pixel is 2.54.
-                                    If Val(Temp2(2)) < 1 Then
-                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(Temp2(2)) * 25.4) / Resolution Else aperx = Val(Temp2(2)) / Resolution
+                                    If Val(aperturefields(2)) < 1 Then
+                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(aperturefields(2)) * 25.4) / Resolution Else aperx = Val(aperturefields(2)) / Resolution
                                     Else
-                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(Temp2(2)) * 0.0254) / Resolution Else aperx = Val(Temp2(2)) / Resolution
+                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(aperturefields(2)) * 0.0254) / Resolution Else aperx = Val(aperturefields(2)) / Resolution
                                     End If
                                     ' A zero-size aperture marks strokes that the Skip Blank
                                     ' Aperture option leaves undrawn.
-                                    If Val(Temp2(2)) = 0 Then need_jog = True
+                                    If Val(aperturefields(2)) = 0 Then need_jog = True
                                 Else
                                     aperx = 1
                                 End If
-                                If Temp2.Length > 3 Then
-                                    If Temp2.Length > 4 AndAlso Val(Temp2(3)) = 0 Then 'RECTANGULAR APERTURE
-                                        If Val(Temp2(4)) < 1 Then
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(4)) * 25.4) / Resolution Else apery = Val(Temp2(4)) / Resolution
+                                If aperturefields.Length > 3 Then
+                                    If aperturefields.Length > 4 AndAlso Val(aperturefields(3)) = 0 Then 'RECTANGULAR APERTURE
+                                        If Val(aperturefields(4)) < 1 Then
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(4)) * 25.4) / Resolution Else apery = Val(aperturefields(4)) / Resolution
                                         Else
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(4)) * 0.0254) / Resolution Else apery = Val(Temp2(4)) / Resolution
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(4)) * 0.0254) / Resolution Else apery = Val(aperturefields(4)) / Resolution
                                         End If
-                                        If Val(Temp2(2)) = 0 AndAlso Val(Temp2(4)) = 0 Then
+                                        If Val(aperturefields(2)) = 0 AndAlso Val(aperturefields(4)) = 0 Then
                                             need_jog = True
                                         Else
                                             need_jog = False
                                         End If
                                     Else
-                                        If Val(Temp2(3)) < 1 Then
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(3)) * 25.4) / Resolution Else apery = Val(Temp2(3)) / Resolution
+                                        If Val(aperturefields(3)) < 1 Then
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(3)) * 25.4) / Resolution Else apery = Val(aperturefields(3)) / Resolution
                                         Else
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(3)) * 0.0254) / Resolution Else apery = Val(Temp2(3)) / Resolution
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(3)) * 0.0254) / Resolution Else apery = Val(aperturefields(3)) / Resolution
                                         End If
-                                        If Val(Temp2(2)) = 0 AndAlso Val(Temp2(3)) = 0 Then
+                                        If Val(aperturefields(2)) = 0 AndAlso Val(aperturefields(3)) = 0 Then
                                             need_jog = True
                                         Else
                                             need_jog = False
