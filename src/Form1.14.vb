@@ -131,20 +131,18 @@ Partial Public Class Form1
 
                     If Strings.Left(GerberLines(linecount), 4) = "%ADD" Then
 
-                        Dim linetemp = GerberLines(linecount)
                         ' An %ADD line without a comma has no aperturetemp(1) and throws into
                         ' the Catch below, ending the import.
-                        Dim aperturetemp() As String = linetemp.Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
+                        Dim aperturetemp() As String = GerberLines(linecount).Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
 
-                        Dim aperturetemp1 = aperturetemp(1)
-                        Dim aperturetemp2() As String = aperturetemp1.Split(New String() {"X"}, StringSplitOptions.RemoveEmptyEntries)
+                        Dim aperturesizes() As String = aperturetemp(1).Split(New String() {"X"}, StringSplitOptions.RemoveEmptyEntries)
 
                         Dim aperturenum As String = CStr(getvalue(aperturetemp(0), 4))
                         Dim aperturetype As String = Strings.Right(aperturetemp(0), 1)
                         Dim aperturex As String = CStr(getvalue(aperturetemp(1), 0))
                         Dim aperturey As String = aperturex
 
-                        If aperturetemp2.Length > 1 Then aperturey = CStr(getvalue(aperturetemp2(1), 0))
+                        If aperturesizes.Length > 1 Then aperturey = CStr(getvalue(aperturesizes(1), 0))
 
                         ' Only R maps to a rectangle; every other type letter is drawn as a
                         ' circle.
