@@ -35,7 +35,7 @@ Partial Public Class Form1
         Dim TempX1 As Single
         Dim TempY1 As Single
         Dim DrillDiameter As Single
-        Dim resolutiscale As Single
+        Dim decimalscale As Single
         Dim unitscale As Single
         Dim ipos As Integer
         Dim ipos1 As Integer
@@ -180,8 +180,8 @@ Partial Public Class Form1
                 ApertureFile = templist.ToArray
             End If
 
-            resolutiscale = 1
-            ' unitscale converts file integers to millimetres, and resolutiscale converts
+            decimalscale = 1
+            ' unitscale converts file integers to millimetres, and decimalscale converts
             ' aperture sizes into file integers. Example: inch with 4 decimals gives unitscale
             ' 25.4 / 10000 = 0.00254, so X15000 lands at 38.1 mm.
             If GBRMetricUnitsToolStripMenuItem.Checked = False Then
@@ -192,17 +192,17 @@ Partial Public Class Form1
 
             If ToolStripMenuItem3.Checked = True Then
             ElseIf ToolStripMenuItem4.Checked = True Then
-                unitscale = unitscale / 10 : resolutiscale = resolutiscale / 10
+                unitscale = unitscale / 10 : decimalscale = decimalscale / 10
             ElseIf ToolStripMenuItem5.Checked = True Then
-                unitscale = unitscale / 100 : resolutiscale = resolutiscale / 100
+                unitscale = unitscale / 100 : decimalscale = decimalscale / 100
             ElseIf ToolStripMenuItem6.Checked = True Then
-                unitscale = unitscale / 1000 : resolutiscale = resolutiscale / 1000
+                unitscale = unitscale / 1000 : decimalscale = decimalscale / 1000
             ElseIf ToolStripMenuItem7.Checked = True Then
-                unitscale = unitscale / 10000 : resolutiscale = resolutiscale / 10000
+                unitscale = unitscale / 10000 : decimalscale = decimalscale / 10000
             ElseIf ToolStripMenuItem8.Checked = True Then
-                unitscale = unitscale / 100000 : resolutiscale = resolutiscale / 100000
+                unitscale = unitscale / 100000 : decimalscale = decimalscale / 100000
             Else
-                unitscale = unitscale / 1000000 : resolutiscale = resolutiscale / 1000000
+                unitscale = unitscale / 1000000 : decimalscale = decimalscale / 1000000
             End If
 
             Dim ForeColor As Color = Nothing
@@ -248,8 +248,8 @@ Partial Public Class Form1
                             Next lines
                             ' The size is halved so the bounding box grows by half the
                             ' aperture on each side of a coordinate.
-                            aperx = aperx / resolutiscale / 2
-                            apery = apery / resolutiscale / 2
+                            aperx = aperx / decimalscale / 2
+                            apery = apery / decimalscale / 2
                         End If
                         ' Setting AD to 2 keeps the aperture-select line itself out of the
                         ' bounding box.
@@ -579,7 +579,7 @@ SkipDraw:
                 Dim drill_select As Integer = 0
                 ' The Gerber's automatic power-of-ten scaling, which holes and positions follow too.
                 Dim drillscale As Single
-                If GBRMetricUnitsToolStripMenuItem.Checked = False Then drillscale = unitscale / resolutiscale / 25.4 Else drillscale = unitscale / resolutiscale
+                If GBRMetricUnitsToolStripMenuItem.Checked = False Then drillscale = unitscale / decimalscale / 25.4 Else drillscale = unitscale / decimalscale
                 ' Drill units are separate from the Gerber units. They are millimetres unless
                 ' an INCH line appears, and that line only affects the lines after it.
                 ' Coordinates written without a decimal point carry the Gerber's decimal digits.
@@ -600,7 +600,7 @@ SkipDraw:
                     ipos = ApertureFile(lines).IndexOf("X")
                     If ipos > -1 Then
                         TempFloat1 = getvalue(ApertureFile(lines), ipos + 1)
-                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat1 = TempFloat1 * resolutiscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat1 = TempFloat1 * decimalscale
                         TempFloat1 = TempFloat1 * unitscale * drillscale
                         TempFloat1 = TempFloat1 - TempX1
                         TempFloat1 = TempFloat1 / Resolution
@@ -608,7 +608,7 @@ SkipDraw:
                     ipos1 = ApertureFile(lines).IndexOf("Y")
                     If ipos1 > -1 Then
                         TempFloat2 = getvalue(ApertureFile(lines), ipos1 + 1)
-                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat2 = TempFloat2 * resolutiscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat2 = TempFloat2 * decimalscale
                         TempFloat2 = TempFloat2 * unitscale * drillscale
                         TempFloat2 = TempFloat2 - TempY1
                         TempFloat2 = TempFloat2 / Resolution
