@@ -36,9 +36,9 @@ Partial Public Class Form1
             Dim bulgeincludedangle!, bulgelinelength!, bulgeradius!, bulgestartdegree!, bulgestopdegree!
             Dim bulgeclockwise, drawcurve, bulgeexists, splinefit, polylineclosed, polylineclosure, invertex As Boolean
             Dim lastX!, lastY!, last3dX!, last3dY!, pathstartx!, pathstarty!
-            Dim viewportdrawx!, viewportdrawy!, viewportdrawxrot!, viewportdrawxoffset!, textingmirror!
+            Dim viewportdrawx!, viewportdrawy!, viewportdrawxrot!, ellipseratio!, textingmirror!
             Dim textelementsincluded, complexentitiesincluded As Boolean
-            Dim fontisb%
+            Dim textfontstyle%
 
             Dim strline() As String = IO.File.ReadAllLines(OpenFileDialog1.FileName)
             ' Extents start inverted so the first point sets every bound.
@@ -50,12 +50,12 @@ Partial Public Class Form1
             Dim handler$ = ""
             Dim inheader As Boolean = False
             Dim inentities As Boolean = False
-            Dim ViewPortMode% = 0
+            Dim EntityMode% = 0
 
-            Dim vti% = -1
+            Dim styleindex% = -1
             ' Style table: up to 21 style names and font faces, matched by index.
-            Dim vpi(20) As String
-            Dim vpn(20) As String
+            Dim stylefonts(20) As String
+            Dim stylenames(20) As String
             ' -999999 marks an unset coordinate or angle throughout, so a real value of exactly
             ' -999999 reads as unset.
             Dim currentviewportx! = -999999
@@ -63,7 +63,7 @@ Partial Public Class Form1
             Dim storedviewportx! = -999999
             Dim storedviewporty! = -999999
             Dim viewportstartangle! = -999999
-            Dim viewportrotation! = -999999
+            Dim viewportendangle! = -999999
             Dim textcontentgen$ = ""
             Dim fontface$ = "Arial"
             Dim fontstyle$ = ""
@@ -97,12 +97,12 @@ Partial Public Class Form1
                 Dim j% = strline(i).ToString
                 Dim value$ = strline(i + 1)
                 If j = 0 And UCase(value) = "STYLE" Then
-                    vti = vti + 1
-                    If vti > 20 Then Exit For
+                    styleindex = styleindex + 1
+                    If styleindex > 20 Then Exit For
                 End If
-                If j = 2 AndAlso vti >= 0 Then vpn(vti) = value
-                If j = 1000 AndAlso vti >= 0 Then vpi(vti) = value
-                If j = 0 AndAlso vti >= 0 AndAlso UCase(value) = "ENDTAB" Then Exit For
+                If j = 2 AndAlso styleindex >= 0 Then stylenames(styleindex) = value
+                If j = 1000 AndAlso styleindex >= 0 Then stylefonts(styleindex) = value
+                If j = 0 AndAlso styleindex >= 0 AndAlso UCase(value) = "ENDTAB" Then Exit For
             Next
             For i = dxfstartline To strline.Count - 1 Step 2
                 Dim j% = strline(i).ToString
@@ -146,7 +146,7 @@ Partial Public Class Form1
                     ' chaining until the next non-VERTEX code 0 flushes the entity. For the same
                     ' reason the bulge is not reset between vertices. From the first VERTEX on,
                     ' code 70 is a vertex flag, not the polyline's closed flag.
-                    If value = "VERTEX" AndAlso ViewPortMode = 7 Then
+                    If value = "VERTEX" AndAlso EntityMode = 7 Then
                         j = 100
                         invertex = True
                     End If
@@ -154,7 +154,7 @@ Partial Public Class Form1
                     ' polyline closure for modes 2 and 7, path flattening for modes 3 to 6. Only
                     ' then is the new mode chosen.
                     If j = 0 Then
-                        If ViewPortMode = 2 Or ViewPortMode = 7 Then
+                        If EntityMode = 2 Or EntityMode = 7 Then
                             ' Flush of a closed polyline: one closing segment runs from the last
                             ' vertex back to the first. The bulge still held here belongs to the
                             ' last vertex, so it shapes this closing segment.
@@ -250,53 +250,53 @@ Partial Public Class Form1
                                 End If
                             End If
                         End If
-                        If ViewPortMode = 3 Or ViewPortMode = 4 Or ViewPortMode = 5 Or ViewPortMode = 6 Then
+                        If EntityMode = 3 Or EntityMode = 4 Or EntityMode = 5 Or EntityMode = 6 Then
                             Dim path As GraphicsPath = New GraphicsPath
                             Dim mat As Matrix = New Matrix
                             mat.Translate(0, 0)
                             Dim drawangle!
                             'Add arcs,circles and ellipses
-                            If ViewPortMode = 3 Or ViewPortMode = 4 Then
+                            If EntityMode = 3 Or EntityMode = 4 Then
                                 ' CIRCLE has no start angle, so it stays at -999999 and a full
                                 ' ellipse is drawn. An ARC spanning 0 to 360 is also drawn whole.
-                                If viewportstartangle = -999999 Or (viewportstartangle = 0 And viewportrotation = 360) Then
+                                If viewportstartangle = -999999 Or (viewportstartangle = 0 And viewportendangle = 360) Then
                                     path.AddEllipse(currentviewportx - viewportdrawx, currentviewporty - viewportdrawy, viewportdrawx * 2, viewportdrawy * 2)
                                 Else
                                     ' Angles are shifted by $ANGBASE and, when $ANGDIR is 1,
                                     ' mirrored as 360 − a.
                                     viewportstartangle -= angbase
-                                    viewportrotation -= angbase
+                                    viewportendangle -= angbase
                                     If angdir = 1 Then
                                         viewportstartangle = 360 - viewportstartangle
-                                        viewportrotation = 360 - viewportrotation
+                                        viewportendangle = 360 - viewportendangle
                                     End If
                                     ' The sweep must be positive, so when the end angle is not
                                     ' past the start the sweep wraps through 0. A start of 270 and
                                     ' an end of 90 give 90 + 360 − 270 = 180.
-                                    If viewportrotation > viewportstartangle Then
-                                        drawangle = viewportrotation - viewportstartangle
+                                    If viewportendangle > viewportstartangle Then
+                                        drawangle = viewportendangle - viewportstartangle
                                     Else
-                                        drawangle = (viewportrotation + 360) - viewportstartangle
+                                        drawangle = (viewportendangle + 360) - viewportstartangle
                                     End If
                                     path.AddArc(currentviewportx - viewportdrawx, currentviewporty - viewportdrawy, viewportdrawx * 2, viewportdrawy * 2, viewportstartangle, drawangle)
                                 End If
                                 ' Axis-aligned ellipses already have their radii laid out along X
                                 ' and Y, so only other angles need rotating about the centre.
-                                If ViewPortMode = 4 AndAlso viewportdrawxrot <> 0 And viewportdrawxrot Mod 90 <> 0 Then
+                                If EntityMode = 4 AndAlso viewportdrawxrot <> 0 And viewportdrawxrot Mod 90 <> 0 Then
                                     mat.RotateAt(viewportdrawxrot, New PointF(currentviewportx, currentviewporty))
                                 End If
-                            ElseIf ViewPortMode = 6 Then
+                            ElseIf EntityMode = 6 Then
                                 drawfont.Dispose()
                                 Try
                                     ' An inline "\f" font name wins over the style table;
-                                    ' otherwise the code 7 style name is looked up in vpn. A
+                                    ' otherwise the code 7 style name is looked up in stylenames. A
                                     ' missing style gives index −1 and, like any bad font name,
                                     ' falls back to Arial.
                                     If Strings.Left(fontstyle, 2) = "\f" Then
                                         drawfont = New FontFamily(Strings.Right(fontstyle, Len(fontstyle) - 2))
                                         fontstyle = ""
                                     Else
-                                        drawfont = New FontFamily(vpi(Array.IndexOf(vpn, fontface)))
+                                        drawfont = New FontFamily(stylefonts(Array.IndexOf(stylenames, fontface)))
                                     End If
                                 Catch ex As Exception
                                     drawfont = New FontFamily("Arial")
@@ -306,9 +306,9 @@ Partial Public Class Form1
                                     ' If the call throws, it is retried with style 2 (Italic). The
                                     ' origin is converted to an integer Point, so text positions
                                     ' are rounded to whole units.
-                                    path.AddString(textcontentgen, drawfont, fontisb, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
+                                    path.AddString(textcontentgen, drawfont, textfontstyle, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 Catch ex As Exception
-                                    path.AddString(textcontentgen, drawfont, 2, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
+                                    path.AddString(textcontentgen, drawfont, System.Drawing.FontStyle.Italic, storedviewporty, New Point(currentviewportx, currentviewporty), StringFormat.GenericDefault)
                                 End Try
 
                                 ' Flips the text vertically about y = currentviewporty + height/2,
@@ -353,7 +353,7 @@ Partial Public Class Form1
                                     ' PathPointType 0 starts a new figure. Its point only seeds
                                     ' pathstart and must not join the previous figure, so lastX is
                                     ' cleared before the segment test.
-                                    If pt(pt1) = 0 Then
+                                    If pt(pt1) = PathPointType.Start Then
                                         pathstartx = last3dX
                                         pathstarty = last3dY
                                         lastX = -999999
@@ -388,9 +388,9 @@ Partial Public Class Form1
                             last3dX = -999999
                             last3dY = -999999
                             viewportstartangle = -999999
-                            viewportrotation = -999999
+                            viewportendangle = -999999
                             viewportdrawxrot = 0
-                            ViewPortMode = 0
+                            EntityMode = 0
                             linetypegen = 0
                             mat.Dispose()
                             path.Dispose()
@@ -408,7 +408,7 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 1
+                            EntityMode = 1
                         ElseIf UCase(value) = "LWPOLYLINE" Then
                             polylineclosure = False
                             storedviewportx = -999999
@@ -418,25 +418,25 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 2
+                            EntityMode = 2
                         ElseIf (UCase(value) = "CIRCLE" Or UCase(value) = "ARC") Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 3
+                            EntityMode = 3
                         ElseIf (UCase(value) = "ELLIPSE") Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 4
+                            EntityMode = 4
                         ElseIf UCase(value) = "SPLINE" Then
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 5
+                            EntityMode = 5
                             vertexlist.Clear()
                         ElseIf (UCase(value) = "TEXT" Or UCase(value) = "MTEXT") Then
                             textelementsincluded = True
                             polylineclosure = False
                             linetypegen = 0
-                            ViewPortMode = 6
+                            EntityMode = 6
                             fontface = "STANDARD"
                         ElseIf UCase(value) = "POLYLINE" Then
                             complexentitiesincluded = True
@@ -448,9 +448,9 @@ Partial Public Class Form1
                             pathstartx = -999999
                             pathstarty = -999999
                             linetypegen = 0
-                            ViewPortMode = 7
+                            EntityMode = 7
                         Else
-                            ViewPortMode = 0
+                            EntityMode = 0
                             polylineclosure = False
                             linetypegen = 0
                         End If
@@ -463,7 +463,7 @@ Partial Public Class Form1
                         possibleclosureY = -999999
                     End If
 
-                    If ViewPortMode = 1 Then
+                    If EntityMode = 1 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
@@ -496,7 +496,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 2 Then
+                    ElseIf EntityMode = 2 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 42 AndAlso Not IgnoreBulgesToolStripMenuItem.Checked Then
                             bulgeexists = True
@@ -607,7 +607,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 7 Then
+                    ElseIf EntityMode = 7 Then
                         If j = 62 Then linetypegen = Val(value)
                         If j = 42 AndAlso Not IgnoreBulgesToolStripMenuItem.Checked Then
                             bulgeexists = True
@@ -661,7 +661,7 @@ Partial Public Class Form1
                             storedviewportx = -999999
                             storedviewporty = -999999
                         End If
-                    ElseIf ViewPortMode = 3 Then
+                    ElseIf EntityMode = 3 Then
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
                         End If
@@ -677,10 +677,10 @@ Partial Public Class Form1
                             viewportstartangle = value
                         End If
                         If j = 51 Then
-                            viewportrotation = value
+                            viewportendangle = value
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 4 Then
+                    ElseIf EntityMode = 4 Then
                         If j = 10 Then
                             currentviewportx = CDbl(value) * DXFScaleFactor
                         End If
@@ -700,29 +700,29 @@ Partial Public Class Form1
                         ' (3, 4) gives a major radius of 5, a minor radius of 2.5 and a rotation
                         ' of about 53.13.
                         If j = 40 Then
-                            viewportdrawxoffset = CSng(value)
+                            ellipseratio = CSng(value)
                             viewportdrawxrot = System.Math.Atan2(viewportdrawy, viewportdrawx) * (180 / Math.PI)
                             viewportdrawxrot = Math.Round(viewportdrawxrot, 4, MidpointRounding.AwayFromZero)
                             viewportdrawx = System.Math.Abs(Math.Round(viewportdrawx, 4, MidpointRounding.AwayFromZero))
                             viewportdrawy = System.Math.Abs(Math.Round(viewportdrawy, 4, MidpointRounding.AwayFromZero))
-                            viewportdrawxoffset = System.Math.Abs(Math.Round(viewportdrawxoffset, 4, MidpointRounding.AwayFromZero))
+                            ellipseratio = System.Math.Abs(Math.Round(ellipseratio, 4, MidpointRounding.AwayFromZero))
                             ' For axis-aligned ellipses the ratio scales whichever radius does not
                             ' lie along the major axis.
                             If viewportdrawxrot = 0 Or viewportdrawxrot Mod 90 = 0 Then
                                 If viewportdrawx = 0 Then
-                                    viewportdrawx = viewportdrawy * viewportdrawxoffset
+                                    viewportdrawx = viewportdrawy * ellipseratio
                                 Else
                                     If viewportdrawy = 0 Then
-                                        viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                        viewportdrawy = viewportdrawx * ellipseratio
                                     Else
-                                        viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                        viewportdrawy = viewportdrawx * ellipseratio
                                     End If
                                 End If
                             Else
                                 ' For any other angle the major radius is the endpoint's length,
                                 ' and the rotation is applied later through mat.
                                 viewportdrawx = System.Math.Sqrt((viewportdrawx ^ 2) + (viewportdrawy ^ 2))
-                                viewportdrawy = viewportdrawx * viewportdrawxoffset
+                                viewportdrawy = viewportdrawx * ellipseratio
                             End If
                         End If
                         If j = 41 Then
@@ -730,10 +730,10 @@ Partial Public Class Form1
                             viewportstartangle = value * (180 / Math.PI)
                         End If
                         If j = 42 Then
-                            viewportrotation = value * (180 / Math.PI)
+                            viewportendangle = value * (180 / Math.PI)
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 5 Then
+                    ElseIf EntityMode = 5 Then
                         If j = 10 Then
                             lastX = CDbl(value) * DXFScaleFactor
                         End If
@@ -747,7 +747,7 @@ Partial Public Class Form1
                             splinefit = True
                         End If
                         If j = 62 Then linetypegen = Val(value)
-                    ElseIf ViewPortMode = 6 Then
+                    ElseIf EntityMode = 6 Then
                         If j = 1 Then
                             textcontentgen = value
                         End If
@@ -759,9 +759,9 @@ Partial Public Class Form1
                         If Strings.Left(textcontentgen, 2) = "\f" Then 'Includes specific font information
                             Try
                                 fontstyle = (textcontentgen.Split("|"c))(0)
-                                Dim fontisbdefinition$ = (textcontentgen.Split(";"c))(1)
-                                fontisbdefinition = Strings.Right(fontisbdefinition, Len(fontisbdefinition) - 2)
-                                storedviewporty = Val(fontisbdefinition) * DXFScaleFactor
+                                Dim textheightcode$ = (textcontentgen.Split(";"c))(1)
+                                textheightcode = Strings.Right(textheightcode, Len(textheightcode) - 2)
+                                storedviewporty = Val(textheightcode) * DXFScaleFactor
                                 textcontentgen = (textcontentgen.Split(";"c))(2)
                                 currentviewporty -= storedviewporty
                             Catch ex As Exception

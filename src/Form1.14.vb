@@ -13,7 +13,7 @@ Partial Public Class Form1
     Private Sub ImportGBR()
 
         Dim apermode As Integer = 0
-        Dim metric As Boolean = False
+        Dim extendedformat As Boolean = False
         Dim rectmode As Integer = 1
         Dim aperx As Single = 1
         Dim apery As Single = 1
@@ -35,7 +35,7 @@ Partial Public Class Form1
         Dim TempX1 As Single
         Dim TempY1 As Single
         Dim DrillDiameter As Single
-        Dim resolutiscale As Single
+        Dim decimalscale As Single
         Dim unitscale As Single
         Dim ipos As Integer
         Dim ipos1 As Integer
@@ -91,13 +91,13 @@ Partial Public Class Form1
             If GerberLines.Length < 1 Then Exit Sub
             For linecount As Integer = 0 To GerberLines.Length - 1
                 If Strings.Left(GerberLines(linecount), 1) = "%" Then
-                    If Not metric Then
+                    If Not extendedformat Then
                         GBRMetricUnitsToolStripMenuItem.Checked = False
                     End If
-                    ' metric only records that a % line was seen, meaning the apertures come
+                    ' extendedformat only records that a % line was seen, meaning the apertures come
                     ' from the file itself. Units come from %MOMM alone. The first % line
                     ' unchecks the metric menu, so inch is the default.
-                    metric = True
+                    extendedformat = True
                     ' Passes two and three start after the leading run of % lines and skip
                     ' the % lines placed between drawing commands.
                     If cmdstart = linecount Then cmdstart = linecount + 1
@@ -131,20 +131,18 @@ Partial Public Class Form1
 
                     If Strings.Left(GerberLines(linecount), 4) = "%ADD" Then
 
-                        Dim linetemp = GerberLines(linecount)
                         ' An %ADD line without a comma has no aperturetemp(1) and throws into
                         ' the Catch below, ending the import.
-                        Dim aperturetemp() As String = linetemp.Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
+                        Dim aperturetemp() As String = GerberLines(linecount).Split(New String() {","}, StringSplitOptions.RemoveEmptyEntries)
 
-                        Dim aperturetemp1 = aperturetemp(1)
-                        Dim aperturetemp2() As String = aperturetemp1.Split(New String() {"X"}, StringSplitOptions.RemoveEmptyEntries)
+                        Dim aperturesizes() As String = aperturetemp(1).Split(New String() {"X"}, StringSplitOptions.RemoveEmptyEntries)
 
                         Dim aperturenum As String = CStr(getvalue(aperturetemp(0), 4))
                         Dim aperturetype As String = Strings.Right(aperturetemp(0), 1)
                         Dim aperturex As String = CStr(getvalue(aperturetemp(1), 0))
                         Dim aperturey As String = aperturex
 
-                        If aperturetemp2.Length > 1 Then aperturey = CStr(getvalue(aperturetemp2(1), 0))
+                        If aperturesizes.Length > 1 Then aperturey = CStr(getvalue(aperturesizes(1), 0))
 
                         ' Only R maps to a rectangle; every other type letter is drawn as a
                         ' circle.
@@ -160,7 +158,7 @@ Partial Public Class Form1
                 End If
             Next
 
-            If metric = False Then
+            If extendedformat = False Then
                 ' The notice is shown only while gbrwarning is still False, and this sets it
                 ' True.
                 If gbrwarning = False Then
@@ -182,8 +180,8 @@ Partial Public Class Form1
                 ApertureFile = templist.ToArray
             End If
 
-            resolutiscale = 1
-            ' unitscale converts file integers to millimetres, and resolutiscale converts
+            decimalscale = 1
+            ' unitscale converts file integers to millimetres, and decimalscale converts
             ' aperture sizes into file integers. Example: inch with 4 decimals gives unitscale
             ' 25.4 / 10000 = 0.00254, so X15000 lands at 38.1 mm.
             If GBRMetricUnitsToolStripMenuItem.Checked = False Then
@@ -194,17 +192,17 @@ Partial Public Class Form1
 
             If ToolStripMenuItem3.Checked = True Then
             ElseIf ToolStripMenuItem4.Checked = True Then
-                unitscale = unitscale / 10 : resolutiscale = resolutiscale / 10
+                unitscale = unitscale / 10 : decimalscale = decimalscale / 10
             ElseIf ToolStripMenuItem5.Checked = True Then
-                unitscale = unitscale / 100 : resolutiscale = resolutiscale / 100
+                unitscale = unitscale / 100 : decimalscale = decimalscale / 100
             ElseIf ToolStripMenuItem6.Checked = True Then
-                unitscale = unitscale / 1000 : resolutiscale = resolutiscale / 1000
+                unitscale = unitscale / 1000 : decimalscale = decimalscale / 1000
             ElseIf ToolStripMenuItem7.Checked = True Then
-                unitscale = unitscale / 10000 : resolutiscale = resolutiscale / 10000
+                unitscale = unitscale / 10000 : decimalscale = decimalscale / 10000
             ElseIf ToolStripMenuItem8.Checked = True Then
-                unitscale = unitscale / 100000 : resolutiscale = resolutiscale / 100000
+                unitscale = unitscale / 100000 : decimalscale = decimalscale / 100000
             Else
-                unitscale = unitscale / 1000000 : resolutiscale = resolutiscale / 1000000
+                unitscale = unitscale / 1000000 : decimalscale = decimalscale / 1000000
             End If
 
             Dim ForeColor As Color = Nothing
@@ -228,20 +226,19 @@ Partial Public Class Form1
                                 apernum = getvalue(ApertureFile(lines), 1)
                                 If apermode >= 10 Then 'find aperture size
                                     If apernum = apermode Then
-                                        Dim Temp1 = ApertureFile(lines)
-                                        Dim Temp2() As String = Temp1.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                                        If Temp2.Length > 2 Then
+                                        Dim aperturefields() As String = ApertureFile(lines).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                                        If aperturefields.Length > 2 Then
                                             ' Sizes of 1 or more in an inch file are read as
                                             ' thousandths, so 10 becomes 0.01.
-                                            If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then aperx = Val(Temp2(2)) Else aperx = Val(Temp2(2)) / 1000
+                                            If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then aperx = Val(aperturefields(2)) Else aperx = Val(aperturefields(2)) / 1000
                                         End If
-                                        If Temp2.Length > 3 Then
+                                        If aperturefields.Length > 3 Then
                                             ' With five or more fields and a 0 in field 3, the y
                                             ' size sits in field 4.
-                                            If Temp2.Length > 4 AndAlso Val(Temp2(3)) = 0 Then 'RECTANGULAR APERTURE
-                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then apery = Val(Temp2(4)) Else apery = Val(Temp2(4)) / 1000
+                                            If aperturefields.Length > 4 AndAlso Val(aperturefields(3)) = 0 Then 'RECTANGULAR APERTURE
+                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then apery = Val(aperturefields(4)) Else apery = Val(aperturefields(4)) / 1000
                                             Else
-                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(Temp2(2)) < 1 Then apery = Val(Temp2(3)) Else apery = Val(Temp2(3)) / 1000
+                                                If GBRMetricUnitsToolStripMenuItem.Checked Or Val(aperturefields(2)) < 1 Then apery = Val(aperturefields(3)) Else apery = Val(aperturefields(3)) / 1000
                                             End If
                                         Else
                                             apery = aperx
@@ -251,8 +248,8 @@ Partial Public Class Form1
                             Next lines
                             ' The size is halved so the bounding box grows by half the
                             ' aperture on each side of a coordinate.
-                            aperx = aperx / resolutiscale / 2
-                            apery = apery / resolutiscale / 2
+                            aperx = aperx / decimalscale / 2
+                            apery = apery / decimalscale / 2
                         End If
                         ' Setting AD to 2 keeps the aperture-select line itself out of the
                         ' bounding box.
@@ -416,48 +413,47 @@ Partial Public Class Form1
                         apernum = getvalue(ApertureFile(lines), 1)
                         If apermode >= 10 Then 'find aperture size
                             If apernum = apermode Then
-                                Dim Temp1 = ApertureFile(lines)
-                                Dim Temp2() As String = Temp1.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
-                                If UCase(Strings.Left(Temp2(1), 4)) = "RECT" Or UCase(Strings.Left(Temp2(1), 4)) = "SQUA" Or UCase(Strings.Left(Temp2(1), 4)) = "DRAW" Or UCase(Strings.Left(Temp2(1), 4)) = "LINE" Then
+                                Dim aperturefields() As String = ApertureFile(lines).Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)
+                                If UCase(Strings.Left(aperturefields(1), 4)) = "RECT" Or UCase(Strings.Left(aperturefields(1), 4)) = "SQUA" Or UCase(Strings.Left(aperturefields(1), 4)) = "DRAW" Or UCase(Strings.Left(aperturefields(1), 4)) = "LINE" Then
                                     rectmode = 1
                                 Else
                                     rectmode = 0
                                 End If
-                                If Temp2.Length > 2 Then
+                                If aperturefields.Length > 2 Then
                                     ' Here sizes become pixels directly. Below 1 they are
                                     ' inches, or millimetres in metric; otherwise they are
                                     ' thousandths of an inch. Example: 0.010 inch at 0.1 mm
                                     ' per pixel is 2.54.
-                                    If Val(Temp2(2)) < 1 Then
-                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(Temp2(2)) * 25.4) / Resolution Else aperx = Val(Temp2(2)) / Resolution
+                                    If Val(aperturefields(2)) < 1 Then
+                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(aperturefields(2)) * 25.4) / Resolution Else aperx = Val(aperturefields(2)) / Resolution
                                     Else
-                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(Temp2(2)) * 0.0254) / Resolution Else aperx = Val(Temp2(2)) / Resolution
+                                        If GBRMetricUnitsToolStripMenuItem.Checked = False Then aperx = (Val(aperturefields(2)) * 0.0254) / Resolution Else aperx = Val(aperturefields(2)) / Resolution
                                     End If
                                     ' A zero-size aperture marks strokes that the Skip Blank
                                     ' Aperture option leaves undrawn.
-                                    If Val(Temp2(2)) = 0 Then need_jog = True
+                                    If Val(aperturefields(2)) = 0 Then need_jog = True
                                 Else
                                     aperx = 1
                                 End If
-                                If Temp2.Length > 3 Then
-                                    If Temp2.Length > 4 AndAlso Val(Temp2(3)) = 0 Then 'RECTANGULAR APERTURE
-                                        If Val(Temp2(4)) < 1 Then
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(4)) * 25.4) / Resolution Else apery = Val(Temp2(4)) / Resolution
+                                If aperturefields.Length > 3 Then
+                                    If aperturefields.Length > 4 AndAlso Val(aperturefields(3)) = 0 Then 'RECTANGULAR APERTURE
+                                        If Val(aperturefields(4)) < 1 Then
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(4)) * 25.4) / Resolution Else apery = Val(aperturefields(4)) / Resolution
                                         Else
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(4)) * 0.0254) / Resolution Else apery = Val(Temp2(4)) / Resolution
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(4)) * 0.0254) / Resolution Else apery = Val(aperturefields(4)) / Resolution
                                         End If
-                                        If Val(Temp2(2)) = 0 AndAlso Val(Temp2(4)) = 0 Then
+                                        If Val(aperturefields(2)) = 0 AndAlso Val(aperturefields(4)) = 0 Then
                                             need_jog = True
                                         Else
                                             need_jog = False
                                         End If
                                     Else
-                                        If Val(Temp2(3)) < 1 Then
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(3)) * 25.4) / Resolution Else apery = Val(Temp2(3)) / Resolution
+                                        If Val(aperturefields(3)) < 1 Then
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(3)) * 25.4) / Resolution Else apery = Val(aperturefields(3)) / Resolution
                                         Else
-                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(Temp2(3)) * 0.0254) / Resolution Else apery = Val(Temp2(3)) / Resolution
+                                            If GBRMetricUnitsToolStripMenuItem.Checked = False Then apery = (Val(aperturefields(3)) * 0.0254) / Resolution Else apery = Val(aperturefields(3)) / Resolution
                                         End If
-                                        If Val(Temp2(2)) = 0 AndAlso Val(Temp2(3)) = 0 Then
+                                        If Val(aperturefields(2)) = 0 AndAlso Val(aperturefields(3)) = 0 Then
                                             need_jog = True
                                         Else
                                             need_jog = False
@@ -583,7 +579,7 @@ SkipDraw:
                 Dim drill_select As Integer = 0
                 ' The Gerber's automatic power-of-ten scaling, which holes and positions follow too.
                 Dim drillscale As Single
-                If GBRMetricUnitsToolStripMenuItem.Checked = False Then drillscale = unitscale / resolutiscale / 25.4 Else drillscale = unitscale / resolutiscale
+                If GBRMetricUnitsToolStripMenuItem.Checked = False Then drillscale = unitscale / decimalscale / 25.4 Else drillscale = unitscale / decimalscale
                 ' Drill units are separate from the Gerber units. They are millimetres unless
                 ' an INCH line appears, and that line only affects the lines after it.
                 ' Coordinates written without a decimal point carry the Gerber's decimal digits.
@@ -604,7 +600,7 @@ SkipDraw:
                     ipos = ApertureFile(lines).IndexOf("X")
                     If ipos > -1 Then
                         TempFloat1 = getvalue(ApertureFile(lines), ipos + 1)
-                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat1 = TempFloat1 * resolutiscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat1 = TempFloat1 * decimalscale
                         TempFloat1 = TempFloat1 * unitscale * drillscale
                         TempFloat1 = TempFloat1 - TempX1
                         TempFloat1 = TempFloat1 / Resolution
@@ -612,7 +608,7 @@ SkipDraw:
                     ipos1 = ApertureFile(lines).IndexOf("Y")
                     If ipos1 > -1 Then
                         TempFloat2 = getvalue(ApertureFile(lines), ipos1 + 1)
-                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat2 = TempFloat2 * resolutiscale
+                        If ApertureFile(lines).IndexOf(".") = -1 Then TempFloat2 = TempFloat2 * decimalscale
                         TempFloat2 = TempFloat2 * unitscale * drillscale
                         TempFloat2 = TempFloat2 - TempY1
                         TempFloat2 = TempFloat2 / Resolution
