@@ -189,7 +189,7 @@ Partial Public Class Form1
             VectorFileName = ""
 
             If OpenFileDialog1.FileName <> "" Then
-                ImportDXF_()
+                ReadDXFFile()
             End If
         End If
     End Sub

@@ -6,7 +6,7 @@ Partial Public Class Form1
     ''' Reads OpenFileDialog1.FileName as a DXF and rebuilds DXFPoints as straight segments, along
     ''' with minx, maxx, miny and maxy. Any loaded raster image is cleared first.
     ''' </summary>
-    Private Sub ImportDXF_()
+    Private Sub ReadDXFFile()
         Try
             PBOriginal.BackgroundImage = Nothing
             If FileLines Is Nothing Then

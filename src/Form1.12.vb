@@ -170,8 +170,8 @@ Partial Public Class Form1
         End If
 
         LinesGenerated = True
-        VModeChanged = False
-        RBChanged = False
+        VelocityModeApplied = False
+        RapidBlankApplied = False
 
         If (CNCModeZToolStripMenuItem.Checked = False) Then
             szChar = "S"c                       'S for PWM
@@ -679,7 +679,7 @@ skip:
             ' Cleared so the associated file is used once; later imports show the dialog.
             VectorFileName = ""
             If OpenFileDialog1.FileName <> "" Then
-                ImportPLT_()
+                ReadPLTFile()
             End If
         End If
 

@@ -17,7 +17,7 @@ Partial Public Class Form1
     ''' origin shift. The second turns pen moves into DXFPoints strings "x1,y1,x2,y2,value". Any
     ''' error not handled per line ends the import with "Invalid format."
     ''' </summary>
-    Private Sub ImportPLT_()
+    Private Sub ReadPLTFile()
         Dim fileReader() As String
         Dim startpointx, startpointy As Single
         Dim endpointx, endpointy As Single

@@ -303,11 +303,11 @@ Partial Public Class Form1
                             For scanX As Single = trX To tpDX Step scanStep
 
                                 scanOffset = scanX - trX
-                                ' With genHatchD False the line is y = ymin + left - tpDY - x
+                                ' With hatchBackslash False the line is y = ymin + left - tpDY - x
                                 ' (slope -1). With True it is y = ymin - left - tpDYs + x (slope
                                 ' +1). Samples whose Y falls outside the bounds are skipped
                                 ' without touching the run state.
-                                If (genHatchD = False) Then
+                                If (hatchBackslash = False) Then
                                     If ymin + left - (tpDY + scanX) < ymax Then
                                         Continue For
                                     End If
@@ -331,7 +331,7 @@ Partial Public Class Form1
                                 Dim prevInside As Boolean = False
 
                                 Dim blnVisible As Boolean = False
-                                If genHatchD = False Then
+                                If hatchBackslash = False Then
                                     ' A diagonal sample counts as inside when it or either
                                     ' neighbour along the line is inside. This widens each run by
                                     ' one step at both ends and bridges gaps of up to two samples.
@@ -374,7 +374,7 @@ Partial Public Class Form1
 
                                         ' Run ends are stored as X, and the Y is recomputed from
                                         ' the same line equation that was used for sampling.
-                                        If genHatchD = False Then
+                                        If hatchBackslash = False Then
                                             Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                             Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
@@ -394,7 +394,7 @@ Partial Public Class Form1
                             Next
                             If tstRay And highBorder >= 0 Then
 
-                                If genHatchD = False Then
+                                If hatchBackslash = False Then
                                     Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                     Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                     PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
@@ -408,7 +408,7 @@ Partial Public Class Form1
 
                             End If
                         Else
-                            If genHatchD = False Then
+                            If hatchBackslash = False Then
                                 Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                 Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
                                 PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
@@ -520,10 +520,10 @@ Partial Public Class Form1
                                 For scanX As Single = trX To tpDX Step scanStep
 
                                     scanOffset = scanX - trX
-                                    ' The genHatchD tests are swapped from the first pass, so this
+                                    ' The hatchBackslash tests are swapped from the first pass, so this
                                     ' pass runs the other diagonal direction and the two together
                                     ' form the X.
-                                    If (genHatchD = True) Then
+                                    If (hatchBackslash = True) Then
                                         If ymin + left - (tpDY + scanX) < ymax Then
                                             Continue For
                                         End If
@@ -547,7 +547,7 @@ Partial Public Class Form1
                                     Dim prevInside As Boolean = False
 
                                     Dim blnVisible As Boolean = False
-                                    If genHatchD = True Then
+                                    If hatchBackslash = True Then
                                         sampleInside = traceg.IsVisible(scanX, ymin + left - (tpDY + scanX))
                                         nextInside = traceg.IsVisible(scanX + 1, ymin + left - (tpDY + scanX + 1))
                                         prevInside = traceg.IsVisible(scanX - 1, ymin + left - (tpDY + scanX - 1))
@@ -583,7 +583,7 @@ Partial Public Class Form1
                                     Else
                                         If (tstRay And highBorder >= 0) Then
 
-                                            If genHatchD = True Then
+                                            If hatchBackslash = True Then
                                                 Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
 
                                                 Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
@@ -603,7 +603,7 @@ Partial Public Class Form1
                                 Next
                                 If tstRay And highBorder >= 0 Then
 
-                                    If genHatchD = True Then
+                                    If hatchBackslash = True Then
                                         Dim ps1 As PointF = New PointF(runStart, ymin + left - (tpDY + runStart))
                                         Dim ps2 As PointF = New Point(highBorder, ymin + left - (tpDY + highBorder))
                                         PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"
@@ -617,7 +617,7 @@ Partial Public Class Form1
 
                                 End If
                             Else
-                                If genHatchD = True Then
+                                If hatchBackslash = True Then
                                     Dim ps1 As PointF = New PointF(trX, ymin + left - (tpDY + trX))
                                     Dim ps2 As PointF = New Point(tpDX, ymin + left - (tpDY + tpDX))
                                     PolyOut = ps1.X.ToString("0") + "," + ps1.Y.ToString("0") + ";" + ps2.X.ToString("0") + "," + ps2.Y.ToString("0") + ";0,0;0,0;"

@@ -31,7 +31,7 @@ Partial Public Class Form1
                 If LoadedImage IsNot Nothing Then
                     ' Images are scaled to the sketch size divided by Resolution. For example, 100
                     ' by 50 with Resolution 0.1 gives 1000 by 500 pixels.
-                    AdjustedImage = imgResize(DXFimg, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
+                    AdjustedImage = imgResize(SketchImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                     OriginalImage = imgResize(LoadedImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                     imggen = Graphics.FromImage(OriginalImage)
                     ' The DXF image is drawn over the resized sketch at the origin. The combined
@@ -48,7 +48,7 @@ Partial Public Class Form1
                     ' The sketch lines are held here and appended after the raster lines produced
                     ' next.
                     combinedFileLines = FileLines
-                    AdjustedImage = imgResize(DXFimg, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
+                    AdjustedImage = imgResize(SketchImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                     SkipM30 = True
                     GenerateGCode()
                     AdjustedImage = Nothing
@@ -59,7 +59,7 @@ Partial Public Class Form1
             ElseIf matchdxf2sketch Then
                 'DXF combined with Sketch
                 If PBOriginal.BackgroundImage IsNot Nothing Then
-                    AdjustedImage = imgResize(DXFimg, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
+                    AdjustedImage = imgResize(SketchImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                     OriginalImage = imgResize(PBOriginal.BackgroundImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                     imggen = Graphics.FromImage(OriginalImage)
                     imggen.DrawImage(AdjustedImage, 0, 0)
@@ -71,7 +71,7 @@ Partial Public Class Form1
                 End If
             Else
                 'DXF Only
-                AdjustedImage = imgResize(DXFimg, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
+                AdjustedImage = imgResize(SketchImage, sketchW * (1 / Resolution), sketchH * (1 / Resolution))
                 GenerateGCode()
                 AdjustedImage = Nothing
             End If
@@ -95,7 +95,7 @@ Partial Public Class Form1
                 Next
             ElseIf matchdxf2sketch AndAlso SkipSketchTemplateToolStripMenuItem.Checked = False Then
                 'Used by New Sketch option for Template
-                'DXFimg has already been created
+                'SketchImage has already been created
                 VectorMode = True
                 ' VectorMode is on only for the DXF pass and is off again before the sketch pass.
                 DXF2GCode()
@@ -494,9 +494,9 @@ Partial Public Class Form1
                     ' The 18-character test separates the PLT template, because "ValleRio Template"
                     ' matches both kinds.
                     If Strings.Left(arrLines(0), 18) = "ValleRio TemplateP" Then
-                        ImportPLT_()
+                        ReadPLTFile()
                     Else
-                        ImportDXF_()
+                        ReadDXFFile()
                     End If
                     ' Imported vector lines are appended to combinedFileLines, keeping what it
                     ' already holds.

@@ -11,7 +11,7 @@ Partial Public Class Form1
     Private Sub VelocityModePP()
         'post process code for setting feed rate as linear function of laser power on G01 commands
         If IsNothing(FileLines) = True Then Exit Sub
-        If VModeChanged = False And FileLines.Count > 0 Then
+        If VelocityModeApplied = False And FileLines.Count > 0 Then
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
@@ -51,14 +51,14 @@ Partial Public Class Form1
             Next
             ' Prevents a second pass. The S values now all equal LaserMax, so running again would
             ' give every line FeedRate.
-            VModeChanged = True
+            VelocityModeApplied = True
 
         End If
     End Sub
     Private Sub RapidBlankPP()
         ' post process code for setting feed rate by laser power on G01 commands
         If IsNothing(FileLines) = True Then Exit Sub
-        If RBChanged = False And FileLines.Count > 0 Then
+        If RapidBlankApplied = False And FileLines.Count > 0 Then
             Dim scommand As String
             Dim spos As Integer
             Dim slaserpwr As Integer
@@ -85,9 +85,9 @@ Partial Public Class Form1
                     End If
                 End If
             Next
-            ' Marks the list as processed, so later calls leave it alone until RBChanged is
+            ' Marks the list as processed, so later calls leave it alone until RapidBlankApplied is
             ' cleared.
-            RBChanged = True
+            RapidBlankApplied = True
         End If
     End Sub
     ''' <summary>

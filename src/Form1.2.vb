@@ -46,7 +46,7 @@ Partial Public Class Form1
     ''' above this line; the bitmap is 400 by 300 at construction and does not follow later changes
     ''' to them.
     ''' </summary>
-    Dim DXFimg As New Bitmap(sketchW * gMagX, sketchH * gMagY)
+    Dim SketchImage As New Bitmap(sketchW * gMagX, sketchH * gMagY)
     ''' <summary>
     ''' An upper bound of 0 gives one element.
     ''' </summary>
@@ -57,7 +57,7 @@ Partial Public Class Form1
     Private HelpPath As String = System.Windows.Forms.Application.StartupPath + "\resources\" + "ValleRio.chm"
 
     Private genHatch As Boolean = False
-    Private genHatchD As Boolean = False
+    Private hatchBackslash As Boolean = False
     Private hatchcustomval As Single = 0.5F
 
     Public Sub New()

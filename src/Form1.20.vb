@@ -141,9 +141,9 @@ Partial Public Class Form1
 
             ' A right-click flips the diagonal direction without changing the checked state. False
             ' matches the "/" label.
-            genHatchD = Not genHatchD
+            hatchBackslash = Not hatchBackslash
 
-            If genHatchD = False Then
+            If hatchBackslash = False Then
                 DiagonalLinesToolStripMenuItem.Text = "Diagonal Lines (/)"
             Else
                 DiagonalLinesToolStripMenuItem.Text = "Diagonal Lines (\)"

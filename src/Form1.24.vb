@@ -84,7 +84,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Draws the sketch into DXFimg (transparent, so a template or photo behind shows) and keeps
+    ''' Draws the sketch into SketchImage (transparent, so a template or photo behind shows) and keeps
     ''' gPath index-aligned with gShapeDef, in screen pixels (mm times gMag). With GenSketchCode set,
     ''' the outlines of shapes not yet generated go to PolygonS in pixels of Resolution mm.
     ''' </summary>
@@ -94,18 +94,18 @@ Partial Public Class Form1
         If ToolStripButton23.Checked Then mag = Math.Max(1, Math.Min((Panel1.Width - 4) \ sketchW, (Panel1.Height - 4) \ sketchH))
         gMagX = mag
         gMagY = mag
-        If DXFimg.Width <> sketchW * mag OrElse DXFimg.Height <> sketchH * mag Then DXFimg = New Bitmap(sketchW * mag, sketchH * mag)
+        If SketchImage.Width <> sketchW * mag OrElse SketchImage.Height <> sketchH * mag Then SketchImage = New Bitmap(sketchW * mag, sketchH * mag)
         ReDim Preserve atPolyGenerated(gObjects)
         Dim filled As Boolean = SketchFilledToolStripMenuItem.Checked
-        Dim gr As Graphics = Graphics.FromImage(DXFimg)
+        Dim gr As Graphics = Graphics.FromImage(SketchImage)
         gr.Clear(Color.Transparent)
         If AntiAliasDisplayToolStripMenuItem.Checked Then gr.SmoothingMode = SmoothingMode.AntiAlias
         If ToolStripButton30.Checked Then
             For x As Integer = gridsize To sketchW Step gridsize
-                gr.DrawLine(Pens.LightGray, x * mag, 0, x * mag, DXFimg.Height)
+                gr.DrawLine(Pens.LightGray, x * mag, 0, x * mag, SketchImage.Height)
             Next
             For y As Integer = gridsize To sketchH Step gridsize
-                gr.DrawLine(Pens.LightGray, 0, DXFimg.Height - y * mag, DXFimg.Width, DXFimg.Height - y * mag)
+                gr.DrawLine(Pens.LightGray, 0, SketchImage.Height - y * mag, SketchImage.Width, SketchImage.Height - y * mag)
             Next
         End If
         While gPath.Count < gShapeDef.Count
@@ -167,8 +167,8 @@ Partial Public Class Form1
         Next
         gr.Dispose()
         SketchLoading = False
-        PBOriginal.Size = DXFimg.Size
-        PBOriginal.Image = DXFimg
+        PBOriginal.Size = SketchImage.Size
+        PBOriginal.Image = SketchImage
         PBOriginal.Invalidate()
     End Sub
 

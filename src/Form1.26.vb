@@ -53,8 +53,8 @@ Partial Public Class Form1
         Dim cnc As Boolean = CNCModeZToolStripMenuItem.Checked
 
         GCodeSaved = False
-        VModeChanged = False
-        RBChanged = False
+        VelocityModeApplied = False
+        RapidBlankApplied = False
         FileLines = New List(Of String)
         LinesGenerated = True
         If cnc Then szChar = "Z"c Else szChar = "S"c

@@ -369,15 +369,15 @@ Partial Public Class Form1
             Dim ActW As Single = Math.Abs(X2 - pt1.X)
             ' Y is flipped to count upward from the bottom of the drawing. The height is still the
             ' absolute Y difference, because the flips cancel.
-            Dim ActH As Single = CSng(Math.Abs(((DXFimg.Height / gMagY) - Y2) - ((DXFimg.Height / gMagY) - pt1.Y)))
+            Dim ActH As Single = CSng(Math.Abs(((SketchImage.Height / gMagY) - Y2) - ((SketchImage.Height / gMagY) - pt1.Y)))
             Dim ActD As Single = CSng(Math.Sqrt((ActW ^ 2) + (ActH ^ 2)))
             If ToolStripButton19.Checked Or ToolStripButton20.Checked Then
-                ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((DXFimg.Height / gMagY) - fY).ToString("0.00") + "   (" + ActD.ToString("0.00") + ")"
+                ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((SketchImage.Height / gMagY) - fY).ToString("0.00") + "   (" + ActD.ToString("0.00") + ")"
             Else
-                ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((DXFimg.Height / gMagY) - fY).ToString("0.00") + "   (" + ActW.ToString("0.00") + "," + ActH.ToString("0.00") + ")"
+                ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((SketchImage.Height / gMagY) - fY).ToString("0.00") + "   (" + ActW.ToString("0.00") + "," + ActH.ToString("0.00") + ")"
             End If
         Else
-            ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((DXFimg.Height / gMagY) - fY).ToString("0.00")
+            ToolStripStatusLabel.Text = "X: " + fX.ToString("0.00") + " Y: " + ((SketchImage.Height / gMagY) - fY).ToString("0.00")
         End If
 
         gRedraw()

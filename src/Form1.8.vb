@@ -95,8 +95,8 @@ Partial Public Class Form1
         Dim OutputHf As Single = OutputH
         Dim xr, yr, totalPixels, pixelx As Integer
         Dim xadj As Boolean
-        VModeChanged = False
-        RBChanged = False
+        VelocityModeApplied = False
+        RapidBlankApplied = False
         SkipG01 = False
         GCodeSaved = False
         LastLine = ""

@@ -198,8 +198,8 @@ Partial Public Class Form1
     Private combinedFileLines As List(Of String)
     Public FileLines As List(Of String)
     Public LinesGenerated As Boolean
-    Public VModeChanged As Boolean
-    Private RBChanged As Boolean
+    Public VelocityModeApplied As Boolean
+    Private RapidBlankApplied As Boolean
     Public GCodeOpened As Boolean
     Public GCodeSaved As Boolean
     Private DXFPoints As List(Of String)

@@ -96,7 +96,7 @@ Public Class SketchTests
             Assert.Equal("E/,60/,50/,40/,40/,1/,0/,0", d(5))
             Assert.StartsWith("A/,5/,Text/,", d(6))
             Run(Sub()
-                    Dim img = CType(GetField(F1, "DXFimg"), Bitmap)
+                    Dim img = CType(GetField(F1, "SketchImage"), Bitmap)
                     Assert.Equal(New Size(120 * F1.gMagX, 100 * F1.gMagY), img.Size)
                     Assert.Same(img, F1.PBOriginal.Image)
                     Assert.True(img.GetPixel(30 * F1.gMagX, 10 * F1.gMagY).A > 0, "line")
